@@ -1,0 +1,94 @@
+Imports System.Threading
+Imports Mono.Data.Sqlite
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' What the tests share: a UI thread per test (the forms' default instances are
+' per thread), message boxes answered as a user would, and the database file.
+Public Module Ui
+    Public Messages As New List(Of String)
+    Public Answer As MsgBoxResult = MsgBoxResult.Yes
+
+    ' Runs a test body on a thread of its own, closing the message boxes it opens.
+    Public Sub Run(body As Action)
+        Messages.Clear()
+        Answer = MsgBoxResult.Yes
+        Dim failure As Exception = Nothing
+        Dim watcher As New Threading.Timer(AddressOf CloseMessageBoxes, Nothing, 200, 200)
+        Dim t As New Thread(Sub()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    failure = ex
+                                End Try
+                                For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+                                    Try : f.Dispose() : Catch : End Try
+                                Next
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        watcher.Dispose()
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Sub CloseMessageBoxes(state As Object)
+        For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+            If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
+            Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            SyncLock Messages
+                Messages.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+            End SyncLock
+            Dim result = CType(Answer, DialogResult)
+            f.BeginInvoke(Sub() f.DialogResult = result)
+        Next
+    End Sub
+
+    Public Function Shown(text As String) As Boolean
+        SyncLock Messages
+            Return Messages.Any(Function(m) m.Contains(text))
+        End SyncLock
+    End Function
+
+    ' Pumps the UI until the condition holds or the time runs out.
+    Public Function WaitUntil(condition As Func(Of Boolean), Optional seconds As Integer = 20) As Boolean
+        Dim limit = Now.AddSeconds(seconds)
+        While Now < limit
+            Application.DoEvents()
+            If condition() Then Return True
+            Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
+
+    Public ReadOnly Property Folder As String = AppDomain.CurrentDomain.BaseDirectory
+
+    ' A fresh Database.mdb beside the programs, made from the shipped schema script.
+    Public Sub FreshDatabase()
+        SqliteConnection.ClearAllPools()
+        For Each f In IO.Directory.GetFiles(Folder, "Database.mdb*")
+            IO.File.Delete(f)
+        Next
+        Sql(IO.File.ReadAllText(IO.Path.Combine(Folder, "Database.sql")))
+    End Sub
+
+    ' Input rows written into the database directly, as a try would.
+    Public Function Sql(text As String, ParamArray values() As Object) As List(Of Object())
+        Dim rows As New List(Of Object())
+        Using c As New SqliteConnection("Data Source=" & IO.Path.Combine(Folder, "Database.mdb") & ";Version=3")
+            c.Open()
+            Using cmd As New SqliteCommand(text, c)
+                For Each v In values
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = v})
+                Next
+                Using r = cmd.ExecuteReader()
+                    While r.Read()
+                        Dim row(r.FieldCount - 1) As Object
+                        r.GetValues(row)
+                        rows.Add(row)
+                    End While
+                End Using
+            End Using
+        End Using
+        Return rows
+    End Function
+End Module
