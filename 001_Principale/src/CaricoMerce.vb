@@ -50,6 +50,8 @@ Partial Public Class CaricoMerce
     Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
     Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
     Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Button2 As System.Windows.Forms.Button
 
     Private Sub riempicampi2()
 

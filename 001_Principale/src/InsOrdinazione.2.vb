@@ -4,6 +4,14 @@ Partial Public Class InsOrdinazione
     Inherits System.Windows.Forms.Form
 
     Private objConnection As OleDb.OleDbConnection
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Dim NumPagParziale As Integer
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
+    Dim NumeroRighe As Integer
+    Dim NumPagine As Integer
     Private ARTIVA As Object
 
     Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox

@@ -19,6 +19,8 @@ Partial Public Class InventarioMagazzini
     Friend WithEvents CheckBox12 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox13 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox14 As System.Windows.Forms.CheckBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
 
     ''' <summary>
     ''' The paging fields keep their values between PrintPage calls, and each call draws one page

@@ -290,7 +290,7 @@ Partial Public Class Principale
     ''' Fidelity module uses code TF with suffix "X1X". It drives the Prodotti menu and its
     ''' separator.
     ''' </summary>
-    Private Sub ModuloFidelity()
+    Friend Sub ModuloFidelity()
         On Error Resume Next
         Dim Data, DataSblocco As String
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()

@@ -6,6 +6,14 @@ Partial Public Class RevOrdinazione
     ''' total.
     ''' </summary>
     Dim FIVA3 As Integer
+    Dim FIVA1 As Integer, FIVA2 As Integer, FIVA4 As Integer
+    Dim GIORNO As Integer
+    Dim NumPagParziale As Integer
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
+    Dim NumeroRighe As Integer
+    Dim NumPagine As Integer
 
     Private Sub MODrighe2()
 

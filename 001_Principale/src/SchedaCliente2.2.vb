@@ -3,6 +3,7 @@ Partial Public Class SchedaCliente2
     Inherits System.Windows.Forms.Form
 
     Dim objConnection As OleDbConnection
+    Dim chiusura As Integer
     Private ID As Integer
 
     Friend WithEvents TextBox3 As System.Windows.Forms.TextBox

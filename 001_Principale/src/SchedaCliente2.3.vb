@@ -269,7 +269,7 @@ Errore:
         Dim StrSQL As String
 
         ' Month first for the Access literal, as in modifica.
-        campo = Month(System.DateTime.Today) & "/" & Day(System.DateTime.Today) & "/" & Year(System.DateTime.Today)
+        campo = Month(System.DateTime.Today) & "/" & Microsoft.VisualBasic.Day(System.DateTime.Today) & "/" & Year(System.DateTime.Today)
         c = Int(DataGridView4.CurrentRow.Cells(0).Value.ToString)
         StrSQL = "UPDATE Scadenzario SET Fatto='S',DataFatto=#" & campo & "# WHERE ID=" & c
         objCommand = New OleDbCommand(StrSQL, objConnection)

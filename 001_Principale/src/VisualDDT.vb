@@ -7,6 +7,10 @@ Partial Public Class VisualDDT
     Dim CLIENTE() As Integer         'ID fornitore                                - tabella:Fornitori
     Dim NumeroRighe As Integer       'Stampa del DDT-> numero righe
     Dim NumPagine As Integer         'Stampa del DDT-> numero pagine
+    Dim NumPagParziale As Integer
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
     Dim FIVA1 As Integer, FIVA2 As Integer, FIVA3 As Integer, FIVA4 As Integer  'aliquote IVA
 
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog

@@ -1,0 +1,3 @@
+Public Class Allarm
+    Inherits System.Windows.Forms.Form
+End Class

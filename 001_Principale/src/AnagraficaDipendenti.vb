@@ -1,0 +1,3 @@
+Public Class AnagraficaDipendenti
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class AnagraficaFidelity
+    Inherits System.Windows.Forms.Form
+End Class

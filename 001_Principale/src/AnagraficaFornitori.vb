@@ -1,0 +1,3 @@
+Public Class AnagraficaFornitori
+    Inherits System.Windows.Forms.Form
+End Class

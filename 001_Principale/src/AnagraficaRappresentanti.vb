@@ -1,0 +1,3 @@
+Public Class AnagraficaRappresentanti
+    Inherits System.Windows.Forms.Form
+End Class

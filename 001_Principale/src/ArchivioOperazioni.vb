@@ -1,0 +1,3 @@
+Public Class ArchivioOperazioni
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class Backup
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class Calendario
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class CodBarCreator
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class CodBarCreatorUPC
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class Controllo_Amministratore
+    Inherits System.Windows.Forms.Form
+End Class

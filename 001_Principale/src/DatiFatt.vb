@@ -1,0 +1,3 @@
+Public Class DatiFatt
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class DatiMail
+    Inherits System.Windows.Forms.Form
+End Class

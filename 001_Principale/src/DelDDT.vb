@@ -1,0 +1,3 @@
+Public Class DelDDT
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class DelFattura
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class DelMagazzino
+    Inherits System.Windows.Forms.Form
+End Class

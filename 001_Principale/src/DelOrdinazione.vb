@@ -1,0 +1,3 @@
+Public Class DelOrdinazione
+    Inherits System.Windows.Forms.Form
+End Class

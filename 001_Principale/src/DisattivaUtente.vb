@@ -1,0 +1,3 @@
+Public Class DisattivaUtente
+    Inherits System.Windows.Forms.Form
+End Class

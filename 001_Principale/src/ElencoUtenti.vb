@@ -1,0 +1,3 @@
+Public Class ElencoUtenti
+    Inherits System.Windows.Forms.Form
+End Class

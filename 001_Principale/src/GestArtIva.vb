@@ -1,0 +1,3 @@
+Public Class GestArtIva
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class GestMisura
+    Inherits System.Windows.Forms.Form
+End Class

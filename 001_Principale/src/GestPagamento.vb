@@ -1,0 +1,3 @@
+Public Class GestPagamento
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class ImportDB
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class InsDDT
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class InsMagazzino
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,100 @@
+Imports System.Data.OleDb
+Imports System.IO
+
+Partial Public Class InsOrdinazione
+    Inherits System.Windows.Forms.Form
+
+    'SENZA I DATI SOCIETARI (DatiOrdinazione) L'ORDINAZIONE NON HA INTESTAZIONE
+    Private Sub controlloDS()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim dr As OleDbDataReader = New OleDbCommand("SELECT count(*) FROM DatiOrdinazione", objConnection).ExecuteReader()
+        dr.Read()
+        Dim conta As Integer = dr(0)
+        dr.Close()
+        objConnection.Close()
+        If conta = 0 Then
+            MsgBox("Prima di emettere un'Ordinazione bisogna inserire i Dati Societari." & Chr(13) & "(Opzioni - Dati Fatture/DDT)", MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+
+    'NUMERO PROGRESSIVO DELL'ANNO E DATA DI OGGI
+    Private Sub numerofattura()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT max(Numero) FROM Ordinazioni WHERE Anno=?", objConnection)
+        cmd.Parameters.AddWithValue("?", Today.Year)
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        dr.Read()
+        TextBox1.Text = If(IsDBNull(dr(0)), 1, dr(0) + 1)
+        dr.Close()
+        TextBox2.Text = Today.ToShortDateString
+        objConnection.Close()
+    End Sub
+
+    Private Sub richiedistampa()
+        If MsgBox("Stampare l'Ordinazione?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            If NumPagine = 0 Then NumPagine = 1
+            Dim anteprima As New PrintPreviewDialog
+            anteprima.Document = PrintDocument1
+            If My.Forms.Principale.TextBox8.Text <> "" Then PrintDocument1.PrinterSettings.PrinterName = My.Forms.Principale.TextBox8.Text
+            anteprima.ShowDialog()
+        End If
+    End Sub
+
+    'PULISCE LA FORM PER LA PROSSIMA ORDINAZIONE
+    Private Sub cancellatutto()
+        DataGridView1.Rows.Clear()
+        For i As Integer = 0 To 3
+            DataGridView2.Rows(i).Cells(0).Value = "0,00"
+            DataGridView2.Rows(i).Cells(2).Value = "0,00"
+            DataGridView2.Rows(i).Cells(3).Value = "0,00"
+        Next
+        DataGridView3.Rows(0).Cells(0).Value = "0,00"
+        DataGridView3.Rows(0).Cells(1).Value = "0,00"
+        For Each t As TextBox In New TextBox() {TextBox20, TextBox19, TextBox21, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox18, TextBox8, TextBox9, TextBox22, TextBox23, TextBox13}
+            t.Text = ""
+        Next
+        ComboBox1.Text = ""
+        ComboBox4.Text = ""
+        CheckBox4.Checked = False
+        cancellariga()
+    End Sub
+
+    Private Sub riempicomboclienti()
+        ComboBox1.Items.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim dr As OleDbDataReader = New OleDbCommand("SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome", objConnection).ExecuteReader()
+        Dim fornitori As New List(Of Integer)
+        While dr.Read()
+            ' As in the other supplier lists: "Company (Surname Name)", "Surname Name" or the company.
+            If dr(1).ToString <> "" And dr(2).ToString <> "" Then
+                ComboBox1.Items.Add(dr(1).ToString & " (" & dr(2).ToString & " " & dr(3).ToString & ")")
+            ElseIf dr(1).ToString = "" And dr(2).ToString <> "" Then
+                ComboBox1.Items.Add(dr(2).ToString & " " & dr(3).ToString)
+            Else
+                ComboBox1.Items.Add(dr(1).ToString)
+            End If
+            fornitori.Add(CInt(dr(0)))
+        End While
+        dr.Close()
+        CLIENTE = fornitori.ToArray()
+        objConnection.Close()
+    End Sub
+
+    'DESCRIZIONE E PREZZO DELL'ARTICOLO SCELTO (codice esterno, taglia, colore)
+    Private Sub AutoRiempiRiga()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT Campo1,Campo2 FROM Merce WHERE Campo6=? AND Campo4=? AND Campo3=?", objConnection)
+        cmd.Parameters.AddWithValue("?", ComboBox5.Text)
+        cmd.Parameters.AddWithValue("?", ComboBox7.Text)
+        cmd.Parameters.AddWithValue("?", ComboBox8.Text)
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        If dr.Read() Then
+            TextBox11.Text = dr(0).ToString
+            TextBox12.Text = dr(1).ToString
+        End If
+        dr.Close()
+        objConnection.Close()
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+Public Class InsRinnovoProdotto
+    Inherits System.Windows.Forms.Form
+End Class

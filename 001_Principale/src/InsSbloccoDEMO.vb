@@ -1,0 +1,3 @@
+Public Class InsSbloccoDEMO
+    Inherits System.Windows.Forms.Form
+End Class

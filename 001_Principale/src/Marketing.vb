@@ -1,0 +1,3 @@
+Public Class Marketing
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class MerceOrdinata
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class ModCliente
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class ModDDT
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class ModFattura
+    Inherits System.Windows.Forms.Form
+End Class

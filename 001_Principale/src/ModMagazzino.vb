@@ -1,0 +1,3 @@
+Public Class ModMagazzino
+    Inherits System.Windows.Forms.Form
+End Class

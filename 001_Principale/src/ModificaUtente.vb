@@ -1,0 +1,3 @@
+Public Class ModificaUtente
+    Inherits System.Windows.Forms.Form
+End Class

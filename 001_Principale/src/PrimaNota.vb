@@ -1,0 +1,3 @@
+Public Class PrimaNota
+    Inherits System.Windows.Forms.Form
+End Class

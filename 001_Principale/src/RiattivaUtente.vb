@@ -1,0 +1,3 @@
+Public Class RiattivaUtente
+    Inherits System.Windows.Forms.Form
+End Class

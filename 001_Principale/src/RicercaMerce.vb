@@ -1,0 +1,3 @@
+Public Class RicercaMerce
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class RubricaTelefonica
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class ScaricoMerce
+    Inherits System.Windows.Forms.Form
+End Class

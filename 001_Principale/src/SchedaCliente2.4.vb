@@ -1,0 +1,143 @@
+Imports System.Data.OleDb
+
+Partial Public Class SchedaCliente2
+    Inherits System.Windows.Forms.Form
+
+    'LA TESSERA FIDELITY SI REGISTRA SOLO CON IL MODULO ATTIVO (menu Prodotti del Principale)
+    Private Sub ModuloFidelity()
+        Principale.ModuloFidelity()
+        TextBox17.Enabled = Principale.ProdottiToolStripMenuItem1.Enabled
+        Label36.Enabled = Principale.ProdottiToolStripMenuItem1.Enabled
+    End Sub
+
+    'DATI ANAGRAFICI DEL CLIENTE E TESSERA
+    Private Sub riempicampianagrafica()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT RagioneSociale,Cognome,Nome,Indirizzo,DataNascita,Telefono,Cellulare FROM Anagrafica WHERE ID=?", objConnection)
+        cmd.Parameters.AddWithValue("?", ID)
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        If dr.Read() Then
+            TextBox1.Text = dr(0).ToString
+            TextBox2.Text = dr(1).ToString
+            TextBox3.Text = dr(2).ToString
+            TextBox31.Text = dr(3).ToString
+            If Not IsDBNull(dr(4)) Then DateTimePicker4.Value = CDate(dr(4))
+            TextBox32.Text = dr(5).ToString
+            TextBox33.Text = dr(6).ToString
+        End If
+        dr.Close()
+        Dim cmd2 As New OleDbCommand("SELECT Codice FROM TessereFidelity WHERE IDCliente=?", objConnection)
+        cmd2.Parameters.AddWithValue("?", CStr(ID))
+        Dim dr2 As OleDbDataReader = cmd2.ExecuteReader()
+        If dr2.Read() Then
+            TextBox17.Text = dr2(0).ToString
+            TESSERA = 1
+            Label36.ForeColor = Color.Black
+        Else
+            TESSERA = 0
+            Label36.ForeColor = Color.Red
+        End If
+        dr2.Close()
+        objConnection.Close()
+    End Sub
+
+    'CONSENSO PRIVACY: senza consenso il dato è segnalato in rosso
+    Private Sub cotrolloprivacy()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT Privacy FROM Anagrafica WHERE ID=?", objConnection)
+        cmd.Parameters.AddWithValue("?", ID)
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        If dr.Read() AndAlso dr(0).ToString = "SI" Then
+            Label21.Text = "Privacy: consenso dato"
+            Label21.ForeColor = Color.Black
+        Else
+            Label21.Text = "Privacy: consenso NON dato"
+            Label21.ForeColor = Color.Red
+        End If
+        dr.Close()
+        objConnection.Close()
+    End Sub
+
+    'ELENCO DEGLI APPUNTAMENTI DEL CLIENTE
+    Private Sub riempilistaappuntamenti()
+        DataGridView4.Rows.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT ID,Data,Orario,Campo1,Fatto FROM Scadenzario WHERE Cliente=? ORDER BY Data,Orario", objConnection)
+        cmd.Parameters.AddWithValue("?", CStr(ID))
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        While dr.Read()
+            DataGridView4.Rows.Add(dr(0), CDate(dr(1)).ToShortDateString, dr(2) & ":00", dr(3).ToString, dr(4).ToString)
+        End While
+        dr.Close()
+        objConnection.Close()
+    End Sub
+
+    'DATI DELL'APPUNTAMENTO SCELTO NELL'ELENCO
+    Private Sub riempidatiappuntamento()
+        If DataGridView4.CurrentRow Is Nothing Then Exit Sub
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT Data,Orario,Campo1,Campo2,Campo3,Campo4,Campo5,Campo6,Nota1,Nota2,Nota3,Nota4,Datainserimento,Fatto,DataFatto FROM Scadenzario WHERE ID=?", objConnection)
+        cmd.Parameters.AddWithValue("?", CInt(DataGridView4.CurrentRow.Cells(0).Value))
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        If dr.Read() Then
+            DateTimePicker2.Value = CDate(dr(0))
+            ComboBox2.Text = dr(1) & ":00"
+            TextBox16.Text = dr(2).ToString
+            TextBox15.Text = dr(3).ToString
+            TextBox14.Text = dr(4).ToString
+            TextBox11.Text = dr(5).ToString
+            TextBox10.Text = dr(6).ToString
+            TextBox4.Text = dr(7).ToString
+            TextBox26.Text = dr(8).ToString & dr(9).ToString & dr(10).ToString & dr(11).ToString
+            If Not IsDBNull(dr(12)) Then DateTimePicker3.Value = CDate(dr(12))
+            CheckBox1.Checked = (dr(13).ToString = "S")
+            TextBox12.Text = If(IsDBNull(dr(14)), Today, CDate(dr(14))).ToShortDateString
+        End If
+        dr.Close()
+        objConnection.Close()
+        attivacampi()
+        CheckBox1.Visible = True
+        TextBox12.Visible = True
+    End Sub
+
+    Private Sub cancellacampi()
+        TextBox16.Text = ""
+        TextBox15.Text = ""
+        TextBox14.Text = ""
+        TextBox11.Text = ""
+        TextBox10.Text = ""
+        TextBox4.Text = ""
+        TextBox26.Text = ""
+        DateTimePicker2.Value = Today
+        DateTimePicker3.Value = Today
+        ComboBox2.Text = "9:00"
+        CheckBox1.Checked = False
+    End Sub
+
+    Private Sub disattivacampi()
+        attivacampi(False)
+    End Sub
+
+    Private Sub attivacampi(Optional ByVal attivo As Boolean = True)
+        For Each c As Control In New Control() {TextBox16, TextBox15, TextBox14, TextBox11, TextBox10, TextBox4, TextBox26, DateTimePicker2, DateTimePicker3, ComboBox2}
+            c.Enabled = attivo
+        Next
+    End Sub
+
+    'SALVA I DATI ANAGRAFICI MODIFICATI
+    Private Sub salvamodificheanagarafica()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("UPDATE Anagrafica SET RagioneSociale=?,Cognome=?,Nome=?,Indirizzo=?,DataNascita=?,Telefono=?,Cellulare=? WHERE ID=?", objConnection)
+        cmd.Parameters.AddWithValue("?", TextBox1.Text)
+        cmd.Parameters.AddWithValue("?", TextBox2.Text)
+        cmd.Parameters.AddWithValue("?", TextBox3.Text)
+        cmd.Parameters.AddWithValue("?", TextBox31.Text)
+        cmd.Parameters.AddWithValue("?", DateTimePicker4.Value.Date)
+        cmd.Parameters.AddWithValue("?", TextBox32.Text)
+        cmd.Parameters.AddWithValue("?", TextBox33.Text)
+        cmd.Parameters.AddWithValue("?", ID)
+        cmd.ExecuteScalar()
+        objConnection.Close()
+        MsgBox("I dati del cliente sono stati salvati.")
+    End Sub
+End Class

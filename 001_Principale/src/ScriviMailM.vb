@@ -1,0 +1,3 @@
+Public Class ScriviMailM
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class SelROL
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class SelUtente
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class SpostaMerce
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class StatisticheMerce
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class StoricoMerce
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class StrategiaAcquisti
+    Inherits System.Windows.Forms.Form
+End Class

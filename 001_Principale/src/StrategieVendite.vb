@@ -1,0 +1,3 @@
+Public Class StrategieVendite
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class TessereFidelity
+    Inherits System.Windows.Forms.Form
+End Class

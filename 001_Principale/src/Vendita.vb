@@ -1,0 +1,3 @@
+Public Class Vendita
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class VisualFattura
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class VisualOrdinazione
+    Inherits System.Windows.Forms.Form
+End Class
