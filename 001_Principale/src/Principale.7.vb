@@ -182,7 +182,7 @@ Partial Public Class Principale
     ''' gets every menu and the start is logged. With more than one, menus are restricted and user
     ''' selection opens.
     ''' </summary>
-    Private Sub ControlloUtenti()
+    Friend Sub ControlloUtenti()
         Dim cmdSaveUtente As New OleDbCommand
         Dim cmdControlloUtente As OleDbCommand
         Dim drControlloUtente As OleDbDataReader

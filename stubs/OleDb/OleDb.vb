@@ -51,7 +51,7 @@ Namespace Global.System.Data.OleDb
             Sqlite = New SqliteConnection("Data Source=" & FilePath & ";Version=3")
             Sqlite.Open()
             Triggers.Clear()
-            Using c As New SqliteCommand("PRAGMA busy_timeout=30000; PRAGMA journal_mode=WAL;", Sqlite)
+            Using c As New SqliteCommand("PRAGMA busy_timeout=30000;", Sqlite)
                 c.ExecuteNonQuery()
             End Using
         End Sub
@@ -217,10 +217,10 @@ Namespace Global.System.Data.OleDb
             Dim s = ReplaceOutsideQuotes(sql.Trim().TrimEnd(";"c))
             Dim result As New List(Of String)
             If IsDdl(s) Then
+                s = Regex.Replace(s, "\b(long|byte|short|integer)\b", "INT", RegexOptions.IgnoreCase)
                 s = Regex.Replace(s, "\bcounter\b(\s+primary\s+key)?", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
                 s = Regex.Replace(s, "\b(text|memo|varchar|char)\b(\s*\(\s*\d+\s*\))?", "TEXT COLLATE NOCASE", RegexOptions.IgnoreCase)
                 s = Regex.Replace(s, "\b(date|datetime)\b", "DATETIME", RegexOptions.IgnoreCase)
-                s = Regex.Replace(s, "\b(long|byte|short|integer)\b", "INT", RegexOptions.IgnoreCase)
                 s = Regex.Replace(s, "\b(double|single|currency|float)\b", "REAL", RegexOptions.IgnoreCase)
                 s = Regex.Replace(s, "\bdefault\s+(NO|SI|YES)\b", "DEFAULT '$1'", RegexOptions.IgnoreCase)
                 Dim m = Regex.Match(s, "^(ALTER\s+TABLE\s+\[?\w+\]?\s+ADD)(\s+COLUMN)?\s*\((.*)\)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)

@@ -19,6 +19,7 @@ Public Class LorviTiaTests
 
     Private Shared Sub Prepare(url As String)
         FreshDatabase()
+        Sql("CREATE TABLE TABAGG (ID INT PRIMARY KEY, URL TEXT, Nome TEXT)")
         Sql("INSERT INTO TABAGG (ID, URL, Nome) VALUES (0, ?, 'Prova')", url)
         IO.File.WriteAllText(IO.Path.Combine(Folder, "Prova.exe"), "OLD")
         If IO.Directory.Exists(IO.Path.Combine(Folder, "OLD")) Then IO.Directory.Delete(IO.Path.Combine(Folder, "OLD"), True)

@@ -1,6 +1,5 @@
 Imports System.Threading
 Imports Mono.Data.Sqlite
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' What the tests share: a UI thread per test (the forms' default instances are
 ' per thread), message boxes answered as a user would, and the database file.
