@@ -23,19 +23,6 @@ Partial Public Class Principale
         TextBox3.Text = numtel.ToString
         TextBox5.Text = Application.StartupPath & "\Database.mdb"
 
-        AggiornaDB()
-
-        controlloCLIENT()
-
-        ' This is a second schema pass, after controlloCLIENT. The Tab steps shown alter the file
-        ' only when their probe query throws, so on an already updated database this pass changes
-        ' nothing.
-        AggiornaDB()
-        ' The update level is read after the schema pass, so AggiornamentiV already exists with
-        ' its seeded row. A failed read gives 0.
-        NumeroVagg = VaggDB()
-
-        controlloMODULI()
 
         If System.IO.File.Exists(Application.StartupPath & "\Database.mdb") = False Then
             MsgBox("Nessun Database rilevato! Per procedere importare un Database adeguato.", MsgBoxStyle.Information)
@@ -45,6 +32,20 @@ Partial Public Class Principale
             IMPORT1 = 1
 
         Else
+            ' The schema steps need the database file, so they run only when it is there.
+            AggiornaDB()
+
+            controlloCLIENT()
+
+            ' This is a second schema pass, after controlloCLIENT. The Tab steps shown alter the file
+            ' only when their probe query throws, so on an already updated database this pass changes
+            ' nothing.
+            AggiornaDB()
+            ' The update level is read after the schema pass, so AggiornamentiV already exists with
+            ' its seeded row. A failed read gives 0.
+            NumeroVagg = VaggDB()
+
+            controlloMODULI()
 
             ControlloDB()
             assegnaDatiHardware()

@@ -4,7 +4,11 @@ Imports PrincipaleForms = Principale.My.MyProject
 Public Class StartTests
     Private Shared Function Avvia() As Global.Principale.Principale
         Dim p = PrincipaleForms.Forms.Principale
-        p.Show()
+        Try
+            p.Show()
+        Catch ex As ObjectDisposedException
+            ' The start closed the main window (Me.Close in its Load).
+        End Try
         WaitUntil(Function() False, 2)
         Return p
     End Function
@@ -34,6 +38,76 @@ Public Class StartTests
                    Assert.False(Shown("Per prima cosa"))
                    Assert.True(p.MerceToolStripMenuItem.Enabled)
                    Assert.Equal("1", p.TextBoxDEMO.Text)
+               End Sub)
+    End Sub
+End Class
+
+Public Class StartBranchTests
+    Private Shared Function Avvia() As Global.Principale.Principale
+        Dim p = PrincipaleForms.Forms.Principale
+        Try
+            p.Show()
+        Catch ex As ObjectDisposedException
+            ' The start closed the main window (Me.Close in its Load).
+        End Try
+        WaitUntil(Function() False, 2)
+        Return p
+    End Function
+
+    ' A database that has been through one start, with one active administrator.
+    Private Shared Sub DopoPrimoAvvio()
+        FreshDatabase()
+        Sql("INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Attivo) VALUES ('mario','-','x','Amministratore','SI')")
+        Ui.Run(Sub() Avvia())
+    End Sub
+
+    <Fact>
+    Public Sub WithoutTheDatabaseFileOnlyImportIsOffered()
+        FreshDatabase()
+        For Each f In IO.Directory.GetFiles(Folder, "Database.mdb*")
+            IO.File.Delete(f)
+        Next
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Assert.True(Shown("Nessun Database rilevato"))
+                   Assert.False(p.EsportaToolStripMenuItem.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AChangedHardwareCodeIsRefused()
+        DopoPrimoAvvio()
+        Sql("UPDATE DatiHardware SET CodiceHD='123'")
+        Sql("UPDATE DatiSoftware SET CodiceHD='123'")
+        Ui.Run(Sub()
+                   Avvia()
+                   Assert.True(Shown("Rilevata incompatibilità Hardware"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheTrialOverWithoutACodeClosesTheProgram()
+        DopoPrimoAvvio()
+        Sql("UPDATE DatiSoftware SET DataInstall=?", Today.AddDays(-61).ToString("yyyy-MM-dd HH:mm:ss"))
+        Sql("DELETE FROM Operazioni")
+        Ui.Run(Sub()
+                   Ui.Answer = MsgBoxResult.No
+                   Dim p = Avvia()
+                   Assert.True(Shown("Richiesto codice di attivazione valido"))
+                   Assert.True(Shown("Per ottenere il codice di accesso"))
+                   Assert.True(p.IsDisposed)
+               End Sub)
+        Assert.Equal(-1L, Sql("SELECT Licenza FROM DatiSoftware")(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub MoreThanOneActiveUserAsksWhoIsWorking()
+        DopoPrimoAvvio()
+        Sql("INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Attivo) VALUES ('anna','-','y','Dipendente','SI')")
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Assert.True(PrincipaleForms.Forms.SelUtente.Visible)
+                   Assert.False(p.MerceToolStripMenuItem.Enabled)
                End Sub)
     End Sub
 End Class

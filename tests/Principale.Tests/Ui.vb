@@ -27,7 +27,7 @@ Public Module Ui
         t.Start()
         t.Join()
         watcher.Dispose()
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message & " | messages: " & String.Join(" / ", Messages), failure)
     End Sub
 
     Private Sub CloseMessageBoxes(state As Object)
