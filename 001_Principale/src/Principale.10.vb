@@ -206,8 +206,8 @@ Partial Public Class Principale
                 dataNascita = CDate(reader1(5))
 
                 If Date.TryParse(dataNascita.Month.ToString & "/" & dataNascita.Day.ToString & "/" & dataNascita.Year.ToString, dataProva) Then
-                    giorno = dataNascita.Month
-                    mese = dataNascita.Day
+                    giorno = dataNascita.Day
+                    mese = dataNascita.Month
                 Else
                     mese = dataNascita.Month
                     giorno = dataNascita.Day

@@ -110,4 +110,16 @@ Public Class StartBranchTests
                    Assert.False(p.MerceToolStripMenuItem.Enabled)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TodaysBirthdaysAreShown()
+        DopoPrimoAvvio()
+        Sql("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Anna',?)", Today.AddYears(-30).ToString("yyyy-MM-dd HH:mm:ss"))
+        Sql("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Verdi','Luca',?)", Today.AddDays(1).AddYears(-30).ToString("yyyy-MM-dd HH:mm:ss"))
+        Ui.Run(Sub()
+                   Avvia()
+                   Assert.True(Shown("Rossi Anna"))
+                   Assert.False(Shown("Verdi Luca"))
+               End Sub)
+    End Sub
 End Class
