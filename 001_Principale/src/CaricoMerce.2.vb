@@ -4,9 +4,9 @@ Imports System.IO
 Partial Public Class CaricoMerce
     Inherits System.Windows.Forms.Form
 
-    Private objConnection3 As MySqlConnection
-    Dim IDRete As String
-    Dim NomeLocale As String
+    Private objConnection3 As New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";")
+    Dim IDRete As String = Principale.TextBoxROL.Text
+    Dim NomeLocale As String = Principale.TextBoxLocal.Text
     Dim ModuloROL As Integer
     Dim CaricoDaMerce As Integer
 
@@ -264,16 +264,16 @@ fine:
 
     End Sub
 
-    Private Sub ComboBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox3.KeyPress
         ' Marking every key as handled blocks typing, so a value can only be chosen from the list.
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         TextBox12.Text = ComboBox3.Text
     End Sub
 
-    Private Sub DateTimePicker2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker2.ValueChanged
         ' The Date conversion drops the time part before the value is turned into text.
         TextBox11.Text = DateTimePicker2.Value.Date
     End Sub

@@ -7,7 +7,7 @@ Partial Public Class CaricoMerce
     ''' <summary>
     ''' Each method below opens this connection only if it is closed and closes it again at its end.
     ''' </summary>
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim LUNGHEZZA As Integer
     ''' <summary>
     ''' Entry i holds the ID of the warehouse shown at index i in ComboBox1; it must hold at least
@@ -156,6 +156,7 @@ errorHandler:
         objDR.Close()
 
         If PassCI > 0 Then
+            ReDim FornitoriID(PassCI - 1), FIDxDemerito(PassCI - 1)
             strSQL = "SELECT * FROM Fornitori"
             Dim objCmdSelect2 As OleDbCommand
             Dim objDR2 As OleDbDataReader
@@ -227,6 +228,7 @@ errorHandler:
             objDR2 = objCmdSelect2.ExecuteReader()
 
 
+            ReDim MAGAZZINO(PassCI - 1)
             For y = 0 To PassCI - 1
                 objDR2.Read()
                 ComboBox1.Items.Add(objDR2.Item(1))
@@ -388,7 +390,7 @@ errorHandler:
         End If
     End Sub
 
-    Private Sub TextBox13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox13.KeyPress
         ' Only digits and Backspace get through; any other key is swallowed by setting Handled.
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = Keys.Back Then
             e.Handled = True

@@ -6,7 +6,7 @@ Partial Public Class ModMerce
 
     Private StatoInternet As Integer
     Private Connessione As Boolean
-    Private IDRete As String
+    Private IDRete As String = Principale.TextBoxROL.Text
     Private FornitoriID() As Object
     Private ModuloROL As Integer
 
@@ -258,11 +258,11 @@ movErrore:
         provabottone()
     End Sub
 
-    Private Sub TextBox13_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox13_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox13.TextChanged
         provabottone()
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         ' The button caption chooses the barcode form, so these strings must match the text set on
         ' Button3.
         If Button3.Text = "Stampa EAN-13" Then
@@ -275,13 +275,13 @@ movErrore:
         End If
     End Sub
 
-    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
         ' Typing is blocked, so the warehouse can only come from the list and will match a
         ' Magazzino name.
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         ' Picking a warehouse re-checks the button state and recalculates stock for that
         ' warehouse.
         provabottone()

@@ -4,8 +4,8 @@ Imports MySql.Data.MySqlClient
 Partial Public Class ModMerce
     Inherits System.Windows.Forms.Form
 
-    Private objConnection3 As MySqlConnection
-    Private NomeLocale As String
+    Private objConnection3 As New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";")
+    Private NomeLocale As String = Principale.TextBoxLocal.Text
     Private CaricoDaMerce As Integer
 
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
@@ -13,7 +13,7 @@ Partial Public Class ModMerce
     Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
 
 
-    Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
         ' Code 46 is the full stop. It only triggers the hint, and the check below then drops it
         ' like any other non-digit.
         If Asc(e.KeyChar) = 46 Then
@@ -30,7 +30,7 @@ Partial Public Class ModMerce
 
     End Sub
 
-    Private Sub TextBox9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox9.KeyPress
         If Asc(e.KeyChar) = 46 Then
             MsgBox("Attenziopne!" & vbCr & "Per le cifre decimali utilizzare la virgola.", MsgBoxStyle.Information)
         End If
@@ -98,7 +98,7 @@ Partial Public Class ModMerce
         If objConnection3.State = ConnectionState.Open Then objConnection3.Close()
     End Sub
 
-    Private Sub TextBox5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox5.TextChanged
         TextBox17.Text = TextBox5.Text
         ' Recalculate only when the user edits the field, not while a grid row is being loaded.
         If CaricoDaMerce = 0 Then
@@ -107,7 +107,7 @@ Partial Public Class ModMerce
         End If
     End Sub
 
-    Private Sub TextBox6_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox6_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox6.TextChanged
         TextBox16.Text = TextBox6.Text
         If CaricoDaMerce = 0 Then
             provabottone()
@@ -191,7 +191,7 @@ L0:
 
         End If
     End Sub
-    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         ' Columns 0, 1 and 2 of the current row are passed as ID, size and colour.
         TextBox15.Text = DataGridView1(0, DataGridView1.CurrentRow.Index).Value
         riempicampidaGriglia(CInt(DataGridView1(0, DataGridView1.CurrentRow.Index).Value), CStr(DataGridView1(1, DataGridView1.CurrentRow.Index).Value), CStr(DataGridView1(2, DataGridView1.CurrentRow.Index).Value))

@@ -1,3 +1,5 @@
+Imports System.Data.OleDb
+
 Partial Public Class ModMerce
     Inherits System.Windows.Forms.Form
 
@@ -34,5 +36,56 @@ Partial Public Class ModMerce
 
     Private Sub calcolagiacenza()
         TextBox14.Text = GiacenzaMerce(objConnection, TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text, ComboBox1.Text)
+    End Sub
+
+    'MAGAZZINI E FORNITORI; la sincronizzazione ROL segue il modulo del Principale
+    Private Sub ModMerce_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ModuloROL = If(Principale.RiceraOnLineToolStripMenuItem.Enabled, 1, 0)
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim dr As OleDbDataReader = New OleDbCommand("SELECT Nome FROM Magazzino ORDER BY Nome", objConnection).ExecuteReader()
+        While dr.Read()
+            ComboBox1.Items.Add(dr(0).ToString)
+        End While
+        dr.Close()
+        Dim fornitori As New List(Of Object)
+        dr = New OleDbCommand("SELECT ID,RagioneSociale FROM Fornitori", objConnection).ExecuteReader()
+        While dr.Read()
+            ComboBox2.Items.Add(dr(1).ToString)
+            fornitori.Add(dr(0))
+        End While
+        dr.Close()
+        FornitoriID = fornitori.ToArray()
+        objConnection.Close()
+        If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
+    End Sub
+
+    'LE VARIANTI (ID, taglia, colore) DEL CODICE A BARRE O INTERNO SCRITTO
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        DataGridView1.Rows.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT ID,Campo4,Campo3 FROM Merce WHERE CODBAR=? OR (CODINT=? AND CODINT<>'') ORDER BY ID", objConnection)
+        cmd.Parameters.AddWithValue("?", TextBox1.Text)
+        cmd.Parameters.AddWithValue("?", TextBox1.Text)
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        While dr.Read()
+            DataGridView1.Rows.Add(dr(0), dr(1).ToString, dr(2).ToString)
+        End While
+        dr.Close()
+        objConnection.Close()
+        provabottone()
+    End Sub
+
+    'SALVA LA VARIANTE SCELTA; una quantità maggiore di zero è caricata nel magazzino
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If TextBox15.Text = "" Then
+            MsgBox("Scegliere un articolo nell'elenco.", vbExclamation)
+            Exit Sub
+        End If
+        controlloCODEST()
+        caricamerce()
+        caricaMateriale()
+        If Val(TextBox13.Text) > 0 Then movimento()
+        calcolagiacenza()
+        MsgBox("La merce è stata modificata.")
     End Sub
 End Class

@@ -5,7 +5,7 @@ Imports System.IO
 Partial Public Class ModMerce
     Inherits System.Windows.Forms.Form
 
-    Private objConnection As OleDbConnection
+    Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
     Friend WithEvents TextBox9 As TextBox
     Friend WithEvents TextBox8 As TextBox

@@ -1,17 +1,6 @@
-Imports PrincipaleForms = Principale.My.MyProject
 
 ' Principale's start: first run, trial, first administrator, and the branches the start rests on.
 Public Class StartTests
-    Private Shared Function Avvia() As Global.Principale.Principale
-        Dim p = PrincipaleForms.Forms.Principale
-        Try
-            p.Show()
-        Catch ex As ObjectDisposedException
-            ' The start closed the main window (Me.Close in its Load).
-        End Try
-        WaitUntil(Function() False, 2)
-        Return p
-    End Function
 
     <Fact>
     Public Sub FirstStartCreatesTheAdministratorAndUnlocksTheMenus()
@@ -19,7 +8,7 @@ Public Class StartTests
         Ui.Run(Sub()
                    Dim p = Avvia()
                    Assert.True(Shown("Per prima cosa inserire i dati dell'Utente Amministratore"))
-                   Dim u = PrincipaleForms.Forms.InsUtente
+                   Dim u = Forms.InsUtente
                    Assert.True(u.Visible)
                    u.TextBox1.Text = "mario"
                    u.TextBox3.Text = "segreta"
@@ -43,23 +32,7 @@ Public Class StartTests
 End Class
 
 Public Class StartBranchTests
-    Private Shared Function Avvia() As Global.Principale.Principale
-        Dim p = PrincipaleForms.Forms.Principale
-        Try
-            p.Show()
-        Catch ex As ObjectDisposedException
-            ' The start closed the main window (Me.Close in its Load).
-        End Try
-        WaitUntil(Function() False, 2)
-        Return p
-    End Function
 
-    ' A database that has been through one start, with one active administrator.
-    Private Shared Sub DopoPrimoAvvio()
-        FreshDatabase()
-        Sql("INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Attivo) VALUES ('mario','-','x','Amministratore','SI')")
-        Ui.Run(Sub() Avvia())
-    End Sub
 
     <Fact>
     Public Sub WithoutTheDatabaseFileOnlyImportIsOffered()
@@ -106,7 +79,7 @@ Public Class StartBranchTests
         Sql("INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Attivo) VALUES ('anna','-','y','Dipendente','SI')")
         Ui.Run(Sub()
                    Dim p = Avvia()
-                   Assert.True(PrincipaleForms.Forms.SelUtente.Visible)
+                   Assert.True(Forms.SelUtente.Visible)
                    Assert.False(p.MerceToolStripMenuItem.Enabled)
                End Sub)
     End Sub

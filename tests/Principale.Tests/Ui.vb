@@ -1,9 +1,10 @@
 Imports System.Threading
 Imports Mono.Data.Sqlite
+Imports PrincipaleForms = Principale.My.MyProject
 
 ' What the tests share: a UI thread per test (the forms' default instances are
 ' per thread), message boxes answered as a user would, and the database file.
-Public Module Ui
+Friend Module Ui
     Public Messages As New List(Of String)
     Public Answer As MsgBoxResult = MsgBoxResult.Yes
 
@@ -90,4 +91,36 @@ Public Module Ui
         End Using
         Return rows
     End Function
+
+    ' The default form instances of Principale (one set per test thread).
+    Public ReadOnly Property Forms As PrincipaleForms.MyForms
+        Get
+            Return PrincipaleForms.Forms
+        End Get
+    End Property
+
+    ' Starts Principale as its Main does and lets its Load and Shown steps run.
+    Public Function Avvia() As Global.Principale.Principale
+        Dim p = Forms.Principale
+        Try
+            p.Show()
+        Catch ex As ObjectDisposedException
+            ' The start closed the main window (Me.Close in its Load).
+        End Try
+        WaitUntil(Function() False, 2)
+        Return p
+    End Function
+
+    ' A database that has been through one start, with one active administrator.
+    Public Sub DopoPrimoAvvio()
+        FreshDatabase()
+        Sql("INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Attivo) VALUES ('mario','-','x','Amministratore','SI')")
+        Run(Sub() Avvia())
+    End Sub
+
+    ' A user's click on a grid row: the row becomes current and CellClick is raised.
+    Public Sub Clicca(g As DataGridView, riga As Integer)
+        g.CurrentCell = g.Rows(riga).Cells(0)
+        g.GetType().GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(0, riga)})
+    End Sub
 End Module
