@@ -6,6 +6,7 @@ Partial Class CaricoMerce
     End Sub
 
     Private Sub InitializeComponent()
+        Name = "CaricoMerce"
         Text = "Carico Merce"
         ClientSize = New Size(760, 520)
         RadioButton1 = Campo(Me, "", New RadioButton With {.Text = "Codice a barre"}, 0, 0)

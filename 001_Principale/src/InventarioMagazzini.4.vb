@@ -1,3 +1,5 @@
+Imports System.Data.OleDb
+
 Partial Public Class InventarioMagazzini
     Inherits System.Windows.Forms.Form
 
@@ -15,5 +17,35 @@ Partial Public Class InventarioMagazzini
         DataGridView1.Columns(12).Visible = CheckBox13.Checked
         DataGridView1.Columns(13).Visible = CheckBox14.Checked
         DataGridView1.Columns(15).Visible = CheckBox7.Checked
+    End Sub
+
+    'MAGAZZINI: "Tutti" e ciascun magazzino; articoli per pagina di stampa
+    Private Sub InventarioMagazzini_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        SRighe = 18
+        ComboBox1.Items.Add("Tutti")
+        Dim magazzini As New List(Of Integer) From {0}
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim dr As OleDbDataReader = New OleDbCommand("SELECT ID,Nome FROM Magazzino ORDER BY Nome", objConnection).ExecuteReader()
+        While dr.Read()
+            ComboBox1.Items.Add(dr(1).ToString)
+            magazzini.Add(CInt(dr(0)))
+        End While
+        dr.Close()
+        objConnection.Close()
+        MAGAZZINO = magazzini.ToArray()
+        ComboBox1.SelectedIndex = 0
+    End Sub
+
+    'ANTEPRIMA DI STAMPA DELLA LISTA
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+        STARTC = 0
+        ENDC = 0
+        NumPagParziale = 1
+        NumeroRighe = DataGridView1.Rows.Count
+        NumPagine = Int(1 + ((DataGridView1.Rows.Count / SRighe) - 0.01))
+        If NumPagine = 0 Then NumPagine = 1
+        RIGHEfatte = 0
+        Dim anteprima As New PrintPreviewDialog With {.Document = PrintDocument1}
+        anteprima.ShowDialog()
     End Sub
 End Class

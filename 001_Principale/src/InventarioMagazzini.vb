@@ -26,7 +26,7 @@ Partial Public Class InventarioMagazzini
     ''' The paging fields keep their values between PrintPage calls, and each call draws one page
     ''' from them.
     ''' </summary>
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim NumeroRighe As Integer
     Dim NumPagParziale As Integer
     Dim STARTC As Integer

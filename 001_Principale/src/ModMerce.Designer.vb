@@ -6,6 +6,7 @@ Partial Class ModMerce
     End Sub
 
     Private Sub InitializeComponent()
+        Name = "ModMerce"
         Text = "Modifica Merce"
         ClientSize = New Size(760, 560)
         TextBox1 = Campo(Me, "Codice a barre", New TextBox, 0, 0)

@@ -13,13 +13,19 @@ Friend Module Ui
         Messages.Clear()
         Answer = MsgBoxResult.Yes
         Dim failure As Exception = Nothing
-        Dim watcher As New Threading.Timer(AddressOf CloseMessageBoxes, Nothing, 200, 200)
+        ' Message boxes may come from any thread (LorviTia's worker): a thread timer answers them.
+        Dim risposte As New Threading.Timer(Sub() CloseMessageBoxes(), Nothing, 200, 200)
         Dim t As New Thread(Sub()
+                                ' Print previews are this thread's: a WinForms timer, which ticks inside modal loops.
+                                Dim watcher As New Windows.Forms.Timer With {.Interval = 200}
+                                AddHandler watcher.Tick, AddressOf ClosePreviews
+                                watcher.Start()
                                 Try
                                     body()
                                 Catch ex As Exception
                                     failure = ex
                                 End Try
+                                watcher.Stop()
                                 For Each f In Application.OpenForms.Cast(Of Form).ToArray()
                                     Try : f.Dispose() : Catch : End Try
                                 Next
@@ -27,11 +33,29 @@ Friend Module Ui
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         t.Join()
-        watcher.Dispose()
+        risposte.Dispose()
         If failure IsNot Nothing Then Throw New Exception(failure.Message & " | messages: " & String.Join(" / ", Messages), failure)
     End Sub
 
-    Private Sub CloseMessageBoxes(state As Object)
+    Private ReadOnly Anteprime As New Dictionary(Of Form, Date)
+
+    Private Sub ClosePreviews(sender As Object, e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+            If TypeOf f Is PrintPreviewDialog AndAlso f.Visible Then
+                ' A print preview is looked at for a second, then closed, as a user would.
+                If Not Anteprime.ContainsKey(f) Then Anteprime(f) = Now
+                If Now > Anteprime(f).AddSeconds(1) Then
+                    Anteprime.Remove(f)
+                    SyncLock Messages
+                        Messages.Add("Anteprima")
+                    End SyncLock
+                    f.Close()
+                End If
+            End If
+        Next
+    End Sub
+
+    Private Sub CloseMessageBoxes()
         For Each f In Application.OpenForms.Cast(Of Form).ToArray()
             If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
             Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
