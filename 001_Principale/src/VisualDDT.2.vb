@@ -6,7 +6,7 @@ Partial Class VisualDDT
    ''' NumPagine, STARTC, ENDC, NumeroRighe and RIGHEfatte. It is reset after the last page so the
    ''' next print job starts again from row 0.
    ''' </summary>
-   Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+   Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' Until the On Error GoTo further down, a failing statement is skipped and drawing goes on
         ' with the next one.
         On Error Resume Next
@@ -453,25 +453,25 @@ okbin2:
    ''' <summary>
    ''' Swallows every typed character, so the text can change only by picking an item from the list.
    ''' </summary>
-   Private Sub ComboBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+   Private Sub ComboBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox3.KeyPress
       e.Handled = True
    End Sub
 
    ''' <summary>
    ''' Typed characters are swallowed; only list items can be chosen.
    ''' </summary>
-   Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+   Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
       e.Handled = True
    End Sub
 
    ''' <summary>
    ''' Typed characters are swallowed; only list items can be chosen.
    ''' </summary>
-   Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+   Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
       e.Handled = True
    End Sub
 
-   Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
       ModCliente.Show()
    End Sub
 

@@ -33,7 +33,7 @@ Partial Public Class VisualDDT
         End If
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         Call riempidaticlienti()
     End Sub
     ''' <summary>
@@ -129,7 +129,7 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox10_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox10_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox10.KeyPress
         ' Only digits, backspace (8) and comma (44) get through. The comma is the decimal
         ' separator that the Leave checks and the CDbl conversions expect.
         If Not IsNumeric(e.KeyChar) And Asc(e.KeyChar) <> 8 And Asc(e.KeyChar) <> 44 Then
@@ -137,7 +137,7 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox10_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox10_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox10.Leave
         Dim arr() As String
         Dim num As Integer
         If TextBox10.Text = "" Then
@@ -152,7 +152,7 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox10.TextChanged
         'controlli inserimento
         On Error Resume Next
         Dim prezzo As Double = CDbl(TextBox14.Text) * 1
@@ -167,7 +167,7 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox11.TextChanged
         'controlli inserimento
         On Error Resume Next
         Dim prezzo As Double = CDbl(TextBox14.Text) * 1
@@ -179,13 +179,13 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox12_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox12_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox12.KeyPress
         If Not IsNumeric(e.KeyChar) And Asc(e.KeyChar) <> 8 And Asc(e.KeyChar) <> 44 Then
             e.Handled = True
         End If
     End Sub
 
-    Private Sub TextBox12_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox12_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox12.Leave
         Dim arr() As String
         Dim num As Integer
         If TextBox12.Text = "" Then
@@ -200,14 +200,14 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox12_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox12_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox12.MouseClick
         ' This clears the placeholder so that typing does not append to "0,00".
         If TextBox12.Text = "0,00" Then
             TextBox12.Text = ""
         End If
     End Sub
 
-    Private Sub TextBox12_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox12_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox12.TextChanged
         'controlli inserimento
         On Error Resume Next
         Dim prezzo As Double = CDbl(TextBox14.Text) * 1
@@ -222,13 +222,13 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox14_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox14_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
         If Not IsNumeric(e.KeyChar) And Asc(e.KeyChar) <> 8 And Asc(e.KeyChar) <> 44 Then
             e.Handled = True
         End If
     End Sub
 
-    Private Sub TextBox14_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox14_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox14.Leave
         Dim arr() As String
         Dim num As Integer
         If TextBox14.Text = "" Then
@@ -242,13 +242,13 @@ errore:
         End If
     End Sub
 
-    Private Sub TextBox14_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox14_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox14.MouseClick
         If TextBox14.Text = "0,00" Then
             TextBox14.Text = ""
         End If
     End Sub
 
-    Private Sub TextBox14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox14.TextChanged
         'controlli inserimento
         On Error Resume Next
         Dim prezzo As Double = CDbl(TextBox14.Text) * 1
@@ -260,7 +260,7 @@ errore:
         End If
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         'controlli inserimento
         On Error Resume Next
         ' Here the limit for the discount is the unit price, without the quantity.
@@ -273,7 +273,7 @@ errore:
         End If
     End Sub
 
-    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         'controlli inserimento
         On Error Resume Next
         Dim prezzo As Double = CDbl(TextBox14.Text)
@@ -302,7 +302,7 @@ errore:
         End If
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         ' The confirm button needs a customer choice, which enabled Button3, and a payment term.
         If Button3.Enabled = True And ComboBox4.Text <> "" Then
             Button6.Enabled = True

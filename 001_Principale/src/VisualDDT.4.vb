@@ -145,7 +145,7 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub ComboBox9_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox9_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
 
         ' The placeholder text means no month is chosen, so nothing is loaded.
         If ComboBox9.Text = "Selezionare" Then
@@ -157,7 +157,7 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
 
         caricadatifattura()
 
@@ -174,6 +174,7 @@ ErrorHandler:
         ' riempifattura handles its own errors and never raises them, so the button is enabled
         ' even when loading stopped partway.
         Button6.Enabled = True
+        Button2.Visible = True
     End Sub
     ''' <summary>
     ''' Shows the four VAT rates of note IDF; if the IvaFatture read fails, for example with no row
@@ -296,10 +297,10 @@ ErrorHandler:
         TextBox21.Text = objReader2(2).ToString
         ' Indexes follow the SELECT list, not the box numbers: 3 is Via, 4 is N, 5 is CAP, 6 is
         ' Città, 7 is Piva, 8 is CF, 9 is Stato and 10 is Provincia.
-        TextBox3.Text = objReader2(5).ToString
-        TextBox4.Text = objReader2(4).ToString
-        TextBox5.Text = objReader2(3).ToString
-        TextBox7.Text = objReader2(6).ToString
+        TextBox3.Text = objReader2(6).ToString
+        TextBox4.Text = objReader2(3).ToString
+        TextBox5.Text = objReader2(4).ToString
+        TextBox7.Text = objReader2(5).ToString
         TextBox18.Text = objReader2(7).ToString
         TextBox8.Text = objReader2(8).ToString
         TextBox9.Text = objReader2(9).ToString

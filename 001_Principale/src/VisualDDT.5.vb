@@ -96,11 +96,11 @@ Partial Public Class VisualDDT
 
     End Sub
 
-    Private Sub Label36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label36.Click
 
     End Sub
 
-    Private Sub ComboBox10_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox10_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox10.SelectedIndexChanged
 
         ' Cleared first so that refilling does not repeat rows.
         DataGridView4.Rows.Clear()

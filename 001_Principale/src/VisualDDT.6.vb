@@ -80,4 +80,31 @@ Partial Public Class VisualDDT
         dr.Close()
         objConnection.Close()
     End Sub
+
+    'ANNI DEI DDT (scelta del DDT e elenco), CLIENTI, CODICI; righe dei totali
+    Private Sub VisualDDT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        DataGridView2.Rows.Add(4)
+        DataGridView3.Rows.Add(1)
+        cancellafattura()
+        riempianni()
+        For Each anno In ComboBox1.Items
+            ComboBox10.Items.Add(anno)
+        Next
+        riempicomboclienti()
+        riempiMisura()
+        riempiPagamento()
+        riempicodici()
+    End Sub
+
+    'ANNO SCELTO: I SUOI MESI
+    Private Sub ComboBox1_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+        ComboBox7.Items.Clear()
+        ComboBox7.Enabled = False
+        riempimesi()
+        cancellafattura()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+        DaDDTaFattura()
+    End Sub
 End Class

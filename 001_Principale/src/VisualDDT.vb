@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class VisualDDT
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDb.OleDbConnection
+    Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim CLIENTE() As Integer         'ID fornitore                                - tabella:Fornitori
     Dim NumeroRighe As Integer       'Stampa del DDT-> numero righe
     Dim NumPagine As Integer         'Stampa del DDT-> numero pagine
@@ -149,6 +149,7 @@ fine:
         NumBancheDati3 = CInt(MyDR3.Item(0))      'risultato del count; numero di elementi nella BD
         MyDR3.Close()
         If NumBancheDati3 > 0 Then
+            ReDim CLIENTE(NumBancheDati3 - 1)
             'conteggio ok-> carica combobox8 su FORM
             strSQL3 = "SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome"
             Dim objCmd4 As New OleDb.OleDbCommand(strSQL3, objConnection)
@@ -191,7 +192,7 @@ fine:
         Dim strSQL As String, objCmd As OleDb.OleDbCommand, MyDR As OleDb.OleDbDataReader
         Dim objCmd2, objCmd3 As OleDb.OleDbCommand, strSQL2, strSQL3 As String, MyDR2, MyDR3 As OleDb.OleDbDataReader, FAT As Integer
         '******INTESTAZIONE DEL FORNITORE********
-        strSQL = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        strSQL = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCmd = New OleDb.OleDbCommand(strSQL, objConnection)
         MyDR = objCmd.ExecuteReader()       'ESEGUI LA QUERY
         MyDR.Read()
@@ -205,7 +206,7 @@ fine:
         TextBox18.Text = MyDR.Item(11).ToString
         TextBox8.Text = MyDR.Item(17).ToString
         TextBox9.Text = MyDR.Item(4).ToString
-        TextBox6.Text = CStr(CLIENTE(ComboBox1.SelectedIndex))
+        TextBox6.Text = CStr(CLIENTE(ComboBox8.SelectedIndex))
         TextBox22.Text = MyDR.Item(31).ToString
         MyDR.Close()
         '*******CODICE CONSEGNA********
@@ -248,7 +249,7 @@ err_Renamed:
 fine:
     End Sub
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         ' With no rows, one empty page is still previewed.
         If DataGridView1.Rows.Count = 0 Then    'controlla se ci sono righe
             NumPagine = 1
