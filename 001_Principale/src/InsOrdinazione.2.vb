@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 Partial Public Class InsOrdinazione
     Inherits System.Windows.Forms.Form
 
-    Private objConnection As OleDb.OleDbConnection
+    Private objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Dim NumPagParziale As Integer
@@ -213,9 +213,7 @@ Capterr:
 
         Else
             Double.TryParse(TextBox12.Text, qtadoppiapezzi)
-            ' commiss was last set from the discount text, not from the quantity. The string is
-            ' turned back into a Double on assignment.
-            qtadoppiapezzi = (Math.Round(qtadoppiapezzi, 3, MidpointRounding.AwayFromZero).ToString + commiss)
+            qtadoppiapezzi = Math.Round(qtadoppiapezzi, 3, MidpointRounding.AwayFromZero)
             ' Without a whole-unit discount the total is (quantity + quantity*rate/100 - discount)
             ' * price, rounded to 2 decimals. The discount is taken from the quantity before the
             ' price is applied. Quantity 2, rate 22, discount 0 and price 10 give 24,40.
@@ -309,7 +307,7 @@ Capterr:
     ''' Loads the clicked row back into the input fields. Size and colour come from the goods ID in
     ''' cell 10, not from the description, and the colour is looked up only when a size was found.
     ''' </summary>
-    Private Sub DataGridView1_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         If DataGridView1.RowCount <> 0 Then
             ComboBox2.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value.ToString
             TextBox10.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value.ToString

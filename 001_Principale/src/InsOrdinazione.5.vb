@@ -55,8 +55,8 @@ Partial Public Class InsOrdinazione
         For Each t As TextBox In New TextBox() {TextBox20, TextBox19, TextBox21, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox18, TextBox8, TextBox9, TextBox22, TextBox23, TextBox13}
             t.Text = ""
         Next
-        ComboBox1.Text = ""
-        ComboBox4.Text = ""
+        ComboBox1.SelectedIndex = -1
+        ComboBox4.SelectedIndex = -1
         CheckBox4.Checked = False
         cancellariga()
     End Sub
@@ -96,5 +96,78 @@ Partial Public Class InsOrdinazione
         End If
         dr.Close()
         objConnection.Close()
+    End Sub
+
+    'NUMERO E DATA, FORNITORI, UNITÀ, PAGAMENTI, CODICI, ALIQUOTE; righe dei totali
+    Private Sub InsOrdinazione_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        DataGridView2.Rows.Add(4)
+        DataGridView3.Rows.Add(1)
+        Dim aliquote() As String = {Principale.IVA1.Text, Principale.IVA2.Text, Principale.IVA3.Text, Principale.IVA4.Text}
+        For i As Integer = 0 To 3
+            DataGridView2.Rows(i).Cells(1).Value = aliquote(i) & "%"
+            ComboBox3.Items.Add(aliquote(i))
+        Next
+        cancellatutto()
+        numerofattura()
+        riempicomboclienti()
+        Riempi(ComboBox2, "SELECT Nome FROM Misura ORDER BY Nome")
+        Riempi(ComboBox4, "SELECT Nome FROM Pagamento ORDER BY Nome")
+        Riempi(ComboBox5, "SELECT DISTINCT Campo6 FROM Merce WHERE Campo6<>'' ORDER BY Campo6")
+    End Sub
+
+    Private Sub Riempi(ByVal combo As ComboBox, ByVal sql As String, ByVal ParamArray valori() As Object)
+        combo.Items.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand(sql, objConnection)
+        For Each v In valori
+            cmd.Parameters.AddWithValue("?", v)
+        Next
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        While dr.Read()
+            combo.Items.Add(dr(0).ToString)
+        End While
+        dr.Close()
+        objConnection.Close()
+    End Sub
+
+    'DATI DEL FORNITORE SCELTO
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT * FROM Fornitori WHERE ID=?", objConnection)
+        cmd.Parameters.AddWithValue("?", CLIENTE(ComboBox1.SelectedIndex))
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        If dr.Read() Then
+            TextBox20.Text = dr(1).ToString
+            TextBox19.Text = dr(2).ToString
+            TextBox21.Text = dr(3).ToString
+            TextBox3.Text = dr(7).ToString
+            TextBox4.Text = dr(8).ToString
+            TextBox5.Text = dr(9).ToString
+            TextBox7.Text = dr(10).ToString
+            TextBox18.Text = dr(11).ToString
+            TextBox8.Text = dr(17).ToString
+            TextBox9.Text = dr(4).ToString
+            TextBox22.Text = dr(31).ToString
+            TextBox6.Text = CStr(CLIENTE(ComboBox1.SelectedIndex))
+        End If
+        dr.Close()
+        objConnection.Close()
+    End Sub
+
+    'TAGLIE DEL CODICE SCELTO, POI COLORI DELLA TAGLIA
+    Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
+        ComboBox8.Items.Clear()
+        Riempi(ComboBox7, "SELECT DISTINCT Campo4 FROM Merce WHERE Campo6=?", ComboBox5.Text)
+    End Sub
+
+    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
+        ComboBox8.Items.Clear()
+        RiempiColore()
+    End Sub
+
+    Private Sub Button5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button5.Click
+        inserisciriga()
+        aggiornatotali()
     End Sub
 End Class

@@ -11,7 +11,7 @@ Partial Public Class InsOrdinazione
     ''' STARTC, ENDC, RIGHEfatte, NumeroRighe) and carries over between calls. Only the last page
     ''' resets it, so those fields must be set before printing starts.
     ''' </summary>
-    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         ' Until the handler switch below, a failing statement is skipped and drawing continues.
         On Error Resume Next
