@@ -33,4 +33,107 @@ Partial Public Class RevOrdinazione
         Next
         cmd.ExecuteScalar()
     End Sub
+
+    'ANNI DELLE ORDINAZIONI; righe dei totali
+    Private Sub RevOrdinazione_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        DataGridView2.Rows.Add(4)
+        DataGridView3.Rows.Add(1)
+        cancellafattura()
+        Riempi(ComboBox1, "SELECT DISTINCT Anno FROM Ordinazioni ORDER BY Anno")
+        Riempi(ComboBox4, "SELECT Nome FROM Pagamento ORDER BY Nome")
+    End Sub
+
+    Private Sub Riempi(ByVal combo As ComboBox, ByVal sql As String, ByVal ParamArray valori() As Object)
+        combo.Items.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand(sql, objConnection)
+        For Each v In valori
+            cmd.Parameters.AddWithValue("?", v)
+        Next
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        While dr.Read()
+            combo.Items.Add(dr(0).ToString)
+        End While
+        dr.Close()
+        objConnection.Close()
+    End Sub
+
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+        ComboBox7.Items.Clear()
+        cancellafattura()
+        Riempi(ComboBox9, "SELECT DISTINCT Mese FROM Ordinazioni WHERE Anno=? ORDER BY Mese", CInt(ComboBox1.Text))
+    End Sub
+
+    Private Sub ComboBox9_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
+        cancellafattura()
+        Riempi(ComboBox7, "SELECT Numero FROM Ordinazioni WHERE Anno=? AND Mese=? ORDER BY Numero", CInt(ComboBox1.Text), CInt(ComboBox9.Text))
+    End Sub
+
+    'L'ORDINAZIONE SCELTA: testata, fornitore, aliquote, righe e totali
+    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
+        cancellafattura()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT ID,Giorno,Pagamento,ST,SIN,SIM,Validita FROM Ordinazioni WHERE Anno=? AND Numero=?", objConnection)
+        cmd.Parameters.AddWithValue("?", CInt(ComboBox1.Text))
+        cmd.Parameters.AddWithValue("?", CInt(ComboBox7.Text))
+        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        dr.Read()
+        Dim idOrdinazione As Integer = dr(0)
+        GIORNO = dr(1)
+        ComboBox4.Text = dr(2).ToString
+        TextBox15.Text = dr(3).ToString
+        TextBox16.Text = dr(4).ToString
+        TextBox17.Text = dr(5).ToString
+        TextBox23.Text = dr(6).ToString
+        dr.Close()
+        cmd = New OleDbCommand("SELECT RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia FROM ClienteOrdinazione WHERE Fattura=?", objConnection)
+        cmd.Parameters.AddWithValue("?", idOrdinazione)
+        dr = cmd.ExecuteReader()
+        If dr.Read() Then
+            Dim caselle() As TextBox = {TextBox20, TextBox19, TextBox21, TextBox4, TextBox5, TextBox7, TextBox3, TextBox8, TextBox9, TextBox18, TextBox22}
+            For i As Integer = 0 To caselle.Length - 1
+                caselle(i).Text = dr(i).ToString
+            Next
+        End If
+        dr.Close()
+        cmd = New OleDbCommand("SELECT IVA1,IVA2,IVA3,IVA4 FROM IvaOrdinazioni WHERE IDFattura=?", objConnection)
+        cmd.Parameters.AddWithValue("?", idOrdinazione)
+        dr = cmd.ExecuteReader()
+        If dr.Read() Then
+            FIVA1 = dr(0) : FIVA2 = dr(1) : FIVA3 = dr(2) : FIVA4 = dr(3)
+        End If
+        dr.Close()
+        Dim aliquote() As Integer = {FIVA1, FIVA2, FIVA3, FIVA4}
+        For i As Integer = 0 To 3
+            DataGridView2.Rows(i).Cells(1).Value = aliquote(i) & "%"
+        Next
+        cmd = New OleDbCommand("SELECT Un,Quantità,CODICE,Descrizione,PrezzoUni,AliquotaIVA,Sconto,Prez3,IDMerce FROM ContenutoOrdinazione WHERE Fattura=? ORDER BY ID", objConnection)
+        cmd.Parameters.AddWithValue("?", idOrdinazione)
+        dr = cmd.ExecuteReader()
+        While dr.Read()
+            Dim importo As Double = CDbl(dr(1)) * CDbl(dr(4))
+            Dim aliquota As Integer = CInt(CDbl(dr(5)) * 100)
+            Dim netto As Double = importo - CDbl(dr(6))
+            Dim totale As Double = Math.Round(netto + netto * aliquota / 100, 2, MidpointRounding.AwayFromZero)
+            DataGridView1.Rows.Add(dr(0).ToString, dr(1), dr(2).ToString, dr(3).ToString, dr(4), importo, aliquota, dr(6), totale, dr(7), dr(8))
+            Dim riga As Integer = Math.Max(0, Array.IndexOf(aliquote, aliquota))
+            DataGridView2.Rows(riga).Cells(0).Value = DataGridView2.Rows(riga).Cells(0).Value + importo
+            DataGridView2.Rows(riga).Cells(2).Value = DataGridView2.Rows(riga).Cells(2).Value + CDbl(dr(6))
+            DataGridView2.Rows(riga).Cells(3).Value = DataGridView2.Rows(riga).Cells(3).Value + totale
+            DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + CDbl(dr(6))
+            DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + totale
+        End While
+        dr.Close()
+        objConnection.Close()
+        Button2.Visible = True
+    End Sub
+
+    'ANTEPRIMA DI STAMPA DELL'ORDINAZIONE
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+        NumeroRighe = DataGridView1.Rows.Count
+        NumPagine = Math.Max(1, Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
+        Dim anteprima As New PrintPreviewDialog With {.Document = PrintDocument1}
+        If My.Forms.Principale.TextBox8.Text <> "" Then PrintDocument1.PrinterSettings.PrinterName = My.Forms.Principale.TextBox8.Text
+        anteprima.ShowDialog()
+    End Sub
 End Class

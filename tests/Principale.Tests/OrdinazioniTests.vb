@@ -5,7 +5,7 @@ Public Class OrdinazioniTests
         Sql("INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,CF,Città,Via,N,CAP,Stato,Piva,Provincia) VALUES ('Tessuti Srl','Rossi','Mario','RSS','Prato','Roma','5','59100','Italia','999','PO')")
         Sql("INSERT INTO Merce (CODBAR,Campo1,Campo2,Campo3,Campo4,Campo6) VALUES ('1','Maglia','10,00','Rosso','M','EXT1'),('2','Gonna','12,50','Blu','S','EXT2')")
         Sql("INSERT INTO Misura (Nome) VALUES ('pz')")
-        Sql("INSERT INTO Pagamento (Nome) VALUES ('Bonifico')")
+        Sql("INSERT INTO Pagamento (Nome) VALUES ('Bonifico'),('Contanti')")
         Sql("INSERT INTO DatiOrdinazione (Nome,Via,N,CAP,Citta,Provincia,Piva,CF,Reg,Logo) VALUES ('Boutique Srl','Corso','1','00100','Roma','RM','123','BTQ','','')")
     End Sub
 
@@ -58,5 +58,28 @@ Public Class OrdinazioniTests
         Assert.Equal(2L, Sql("SELECT count(*) FROM MerceOrdinata")(0)(0))
         Assert.Equal(1L, Sql("SELECT count(*) FROM Operazioni WHERE Testo LIKE 'Emessa Ordinazione N°2%'")(0)(0))
         Assert.Equal(12.5, CDbl(Sql("SELECT PrezzoUni FROM ContenutoOrdinazione WHERE Descrizione LIKE 'Gonna%'")(0)(0)))
+
+        Ui.Run(Sub()
+                   Avvia().ModificaOrdinazioneToolStripMenuItem.PerformClick()
+                   Dim f = Forms.RevOrdinazione
+                   f.ComboBox1.SelectedIndex = 0
+                   f.ComboBox9.SelectedIndex = 0
+                   f.ComboBox7.SelectedItem = "1"
+                   Assert.Equal("Tessuti Srl", f.TextBox20.Text)
+                   Assert.Equal("Bonifico", f.ComboBox4.Text)
+                   Assert.Equal(2, f.DataGridView1.Rows.Count)
+                   Assert.Equal(39.65, CDbl(f.DataGridView3.Rows(0).Cells(1).Value), 2)
+                   f.ComboBox4.Text = "Contanti"
+                   f.TextBox23.Text = "Consegna entro maggio"
+                   f.Button6.PerformClick()
+                   AddHandler f.PrintDocument1.PrintPage, Sub() pagine += 1
+                   pagine = 0
+                   f.Button2.PerformClick()
+               End Sub)
+        Assert.True(Shown("Ordinazione modificata"))
+        Assert.True(pagine > 0)
+        Assert.Equal({"Contanti", "Consegna entro maggio"}, Sql("SELECT Pagamento,Validita FROM Ordinazioni WHERE Numero=1")(0).Select(Function(v) CStr(v)))
+        Assert.Equal("Bonifico", Sql("SELECT Pagamento FROM Ordinazioni WHERE Numero=2")(0)(0))
+        Assert.Equal(4L, Sql("SELECT count(*) FROM ContenutoOrdinazione")(0)(0))
     End Sub
 End Class
