@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Partial Public Class SchedaCliente2
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim chiusura As Integer
     Private ID As Integer
 
@@ -122,7 +122,7 @@ oops:
         Else
         End If
     End Sub
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         duplica()
         DataGridView4.Rows.Clear()
         riempilistaappuntamenti()
@@ -230,7 +230,7 @@ oops:
         End If
     End Sub
 
-    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         modifica()
         cancellacampi()
         disattivacampi()

@@ -160,7 +160,7 @@ Errore:
     ''' Asks for confirmation, deletes the selected contact, then clears the fields, reloads the
     ''' list and resets the buttons to the no-selection state.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim valore As MsgBoxResult
         valore = MsgBox("Eliminare la scadenza selezionata?", MsgBoxStyle.YesNo)
         If valore = MsgBoxResult.Yes Then
@@ -239,7 +239,7 @@ Errore:
     ''' After marking the contact done, its details and the contact list are reloaded so the grid
     ''' shows the new state.
     ''' </summary>
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         fatto()
         riempidatiappuntamento()
         DataGridView4.Rows.Clear()
@@ -309,14 +309,14 @@ Errore:
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & ControlChars.CrLf)
         End If
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         cancellacampi()
     End Sub
     ''' <summary>
     ''' TESSERA at 0 means no loyalty card has been saved yet for this customer. Setting it to 1
     ''' after the insert stops a second click from adding a duplicate card.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         salvamodificheanagarafica()
         If TESSERA = 0 Then
             salvatessera()

@@ -140,4 +140,97 @@ Partial Public Class SchedaCliente2
         objConnection.Close()
         MsgBox("I dati del cliente sono stati salvati.")
     End Sub
+
+    'NUOVO APPUNTAMENTO: campi puliti e attivi, poi Salva nuovo
+    Private Sub Button5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button5.Click
+        cancellacampi()
+        attivacampi()
+        Button9.Enabled = True
+        Button5.Enabled = False
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button9.Click
+        salvanuono()
+        cancellacampi()
+        disattivacampi()
+        riempilistaappuntamenti()
+        Button9.Enabled = False
+        Button5.Enabled = True
+    End Sub
+
+    'APPUNTAMENTO SCELTO NELL'ELENCO: si può modificare, duplicare, segnare fatto, eliminare
+    Private Sub DataGridView4_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGridView4.CellClick
+        riempidatiappuntamento()
+        Button8.Enabled = True
+        Button7.Enabled = True
+        Button6.Enabled = True
+        Button6.Visible = True
+        Button3.Enabled = True
+    End Sub
+
+    'SALVA LE TAGLIE DEL CLIENTE (Taglie CampoA1..A10)
+    Private Sub Button5s_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button5s.Click
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim conta As New OleDbCommand("SELECT count(*) FROM Taglie WHERE IDCliente=?", objConnection)
+        conta.Parameters.AddWithValue("?", CStr(ID))
+        Dim dr As OleDbDataReader = conta.ExecuteReader()
+        dr.Read()
+        Dim righe As Integer = dr(0)
+        dr.Close()
+        If righe = 0 Then
+            Dim nuova As New OleDbCommand("INSERT INTO Taglie (IDCliente) VALUES (?)", objConnection)
+            nuova.Parameters.AddWithValue("?", CStr(ID))
+            nuova.ExecuteScalar()
+        End If
+        Dim cmd As New OleDbCommand("UPDATE Taglie SET CampoA1=?,CampoA2=?,CampoA3=?,CampoA4=?,CampoA5=?,CampoA6=?,CampoA7=?,CampoA8=?,CampoA9=?,CampoA10=? WHERE IDCliente=?", objConnection)
+        For Each t As TextBox In New TextBox() {TextBox18, TextBox19, TextBox20, TextBox24, TextBox25, TextBox28, TextBox27, TextBox21, TextBox22, TextBox23}
+            cmd.Parameters.AddWithValue("?", t.Text)
+        Next
+        cmd.Parameters.AddWithValue("?", CStr(ID))
+        cmd.ExecuteScalar()
+        objConnection.Close()
+        MsgBox("Le taglie sono state salvate.")
+    End Sub
+
+    'TESSERA FIDELITY: registrabile una volta, con un codice scritto
+    Private Sub TextBox17_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox17.TextChanged
+        Button41.Enabled = TextBox17.Text <> "" And TESSERA = 0
+    End Sub
+
+    Private Sub Button41_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button41.Click
+        salvatessera()
+        Label36.ForeColor = Color.Black
+        TESSERA = 1
+        Button41.Enabled = False
+        MsgBox("La tessera è stata registrata.")
+    End Sub
+
+    'GESTIONE DELLE TESSERE
+    Private Sub Label36_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label36.Click, PictureBox11.Click
+        TessereFidelity.MdiParent = Principale
+        TessereFidelity.Show()
+    End Sub
+
+    Private Sub Button10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button10.Click
+        PrintPreviewDialog1.ShowDialog()
+    End Sub
+
+    'STAMPA DELLA SCHEDA: anagrafica, taglie e appuntamenti
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim carattere As New Font("Arial", 10)
+        Dim righe As New List(Of String) From {"Scheda Cliente", "", TextBox1.Text & " " & TextBox2.Text & " " & TextBox3.Text, TextBox31.Text, "Tel. " & TextBox32.Text & "  Cell. " & TextBox33.Text, Label21.Text, "Tessera: " & TextBox17.Text, "", "Taglie:"}
+        Dim taglie As New List(Of String)
+        For Each t As TextBox In New TextBox() {TextBox18, TextBox19, TextBox20, TextBox24, TextBox25, TextBox28, TextBox27, TextBox21, TextBox22, TextBox23}
+            taglie.Add(t.Text)
+        Next
+        righe.Add(String.Join("  ", taglie))
+        righe.Add("")
+        righe.Add("Appuntamenti:")
+        For Each r As DataGridViewRow In DataGridView4.Rows
+            righe.Add(r.Cells(1).Value & " " & r.Cells(2).Value & "  " & r.Cells(3).Value & "  " & r.Cells(4).Value)
+        Next
+        For i As Integer = 0 To righe.Count - 1
+            e.Graphics.DrawString(righe(i), carattere, Brushes.Black, 50, 50 + i * 20)
+        Next
+    End Sub
 End Class

@@ -68,7 +68,7 @@ Partial Public Class SchedaCliente2
     Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column6 As System.Windows.Forms.DataGridViewTextBoxColumn
 
-    Private Sub SchedaCliente2_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub SchedaCliente2_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The customer list is reopened inside the main window only when closing with chiusura at
         ' 0 and no schedule open.
         If chiusura = 0 And Scadenzario.Visible = False Then
@@ -88,7 +88,7 @@ Partial Public Class SchedaCliente2
         End If
     End Sub
 
-    Private Sub SchedaCliente2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SchedaCliente2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If AnagraficaClienti.Visible = True Then
             ' The ID comes from the first column of the list's current row, so a row must be
@@ -134,7 +134,8 @@ Partial Public Class SchedaCliente2
         objCommand.Parameters.AddWithValue("?", CStr(ID))
 
         daitaglie = objCommand.ExecuteReader()
-        daitaglie.Read()
+        ' A customer without sizes yet has no Taglie row: the boxes stay empty.
+        If daitaglie.Read() Then
 
 
         ' SELECT * with positional indexes ties columns 2 to 11 to the boxes in table order.
@@ -150,6 +151,7 @@ Partial Public Class SchedaCliente2
         TextBox21.Text = daitaglie(9).ToString
         TextBox22.Text = daitaglie(10).ToString
         TextBox23.Text = daitaglie(11).ToString
+        End If
 
         daitaglie.Close()
 

@@ -139,6 +139,7 @@ Friend Module Ui
     Public Sub DopoPrimoAvvio()
         FreshDatabase()
         Sql("INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Attivo) VALUES ('mario','-','x','Amministratore','SI')")
+        Sql("INSERT INTO Utente2 (ID,Nome) VALUES (1,'mario')")
         Run(Sub() Avvia())
     End Sub
 

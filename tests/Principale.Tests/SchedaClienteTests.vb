@@ -1,0 +1,78 @@
+' Gestione > Anagrafica Clienti, then the customer card (SchedaCliente2) of the chosen customer.
+Public Class SchedaClienteTests
+    Private Shared Sub Input()
+        DopoPrimoAvvio()
+        Sql("INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome,Indirizzo,DataNascita,Telefono,Cellulare,Privacy) VALUES " &
+            "(1,'','Bianchi','Anna','Via Po 1','1980-02-03 00:00:00','011','333','SI'),(2,'Moda Srl','Verdi','Luca','Via Roma 2','1975-06-07 00:00:00','','','NO')")
+    End Sub
+
+    Private Shared Function Apri(riga As Integer) As Global.Principale.SchedaCliente2
+        Dim lista = Forms.AnagraficaClienti
+        If Not lista.Visible Then Forms.Principale.ClientiToolStripMenuItem1.PerformClick()
+        lista = Forms.AnagraficaClienti
+        lista.DataGridView1.CurrentCell = lista.DataGridView1.Rows(riga).Cells(0)
+        lista.Button1.PerformClick()
+        Return Forms.SchedaCliente2
+    End Function
+
+    Private Shared Sub Appuntamento(f As Global.Principale.SchedaCliente2, oggetto As String, giorni As Integer)
+        f.Button5.PerformClick()
+        f.TextBox16.Text = oggetto
+        f.DateTimePicker2.Value = Today.AddDays(giorni)
+        f.ComboBox2.Text = "10:00"
+        f.Button9.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub CardOfEachCustomerWithAppointmentsSizesAndLoyaltyCard()
+        Input()
+        Ui.Run(Sub()
+                   Avvia()
+                   Dim f = Apri(0)
+                   Assert.Equal({"Bianchi", "Anna", "Via Po 1", "333"}, {f.TextBox2.Text, f.TextBox3.Text, f.TextBox31.Text, f.TextBox33.Text})
+                   Assert.Equal("Privacy: consenso dato", f.Label21.Text)
+                   Appuntamento(f, "Prova abito", 3)
+                   Appuntamento(f, "Ritiro", 5)
+                   Assert.Equal(2, f.DataGridView4.Rows.Count)
+                   Clicca(f.DataGridView4, 0)
+                   Assert.Equal("Prova abito", f.TextBox16.Text)
+                   f.TextBox16.Text = "Prova abito lungo"
+                   f.Button8.PerformClick()
+                   Clicca(f.DataGridView4, 0)
+                   f.Button6.PerformClick()
+                   Clicca(f.DataGridView4, 1)
+                   Ui.Answer = MsgBoxResult.No
+                   f.Button3.PerformClick()
+                   Assert.Equal(2, f.DataGridView4.Rows.Count)
+                   Ui.Answer = MsgBoxResult.Yes
+                   f.Button3.PerformClick()
+                   Assert.Equal(1, f.DataGridView4.Rows.Count)
+                   f.TextBox18.Text = "M"
+                   f.TextBox19.Text = "42"
+                   f.Button5s.PerformClick()
+                   f.TextBox17.Text = "CARD001"
+                   f.Button41.PerformClick()
+                   f.TextBox32.Text = "0112"
+                   f.Button2.PerformClick()
+                   f.Close()
+                   Assert.True(Forms.AnagraficaClienti.Visible)
+
+                   f = Apri(1)
+                   Assert.Equal({"Moda Srl", "Verdi", "Luca"}, {f.TextBox1.Text, f.TextBox2.Text, f.TextBox3.Text})
+                   Assert.Equal("Privacy: consenso NON dato", f.Label21.Text)
+                   Assert.Equal(0, f.DataGridView4.Rows.Count)
+                   Assert.Equal("", f.TextBox18.Text)
+                   f.Close()
+
+                   f = Apri(0)
+                   Assert.Equal({"M", "42", "CARD001", "0112"}, {f.TextBox18.Text, f.TextBox19.Text, f.TextBox17.Text, f.TextBox32.Text})
+                   Assert.Equal(1, f.DataGridView4.Rows.Count)
+               End Sub)
+        Assert.Equal({"Prova abito lungo", "S"}, Sql("SELECT Campo1,Fatto FROM Scadenzario WHERE Cliente='1'")(0).Select(Function(v) CStr(v)))
+        Assert.Equal(1L, Sql("SELECT count(*) FROM Scadenzario")(0)(0))
+        Assert.Equal({"M", "42"}, Sql("SELECT CampoA1,CampoA2 FROM Taglie WHERE IDCliente='1'")(0).Select(Function(v) CStr(v)))
+        Assert.Equal("1", Sql("SELECT IDCliente FROM TessereFidelity WHERE Codice='CARD001'")(0)(0))
+        Assert.Equal("0112", Sql("SELECT Telefono FROM Anagrafica WHERE ID=1")(0)(0))
+        Assert.True(Shown("Il Contatto è stato eliminato."))
+    End Sub
+End Class
