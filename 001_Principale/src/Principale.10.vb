@@ -366,7 +366,7 @@ Partial Public Class Principale
                 Dim esisteCheckMeteo As String = reader(0)
                 reader.Close()
 
-                If esisteCheckMeteo > 0 Then
+                If esisteCheckMeteo = 0 Then
 
                     sql = "INSERT INTO MeteoOnLine (DataOggi,CheckData) VALUES ('" & Date.Today.Date & "',0)"
                     Dim comando As OleDbCommand = New OleDbCommand(sql, objConnection)

@@ -164,7 +164,13 @@ Partial Public Class Principale
     End Sub
 
     Private Sub OpzioniStrategieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpzioniStrategieToolStripMenuItem.Click
-
+        If controlli() = 0 Then
+            OpzioniStrategie.MdiParent = Me
+            OpzioniStrategie.Show()
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
     End Sub
 
     Private Sub InserisciCodiceValiditàToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InserisciCodiceValiditàToolStripMenuItem.Click

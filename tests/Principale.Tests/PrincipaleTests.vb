@@ -1,0 +1,97 @@
+' The main window's own jobs, each from its menu.
+Public Class PrincipaleTests
+    <Fact>
+    Public Sub MenusOpenTheirFormsBehindTheChecks()
+        DopoPrimoAvvio()
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   p.ElencoUtentiToolStripMenuItem.PerformClick()
+                   p.OpzioniStrategieToolStripMenuItem.PerformClick()
+                   p.ToolStripMenuItem6.PerformClick()
+                   p.ToolStripMenuItem56.PerformClick()
+                   Assert.True(Forms.ElencoUtenti.Visible)
+                   Assert.True(Forms.OpzioniStrategie.Visible)
+                   Assert.True(Forms.Vendita.Visible)
+                   Assert.True(Forms.About.Visible)
+                   Assert.Equal("La versione DEMO si bloccherà tra 60 giorni.", Forms.About.TextBox3.Text)
+               End Sub)
+        ' A changed hardware code makes controlli() refuse: the form does not open.
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Sql("UPDATE DatiHardware SET CodiceHD='123'")
+                   Sql("UPDATE DatiSoftware SET CodiceHD='123'")
+                   p.ElencoUtentiToolStripMenuItem.PerformClick()
+                   Assert.False(Forms.ElencoUtenti.Visible)
+               End Sub)
+        Assert.True(Shown("Problema al DataBase!"))
+    End Sub
+
+    <Fact>
+    Public Sub ExitCopiesTheMonthlyBackupAndDisconnectLogs()
+        DopoPrimoAvvio()
+        Dim backup = IO.Path.Combine(Folder, "AutoBackup", Today.Year & Today.Month & ".mdb")
+        If IO.File.Exists(backup) Then IO.File.Delete(backup)
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   p.ToolStripMenuItem48.PerformClick()
+                   Assert.False(p.MerceToolStripMenuItem.Enabled)
+                   p.ExitToolStripMenuItem.PerformClick()
+                   Assert.True(p.IsDisposed)
+               End Sub)
+        Assert.True(IO.File.Exists(backup))
+        Assert.True(Sql("SELECT count(*) FROM Operazioni WHERE Testo LIKE '%disconnesso%' OR Testo LIKE '%Disconnes%'")(0)(0) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub OptionsBackgroundGoodsLabelsAndUsers()
+        DopoPrimoAvvio()
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   p.PredefinitoToolStripMenuItem.PerformClick()
+                   p.ToolStripMenuItem5.PerformClick()
+                   Dim d = Forms.DatiMerce
+                   WaitUntil(Function() False, 1)
+                   d.Button1.PerformClick()
+                   p.ToolStripMenuItem49.PerformClick()
+                   Dim u = Forms.InsUtente
+                   u.ComboBox1.SelectedItem = "Dipendente"
+                   u.TextBox1.Text = "mario"
+                   u.TextBox3.Text = "a"
+                   u.TextBox4.Text = "a"
+                   u.Button1.PerformClick()
+                   Assert.True(Shown("Il nome mario è già stato usato."))
+                   u.TextBox1.Text = "anna"
+                   u.TextBox4.Text = "b"
+                   u.Button1.PerformClick()
+                   Assert.Equal("Controllare la Password", u.TextBox8.Text)
+                   p.ToolStripMenuItem55.PerformClick()
+                   p.AssistenzaRemotaToolStripMenuItem.PerformClick()
+                   p.ClockToolStripMenuItem.PerformClick()
+                   WaitUntil(Function() p.ClockToolStripMenuItem.Text.Contains(" : "), 3)
+                   Assert.Matches("^\d\d : \d\d : \d\d$", p.ClockToolStripMenuItem.Text)
+               End Sub)
+        Assert.Equal("SfondoBase", Sql("SELECT CampoA1 FROM Table19 WHERE CODICE='Sfondo'")(0)(0))
+        Assert.Equal(1L, Sql("SELECT count(*) FROM Table04 WHERE ID=1")(0)(0))
+        Assert.Equal(1L, Sql("SELECT count(*) FROM Utente")(0)(0))
+        Assert.True(Shown("Manuale non disponibile!"))
+        Assert.True(Shown("Il supporto per l'assistenza remota non è stato installato."))
+    End Sub
+
+    <Fact>
+    Public Sub AlarmsDueNowAndTheSmsModuleFlag()
+        DopoPrimoAvvio()
+        Sql("DELETE FROM Allarme")
+        Sql("INSERT INTO Allarme (ID,Data1,Ora1,Min1,Descrizione,OK) VALUES (9,?,?,?,'Chiamare il fornitore',1)", Today.ToString("yyyy-MM-dd HH:mm:ss"), Now.AddMinutes(1).Hour, Now.AddMinutes(1).Minute)
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Assert.True(p.Timer2.Enabled)
+                   Assert.True(WaitUntil(Function() Shown("Chiamare il fornitore"), 75))
+                   p.TextBoxSMS.Text = "1"
+                   Assert.True(p.SMSToolStripMenuItem.Enabled)
+                   p.TextBoxSMS.Text = "0"
+                   Assert.False(p.SMSToolStripMenuItem.Enabled)
+                   p.NumerazioniDateToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.True(Shown("DDT: nessuno"))
+    End Sub
+End Class
