@@ -25,8 +25,8 @@ Partial Public Class Principale
         IDComputer = GetVolumeInformation(t1, t2, t3, serial, NumeroSer, NumeroSer2, Volum, 255)
         Dim Licenza2 As String
         Licenza2 = ""
-        ' An NDEMO of "-1" registers the install as DEMO. Any other value registers it as LICENZA.
-        If NDEMO = "-1" Then
+        ' An NDEMO of "Demo" registers the install as DEMO. Any other value registers it as LICENZA.
+        If NDEMO = "Demo" Then
             Licenza2 = "DEMO"
         Else
             Licenza2 = "LICENZA"

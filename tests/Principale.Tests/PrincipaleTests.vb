@@ -94,4 +94,17 @@ Public Class PrincipaleTests
                End Sub)
         Assert.True(Shown("DDT: nessuno"))
     End Sub
+
+    <Fact>
+    Public Sub TheUnlockItemRefusesAWrongCode()
+        DopoPrimoAvvio()
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Assert.True(p.ToolStripMenuItem57.Enabled)
+                   p.ToolStripMenuItem57.PerformClick()
+                   Assert.True(p.ToolStripMenuItem57.Enabled)
+               End Sub)
+        Assert.True(Shown("Codice Errato!"))
+        Assert.Equal(-1L, Sql("SELECT Licenza FROM DatiSoftware")(0)(0))
+    End Sub
 End Class
