@@ -185,10 +185,10 @@ Partial Public Class Principale
         Dim sql
         Dim messaggio As String = "Compleanni di oggi " & Date.Now.ToString.Substring(0, 10) & " :" & Chr(13) & Chr(13)
 
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        If connessioneLocale.State = ConnectionState.Closed Then connessioneLocale.Open()
 
         sql = "SELECT Count(*) FROM Anagrafica"
-        command = New OleDbCommand(sql, objConnection)
+        command = New OleDbCommand(sql, connessioneLocale)
         reader = command.ExecuteReader
         reader.Read()
         totale = CInt(reader(0))
@@ -198,7 +198,7 @@ Partial Public Class Principale
             sql = "SELECT * FROM Anagrafica ORDER BY Cognome"
             Dim command1 As OleDbCommand
             Dim reader1 As OleDbDataReader
-            command1 = New OleDbCommand(sql, objConnection)
+            command1 = New OleDbCommand(sql, connessioneLocale)
             reader1 = command1.ExecuteReader
 
             For i As Integer = 0 To totale - 1
@@ -229,7 +229,7 @@ Partial Public Class Principale
             reader1.Close()
         End If
 
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        If connessioneLocale.State = ConnectionState.Open Then connessioneLocale.Close()
     End Sub
 
     Private Sub StatisticheMerceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatisticheMerceToolStripMenuItem.Click

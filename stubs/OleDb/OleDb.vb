@@ -170,8 +170,12 @@ Namespace Global.System.Data.OleDb
             Return v
         End Function
 
+        ' Jet lets a reader be closed after its connection: nothing is left to close then.
         Public Sub Close()
-            If Not Reader.IsClosed Then Reader.Close()
+            Try
+                If Not Reader.IsClosed Then Reader.Close()
+            Catch ex As ObjectDisposedException
+            End Try
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
