@@ -107,4 +107,22 @@ Public Class PrincipaleTests
         Assert.True(Shown("Codice Errato!"))
         Assert.Equal(-1L, Sql("SELECT Licenza FROM DatiSoftware")(0)(0))
     End Sub
+
+    <Fact>
+    Public Sub VatRatesAreSetAndModulesStayLockedInTheTrial()
+        DopoPrimoAvvio()
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   For Each v In {"0", "5", "10", "21"}
+                       Inputs.Enqueue(v)
+                   Next
+                   p.AliquoteIvaToolStripMenuItem.PerformClick()
+                   Assert.Equal({"0", "5", "10", "21"}, {p.IVA1.Text, p.IVA2.Text, p.IVA3.Text, p.IVA4.Text})
+                   Inputs.Enqueue("12345678901234567890")
+                   p.AttivazioneModuliToolStripMenuItem.PerformClick()
+                   Assert.True(p.MerceToolStripMenuItem.Enabled)
+               End Sub)
+        Assert.Equal({5L, 21L}, Sql("SELECT IVA2,IVA4 FROM OpzioniIva WHERE ID=0")(0).Select(Function(v) CLng(v)))
+        Assert.Equal(0L, Sql("SELECT count(*) FROM Table19 WHERE CODICE='JAZZ'")(0)(0))
+    End Sub
 End Class

@@ -7,10 +7,13 @@ Imports PrincipaleForms = Principale.My.MyProject
 Friend Module Ui
     Public Messages As New List(Of String)
     Public Answer As MsgBoxResult = MsgBoxResult.Yes
+    ' What the user types into the InputBox prompts, in order.
+    Public Inputs As New Queue(Of String)
 
     ' Runs a test body on a thread of its own, closing the message boxes it opens.
     Public Sub Run(body As Action)
         Messages.Clear()
+        Inputs.Clear()
         Answer = MsgBoxResult.Yes
         Dim failure As Exception = Nothing
         ' Message boxes may come from any thread (LorviTia's worker): a thread timer answers them.
@@ -57,6 +60,19 @@ Friend Module Ui
 
     Private Sub CloseMessageBoxes()
         For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+            ' An InputBox: a plain form with a text box and an OK button.
+            If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso Inputs.Count > 0 Then
+                Dim casella = f.Controls.OfType(Of TextBox).FirstOrDefault()
+                Dim ok = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
+                If casella IsNot Nothing AndAlso ok IsNot Nothing Then
+                    Dim testo = Inputs.Dequeue()
+                    f.BeginInvoke(Sub()
+                                      casella.Text = testo
+                                      ok.PerformClick()
+                                  End Sub)
+                    Continue For
+                End If
+            End If
             If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
             Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             SyncLock Messages
