@@ -5,9 +5,9 @@ Partial Public Class CaricoMerce
 
     'IL CODICE ESTERNO DEVE APPARTENERE SOLO A QUESTO ARTICOLO (come in Modifica Merce)
     Private Sub controlloCODEST()
-        If TextBox8.Text = "" Or Conta("SELECT Count(*) FROM Merce WHERE Campo6=? AND CODBAR<>?", TextBox8.Text, TextBox1.Text) > 0 Then
+        If TextBox8.Text = "" Or Conta(objConnection, "SELECT Count(*) FROM Merce WHERE Campo6=? AND CODBAR<>?", TextBox8.Text, TextBox1.Text) > 0 Then
             If TextBox8.Text = "" Then TextBox8.Text = "CODEST"
-            Dim codestNEW As String = TextBox8.Text & "(" & Conta("SELECT max(ID) FROM Merce WHERE 1") + 1 & ")"
+            Dim codestNEW As String = TextBox8.Text & "(" & Conta(objConnection, "SELECT max(ID) FROM Merce WHERE 1") + 1 & ")"
             MsgBox("Attenzione il codice esterno inserito è già associato ad un altro articolo." & vbCr & "Il codice sarà modificato in automatico in " & codestNEW, MsgBoxStyle.Exclamation)
             TextBox8.Text = codestNEW
         End If
@@ -15,8 +15,8 @@ Partial Public Class CaricoMerce
 
     'IL CODICE INTERNO, SE DATO, DEVE APPARTENERE SOLO A QUESTO ARTICOLO
     Private Sub controlloCODINT()
-        If TextBox2.Text <> "" And Conta("SELECT Count(*) FROM Merce WHERE CODINT=? AND CODBAR<>?", TextBox2.Text, TextBox1.Text) > 0 Then
-            Dim codintNEW As String = TextBox2.Text & "(" & Conta("SELECT max(ID) FROM Merce WHERE 1") + 1 & ")"
+        If TextBox2.Text <> "" And Conta(objConnection, "SELECT Count(*) FROM Merce WHERE CODINT=? AND CODBAR<>?", TextBox2.Text, TextBox1.Text) > 0 Then
+            Dim codintNEW As String = TextBox2.Text & "(" & Conta(objConnection, "SELECT max(ID) FROM Merce WHERE 1") + 1 & ")"
             MsgBox("Attenzione il codice interno inserito è già associato ad un altro articolo." & vbCr & "Il codice sarà modificato in automatico in " & codintNEW, MsgBoxStyle.Exclamation)
             TextBox2.Text = codintNEW
         End If
@@ -33,36 +33,36 @@ Partial Public Class CaricoMerce
             Dim fornitore_id As Integer = -1
             If ComboBox2.SelectedIndex >= 0 Then fornitore_id = FornitoriID(ComboBox2.SelectedIndex)
             If fornitore_nome = "" Or fornitore_nome = "Non definito" Then fornitore_nome = "Non definito"
-            Esegui("INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo2,Campo3,Campo4,Campo5,Campo6,Campo7,Campo8,Campo9,Campo10,Nota1,Nota2,Nota3,Nota4,FornitoreNome,FornitoreID,Collezione,Moda,DataModa,Sconto) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)",
+            Esegui(objConnection, "INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo2,Campo3,Campo4,Campo5,Campo6,Campo7,Campo8,Campo9,Campo10,Nota1,Nota2,Nota3,Nota4,FornitoreNome,FornitoreID,Collezione,Moda,DataModa,Sconto) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)",
                    TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox7.Text, TextBox8.Text, TextBox9.Text, TextBox10.Text, TextBox11.Text, TextBox12.Text,
                    note(0), note(1), note(2), note(3), fornitore_nome, fornitore_id, If(CheckBox3.Checked, 1, 0), If(CheckBox2.Checked, 1, 0), DateTimePicker2.Value.Date, CInt(NumericUpDown1.Value))
         End If
-        Esegui("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", Today, Now.Hour & ":" & Now.Minute, "Caricata merce: " & TextBox1.Text & "  Q.tà " & TextBox13.Text & "  Data " & DateTimePicker1.Value, Principale.TextBox6.Text)
+        Esegui(objConnection, "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", Today, Now.Hour & ":" & Now.Minute, "Caricata merce: " & TextBox1.Text & "  Q.tà " & TextBox13.Text & "  Data " & DateTimePicker1.Value, Principale.TextBox6.Text)
         If ModuloROL = 1 And IDRete <> "" Then sincronizza()
     End Sub
 
     'NOME, CODICI E PREZZI DELLA VARIANTE IN MATERIALE
     Private Sub caricaMateriale()
         Dim merce As Integer = IDVariante()
-        If Conta("SELECT count(*) FROM Materiale WHERE Merce=?", merce) = 0 Then
-            Esegui("INSERT INTO Materiale (Merce,Nome,CodInterno,PrezzoV,PrezzoA,CodEsterno) VALUES (?,?,?,?,?,?)", merce, TextBox3.Text, TextBox2.Text, If(TextBox9.Text = "", "0,00", TextBox9.Text), If(TextBox4.Text = "", "0,00", TextBox4.Text), TextBox8.Text)
+        If Conta(objConnection, "SELECT count(*) FROM Materiale WHERE Merce=?", merce) = 0 Then
+            Esegui(objConnection, "INSERT INTO Materiale (Merce,Nome,CodInterno,PrezzoV,PrezzoA,CodEsterno) VALUES (?,?,?,?,?,?)", merce, TextBox3.Text, TextBox2.Text, If(TextBox9.Text = "", "0,00", TextBox9.Text), If(TextBox4.Text = "", "0,00", TextBox4.Text), TextBox8.Text)
         End If
     End Sub
 
     'MOVIMENTO DI CARICO NEL MAGAZZINO SCELTO
     Private Sub movimento()
-        Dim magazzino As Integer = Conta("SELECT ID FROM Magazzino WHERE Nome=?", ComboBox1.Text)
-        Esegui("INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (?,?,'CARICO',?,?,?)", IDVariante(), DateTimePicker1.Value.Date, CInt(TextBox13.Text), magazzino, magazzino)
-        Esegui("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", Today, Now.Hour & ":" & Now.Minute, "Movimento CARICO merce: " & TextBox1.Text & "  Q.tà " & TextBox13.Text & "  Data " & DateTimePicker1.Value & " Magazzino: " & ComboBox1.Text, Principale.TextBox6.Text)
+        Dim magazzino As Integer = Conta(objConnection, "SELECT ID FROM Magazzino WHERE Nome=?", ComboBox1.Text)
+        Esegui(objConnection, "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (?,?,'CARICO',?,?,?)", IDVariante(), DateTimePicker1.Value.Date, CInt(TextBox13.Text), magazzino, magazzino)
+        Esegui(objConnection, "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", Today, Now.Hour & ":" & Now.Minute, "Movimento CARICO merce: " & TextBox1.Text & "  Q.tà " & TextBox13.Text & "  Data " & DateTimePicker1.Value & " Magazzino: " & ComboBox1.Text, Principale.TextBox6.Text)
     End Sub
 
     'GIACENZA STATICA (Table20) DELLA VARIANTE NEL MAGAZZINO
     Private Sub CALCOLASTATICO()
         Dim merce As Integer = IDVariante()
-        Dim magazzino As Integer = Conta("SELECT ID FROM Magazzino WHERE Nome=?", ComboBox1.Text)
+        Dim magazzino As Integer = Conta(objConnection, "SELECT ID FROM Magazzino WHERE Nome=?", ComboBox1.Text)
         Dim giacenza As Integer = GiacenzaMerce(objConnection, TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text, ComboBox1.Text)
-        Esegui("DELETE FROM Table20 WHERE CODICE=? AND CampoN2=?", merce, magazzino)
-        Esegui("INSERT INTO Table20 (CODICE,CampoN1,CampoN2) VALUES (?,?,?)", merce, giacenza, magazzino)
+        Esegui(objConnection, "DELETE FROM Table20 WHERE CODICE=? AND CampoN2=?", merce, magazzino)
+        Esegui(objConnection, "INSERT INTO Table20 (CODICE,CampoN1,CampoN2) VALUES (?,?,?)", merce, giacenza, magazzino)
     End Sub
 
     Private Sub calcolagiacenza()
@@ -70,31 +70,6 @@ Partial Public Class CaricoMerce
     End Sub
 
     Private Function IDVariante() As Integer
-        Return Conta("SELECT ID FROM Merce WHERE (CODBAR=? OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text)
+        Return Conta(objConnection, "SELECT ID FROM Merce WHERE (CODBAR=? OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text)
     End Function
-
-    ' First value of a query as a number (0 when there is no row or it is Null).
-    Private Function Conta(ByVal sql As String, ByVal ParamArray valori() As Object) As Integer
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand(sql, objConnection)
-        For Each v In valori
-            cmd.Parameters.AddWithValue("?", v)
-        Next
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
-        Dim valore As Integer = 0
-        If dr.Read() AndAlso Not IsDBNull(dr(0)) Then valore = CInt(dr(0))
-        dr.Close()
-        objConnection.Close()
-        Return valore
-    End Function
-
-    Private Sub Esegui(ByVal sql As String, ByVal ParamArray valori() As Object)
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand(sql, objConnection)
-        For Each v In valori
-            cmd.Parameters.AddWithValue("?", v)
-        Next
-        cmd.ExecuteScalar()
-        objConnection.Close()
-    End Sub
 End Class

@@ -110,24 +110,9 @@ Partial Public Class InsOrdinazione
         cancellatutto()
         numerofattura()
         riempicomboclienti()
-        Riempi(ComboBox2, "SELECT Nome FROM Misura ORDER BY Nome")
-        Riempi(ComboBox4, "SELECT Nome FROM Pagamento ORDER BY Nome")
-        Riempi(ComboBox5, "SELECT DISTINCT Campo6 FROM Merce WHERE Campo6<>'' ORDER BY Campo6")
-    End Sub
-
-    Private Sub Riempi(ByVal combo As ComboBox, ByVal sql As String, ByVal ParamArray valori() As Object)
-        combo.Items.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand(sql, objConnection)
-        For Each v In valori
-            cmd.Parameters.AddWithValue("?", v)
-        Next
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
-        While dr.Read()
-            combo.Items.Add(dr(0).ToString)
-        End While
-        dr.Close()
-        objConnection.Close()
+        Riempi(objConnection, ComboBox2, "SELECT Nome FROM Misura ORDER BY Nome")
+        Riempi(objConnection, ComboBox4, "SELECT Nome FROM Pagamento ORDER BY Nome")
+        Riempi(objConnection, ComboBox5, "SELECT DISTINCT Campo6 FROM Merce WHERE Campo6<>'' ORDER BY Campo6")
     End Sub
 
     'DATI DEL FORNITORE SCELTO
@@ -158,7 +143,7 @@ Partial Public Class InsOrdinazione
     'TAGLIE DEL CODICE SCELTO, POI COLORI DELLA TAGLIA
     Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
         ComboBox8.Items.Clear()
-        Riempi(ComboBox7, "SELECT DISTINCT Campo4 FROM Merce WHERE Campo6=?", ComboBox5.Text)
+        Riempi(objConnection, ComboBox7, "SELECT DISTINCT Campo4 FROM Merce WHERE Campo6=?", ComboBox5.Text)
     End Sub
 
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged

@@ -25,12 +25,11 @@ Partial Class ModMerce
         TextBox12 = Campo(Me, "Dato 04", New TextBox, 1, 10)
         ComboBox2 = Campo(Me, "Fornitore", New ComboBox, 0, 11)
         NumericUpDown1 = Campo(Me, "Sconto %", New NumericUpDown, 1, 11, 60)
-        RadioButton7 = New RadioButton With {.Text = "Uomo", .Checked = True, .Width = 80}
+        RadioButton7 = New RadioButton With {.Text = "Uomo", .Checked = True, .Width = 70}
         RadioButton4 = New RadioButton With {.Text = "Autunno/Inverno", .Left = 130, .Width = 120}
-        Dim sesso = Campo(Me, "Sesso", New Panel With {.Height = 24}, 0, 12, 240)
-        sesso.Controls.AddRange(New Control() {RadioButton7, New RadioButton With {.Text = "Donna", .Left = 80, .Width = 80}})
+        Dim sesso = Campo(Me, "Sesso", New Panel With {.Height = 24}, 0, 12, 140)
+        sesso.Controls.AddRange(New Control() {RadioButton7, New RadioButton With {.Text = "Donna", .Left = 70, .Width = 70}})
         Dim stagione = Campo(Me, "Stagione", New Panel With {.Height = 24}, 1, 12, 260)
-        stagione.Left = 430
         stagione.Controls.AddRange(New Control() {New RadioButton With {.Text = "Primavera/Estate", .Checked = True, .Width = 130}, RadioButton4})
         CheckBox2 = Campo(Me, "", New CheckBox With {.Text = "Moda"}, 0, 13)
         CheckBox3 = Campo(Me, "", New CheckBox With {.Text = "Collezione"}, 1, 13)

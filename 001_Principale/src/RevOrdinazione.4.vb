@@ -13,25 +13,17 @@ Partial Public Class RevOrdinazione
         dr.Read()
         Dim idOrdinazione As Integer = dr(0)
         dr.Close()
-        Esegui("UPDATE Ordinazioni SET Pagamento=?,ST=?,SIN=?,SIM=?,ARTIVA=?,Validita=? WHERE ID=?", ComboBox4.Text, TextBox15.Text, TextBox16.Text, TextBox17.Text, ComboBox6.Text, TextBox23.Text, idOrdinazione)
-        Esegui("UPDATE ClienteOrdinazione SET RagSociale=?,Cognome=?,Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Provincia=? WHERE Fattura=?", TextBox20.Text, TextBox19.Text, TextBox21.Text, TextBox4.Text, TextBox5.Text, TextBox7.Text, TextBox3.Text, TextBox8.Text, TextBox9.Text, TextBox18.Text, TextBox22.Text, idOrdinazione)
-        Esegui("DELETE FROM ContenutoOrdinazione WHERE Fattura=?", idOrdinazione)
+        Esegui(objConnection, "UPDATE Ordinazioni SET Pagamento=?,ST=?,SIN=?,SIM=?,ARTIVA=?,Validita=? WHERE ID=?", ComboBox4.Text, TextBox15.Text, TextBox16.Text, TextBox17.Text, ComboBox6.Text, TextBox23.Text, idOrdinazione)
+        Esegui(objConnection, "UPDATE ClienteOrdinazione SET RagSociale=?,Cognome=?,Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Provincia=? WHERE Fattura=?", TextBox20.Text, TextBox19.Text, TextBox21.Text, TextBox4.Text, TextBox5.Text, TextBox7.Text, TextBox3.Text, TextBox8.Text, TextBox9.Text, TextBox18.Text, TextBox22.Text, idOrdinazione)
+        Esegui(objConnection, "DELETE FROM ContenutoOrdinazione WHERE Fattura=?", idOrdinazione)
         For riga As Integer = 0 To DataGridView1.RowCount - 1
             Dim c = DataGridView1.Rows(riga).Cells
-            Esegui("INSERT INTO ContenutoOrdinazione (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3,IDMerce) VALUES (?,?,?,?,?,?,?,?,?,?)",
+            Esegui(objConnection, "INSERT INTO ContenutoOrdinazione (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3,IDMerce) VALUES (?,?,?,?,?,?,?,?,?,?)",
                    idOrdinazione, c(3).Value, c(0).Value, c(1).Value, c(4).Value, (c(6).Value / 100).ToString, c(7).Value, c(2).Value, c(9).Value, If(c(10).Value, 0))
         Next
-        Esegui("UPDATE Table01 SET CampoA4=? WHERE CampoA3=?", TextBox23.Text, CStr(idOrdinazione))
-        Esegui("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", Today, Now.Hour & ":" & Now.Minute, "Modificata Ordinazione N°" & ComboBox7.Text & " del " & ComboBox1.Text, My.Forms.Principale.TextBox6.Text)
+        Esegui(objConnection, "UPDATE Table01 SET CampoA4=? WHERE CampoA3=?", TextBox23.Text, CStr(idOrdinazione))
+        Esegui(objConnection, "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", Today, Now.Hour & ":" & Now.Minute, "Modificata Ordinazione N°" & ComboBox7.Text & " del " & ComboBox1.Text, My.Forms.Principale.TextBox6.Text)
         objConnection.Close()
-    End Sub
-
-    Private Sub Esegui(ByVal sql As String, ByVal ParamArray valori() As Object)
-        Dim cmd As New OleDbCommand(sql, objConnection)
-        For Each v In valori
-            cmd.Parameters.AddWithValue("?", If(v, ""))
-        Next
-        cmd.ExecuteScalar()
     End Sub
 
     'ANNI DELLE ORDINAZIONI; righe dei totali
@@ -39,34 +31,19 @@ Partial Public Class RevOrdinazione
         DataGridView2.Rows.Add(4)
         DataGridView3.Rows.Add(1)
         cancellafattura()
-        Riempi(ComboBox1, "SELECT DISTINCT Anno FROM Ordinazioni ORDER BY Anno")
-        Riempi(ComboBox4, "SELECT Nome FROM Pagamento ORDER BY Nome")
-    End Sub
-
-    Private Sub Riempi(ByVal combo As ComboBox, ByVal sql As String, ByVal ParamArray valori() As Object)
-        combo.Items.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand(sql, objConnection)
-        For Each v In valori
-            cmd.Parameters.AddWithValue("?", v)
-        Next
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
-        While dr.Read()
-            combo.Items.Add(dr(0).ToString)
-        End While
-        dr.Close()
-        objConnection.Close()
+        Riempi(objConnection, ComboBox1, "SELECT DISTINCT Anno FROM Ordinazioni ORDER BY Anno")
+        Riempi(objConnection, ComboBox4, "SELECT Nome FROM Pagamento ORDER BY Nome")
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         ComboBox7.Items.Clear()
         cancellafattura()
-        Riempi(ComboBox9, "SELECT DISTINCT Mese FROM Ordinazioni WHERE Anno=? ORDER BY Mese", CInt(ComboBox1.Text))
+        Riempi(objConnection, ComboBox9, "SELECT DISTINCT Mese FROM Ordinazioni WHERE Anno=? ORDER BY Mese", CInt(ComboBox1.Text))
     End Sub
 
     Private Sub ComboBox9_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
         cancellafattura()
-        Riempi(ComboBox7, "SELECT Numero FROM Ordinazioni WHERE Anno=? AND Mese=? ORDER BY Numero", CInt(ComboBox1.Text), CInt(ComboBox9.Text))
+        Riempi(objConnection, ComboBox7, "SELECT Numero FROM Ordinazioni WHERE Anno=? AND Mese=? ORDER BY Numero", CInt(ComboBox1.Text), CInt(ComboBox9.Text))
     End Sub
 
     'L'ORDINAZIONE SCELTA: testata, fornitore, aliquote, righe e totali
