@@ -80,7 +80,7 @@ Partial Public Class Principale
 
 
                         MsgBox("Postazione impostata come CLIENT." & Chr(13) & "Il software sarà riavviato per rendere effettive le modifiche.", MsgBoxStyle.Information)
-                        Process.Start(Application.StartupPath & "\TORVALIOOttica.exe", "open")
+                        Process.Start(Application.ExecutablePath)
                         Me.Close()
 
 
@@ -123,7 +123,7 @@ Partial Public Class Principale
                 TextBox5.Text = Application.StartupPath & "\Database.mdb"
 
                 MsgBox("Postazione impostata come SERVER." & Chr(13) & "Il software sarà riavviato per rendere effettive le modifiche.", MsgBoxStyle.Information)
-                Process.Start(Application.StartupPath & "\TORVALIOOttica.exe", "open")
+                Process.Start(Application.ExecutablePath)
                 Me.Close()
 
             Else

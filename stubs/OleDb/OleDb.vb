@@ -203,6 +203,8 @@ Namespace Global.System.Data.OleDb
                 Dim d As Date
                 If Date.TryParseExact(s, IsoFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return s
                 If Date.TryParse(s, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return Iso(d)
+                ' As Jet does, a text that is no date in the current culture is tried month first.
+                If Date.TryParse(s, CultureInfo.GetCultureInfo("en-US"), DateTimeStyles.None, d) Then Return Iso(d)
                 Return v
             End If
             Dim n As Double
