@@ -66,6 +66,8 @@ Public Class PrincipaleTests
                    Assert.Equal("Controllare la Password", u.TextBox8.Text)
                    p.ToolStripMenuItem55.PerformClick()
                    p.AssistenzaRemotaToolStripMenuItem.PerformClick()
+                   p.OpsioniDiStampaToolStripMenuItem.PerformClick()
+                   Assert.Equal(New Printing.PrinterSettings().PrinterName, p.TextBox8.Text)
                    p.ClockToolStripMenuItem.PerformClick()
                    WaitUntil(Function() p.ClockToolStripMenuItem.Text.Contains(" : "), 3)
                    Assert.Matches("^\d\d : \d\d : \d\d$", p.ClockToolStripMenuItem.Text)

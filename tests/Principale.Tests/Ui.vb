@@ -44,6 +44,11 @@ Friend Module Ui
 
     Private Sub ClosePreviews(sender As Object, e As EventArgs)
         For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+            ' A print dialog is accepted as it comes, as a user would.
+            If f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso f.Text.Contains("Print") Then
+                Dim ok = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
+                If ok IsNot Nothing Then ok.PerformClick()
+            End If
             If TypeOf f Is PrintPreviewDialog AndAlso f.Visible Then
                 ' A print preview is looked at for a second, then closed, as a user would.
                 If Not Anteprime.ContainsKey(f) Then Anteprime(f) = Now
