@@ -127,4 +127,25 @@ Public Class PrincipaleTests
         Assert.Equal({5L, 21L}, Sql("SELECT IVA2,IVA4 FROM OpzioniIva WHERE ID=0")(0).Select(Function(v) CLng(v)))
         Assert.Equal(0L, Sql("SELECT count(*) FROM Table19 WHERE CODICE='JAZZ'")(0)(0))
     End Sub
+
+    <Fact>
+    Public Sub AClientWorksOnTheServersDatabaseWhenItIsThere()
+        DopoPrimoAvvio()
+        Dim server = IO.Path.Combine(Folder, "Server", "Database.mdb")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(server))
+        IO.File.Copy(IO.Path.Combine(Folder, "Database.mdb"), server, True)
+        ' The path as the Server/Client menu stores it in Table19 'NET'.
+        Sql("INSERT INTO Table19 (CODICE,note1) VALUES ('NET',?)", New String(server.Select(Function(c) ChrW(AscW(c) + 3)).ToArray()))
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Assert.True(Shown("Client Collegato."))
+                   Assert.Equal(server, p.TextBox5.Text)
+               End Sub)
+        IO.File.Delete(server)
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Assert.True(Shown("Impossibile trovare il Database del Server remoto."))
+                   Assert.Equal(Folder.TrimEnd("/"c) & "\Database.mdb", p.TextBox5.Text)
+               End Sub)
+    End Sub
 End Class
