@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class CaricoMerce
     Inherits System.Windows.Forms.Form
 
-    Private objConnection3 As New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";")
+    Private objConnection3 As MySqlConnection = Principale.ConnessioneRete()
     Dim IDRete As String = Principale.TextBoxROL.Text
     Dim NomeLocale As String = Principale.TextBoxLocal.Text
     Dim ModuloROL As Integer

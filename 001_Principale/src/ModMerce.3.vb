@@ -4,7 +4,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class ModMerce
     Inherits System.Windows.Forms.Form
 
-    Private objConnection3 As New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";")
+    Private objConnection3 As MySqlConnection = Principale.ConnessioneRete()
     Private NomeLocale As String = Principale.TextBoxLocal.Text
     Private CaricoDaMerce As Integer
 

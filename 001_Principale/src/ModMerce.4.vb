@@ -41,14 +41,10 @@ Partial Public Class ModMerce
     'MAGAZZINI E FORNITORI; la sincronizzazione ROL segue il modulo del Principale
     Private Sub ModMerce_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ModuloROL = If(Principale.RiceraOnLineToolStripMenuItem.Enabled, 1, 0)
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim dr As OleDbDataReader = New OleDbCommand("SELECT Nome FROM Magazzino ORDER BY Nome", objConnection).ExecuteReader()
-        While dr.Read()
-            ComboBox1.Items.Add(dr(0).ToString)
-        End While
-        dr.Close()
+        Riempi(objConnection, ComboBox1, "SELECT Nome FROM Magazzino ORDER BY Nome")
         Dim fornitori As New List(Of Object)
-        dr = New OleDbCommand("SELECT ID,RagioneSociale FROM Fornitori", objConnection).ExecuteReader()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim dr As OleDbDataReader = New OleDbCommand("SELECT ID,RagioneSociale FROM Fornitori", objConnection).ExecuteReader()
         While dr.Read()
             ComboBox2.Items.Add(dr(1).ToString)
             fornitori.Add(dr(0))

@@ -156,7 +156,8 @@ Partial Public Class Principale
         controlloMODULI()
     End Sub
 
-    Private Function ConnessioneRete() As MySql.Data.MySqlClient.MySqlConnection
+    ' The Ricerca On Line server, from the ROL values of Table19 (ModuloRicercaOnLine).
+    Friend Function ConnessioneRete() As MySql.Data.MySqlClient.MySqlConnection
         Return New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & TextBoxDominioMySql.Text & ";Database=" & TextBoxDataBaseMySql.Text & ";User=" & TextBoxUserMySql.Text & ";Password=" & TextBoxPassMySql.Text & ";")
     End Function
 
