@@ -35,6 +35,8 @@ Public Class LorviTiaTests
                    Dim f As New LorviTia.Form1
                    f.Show()
                    Assert.True(WaitUntil(Function() Shown("Aggiornamento Terminato")))
+                   ' The worker's message box closes before the test thread ends.
+                   Assert.True(WaitUntil(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm")))
                End Sub)
         listener.Stop()
         Assert.Equal("NEW", IO.File.ReadAllText(IO.Path.Combine(Folder, "Prova.exe")))
@@ -49,6 +51,8 @@ Public Class LorviTiaTests
                    Dim f As New LorviTia.Form1
                    f.Show()
                    Assert.True(WaitUntil(Function() Shown("Problema durante l'aggiornamento")))
+                   ' The worker's message box closes before the test thread ends.
+                   Assert.True(WaitUntil(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm")))
                End Sub)
         Assert.Equal("OLD", IO.File.ReadAllText(IO.Path.Combine(Folder, "Prova.exe")))
     End Sub
