@@ -19,9 +19,7 @@ Public Class AnagraficaClienti
 
     'ELENCO CLIENTI
     Private Sub AnagraficaClienti_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT ID, Cognome, Nome FROM Anagrafica ORDER BY Cognome, Nome", objConnection)
-        Dim reader As OleDbDataReader = cmd.ExecuteReader()
+        Dim reader As OleDbDataReader = Leggi(objConnection, "SELECT ID, Cognome, Nome FROM Anagrafica ORDER BY Cognome, Nome")
         While reader.Read()
             DataGridView1.Rows.Add(reader(0), reader(1).ToString, reader(2).ToString)
         End While

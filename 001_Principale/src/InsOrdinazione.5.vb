@@ -6,28 +6,15 @@ Partial Public Class InsOrdinazione
 
     'SENZA I DATI SOCIETARI (DatiOrdinazione) L'ORDINAZIONE NON HA INTESTAZIONE
     Private Sub controlloDS()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim dr As OleDbDataReader = New OleDbCommand("SELECT count(*) FROM DatiOrdinazione", objConnection).ExecuteReader()
-        dr.Read()
-        Dim conta As Integer = dr(0)
-        dr.Close()
-        objConnection.Close()
-        If conta = 0 Then
+        If Conta(objConnection, "SELECT count(*) FROM DatiOrdinazione") = 0 Then
             MsgBox("Prima di emettere un'Ordinazione bisogna inserire i Dati Societari." & Chr(13) & "(Opzioni - Dati Fatture/DDT)", MsgBoxStyle.Exclamation)
         End If
     End Sub
 
     'NUMERO PROGRESSIVO DELL'ANNO E DATA DI OGGI
     Private Sub numerofattura()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT max(Numero) FROM Ordinazioni WHERE Anno=?", objConnection)
-        cmd.Parameters.AddWithValue("?", Today.Year)
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
-        dr.Read()
-        TextBox1.Text = If(IsDBNull(dr(0)), 1, dr(0) + 1)
-        dr.Close()
+        TextBox1.Text = Conta(objConnection, "SELECT max(Numero) FROM Ordinazioni WHERE Anno=?", Today.Year) + 1
         TextBox2.Text = Today.ToShortDateString
-        objConnection.Close()
     End Sub
 
     Private Sub richiedistampa()
@@ -63,8 +50,7 @@ Partial Public Class InsOrdinazione
 
     Private Sub riempicomboclienti()
         ComboBox1.Items.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim dr As OleDbDataReader = New OleDbCommand("SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome", objConnection).ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome")
         Dim fornitori As New List(Of Integer)
         While dr.Read()
             ' As in the other supplier lists: "Company (Surname Name)", "Surname Name" or the company.
@@ -84,12 +70,7 @@ Partial Public Class InsOrdinazione
 
     'DESCRIZIONE E PREZZO DELL'ARTICOLO SCELTO (codice esterno, taglia, colore)
     Private Sub AutoRiempiRiga()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT Campo1,Campo2 FROM Merce WHERE Campo6=? AND Campo4=? AND Campo3=?", objConnection)
-        cmd.Parameters.AddWithValue("?", ComboBox5.Text)
-        cmd.Parameters.AddWithValue("?", ComboBox7.Text)
-        cmd.Parameters.AddWithValue("?", ComboBox8.Text)
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Campo1,Campo2 FROM Merce WHERE Campo6=? AND Campo4=? AND Campo3=?", ComboBox5.Text, ComboBox7.Text, ComboBox8.Text)
         If dr.Read() Then
             TextBox11.Text = dr(0).ToString
             TextBox12.Text = dr(1).ToString
@@ -118,10 +99,7 @@ Partial Public Class InsOrdinazione
     'DATI DEL FORNITORE SCELTO
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         If ComboBox1.SelectedIndex < 0 Then Exit Sub
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT * FROM Fornitori WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("?", CLIENTE(ComboBox1.SelectedIndex))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT * FROM Fornitori WHERE ID=?", CLIENTE(ComboBox1.SelectedIndex))
         If dr.Read() Then
             TextBox20.Text = dr(1).ToString
             TextBox19.Text = dr(2).ToString

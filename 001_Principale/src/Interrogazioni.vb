@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 
 ' The queries with parameters that the forms written here share: a list filled from a query,
-' a write, the first value of a query.
+' a write, the first value of a query, a reader.
 Module Interrogazioni
 
     Private Function Comando(ByVal conn As OleDbConnection, ByVal sql As String, ByVal valori() As Object) As OleDbCommand
@@ -36,5 +36,10 @@ Module Interrogazioni
         dr.Close()
         conn.Close()
         Return valore
+    End Function
+
+    ' Leaves the connection open for the caller, who closes the reader.
+    Friend Function Leggi(ByVal conn As OleDbConnection, ByVal sql As String, ByVal ParamArray valori() As Object) As OleDbDataReader
+        Return Comando(conn, sql, valori).ExecuteReader()
     End Function
 End Module

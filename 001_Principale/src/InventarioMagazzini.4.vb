@@ -24,8 +24,7 @@ Partial Public Class InventarioMagazzini
         SRighe = 18
         ComboBox1.Items.Add("Tutti")
         Dim magazzini As New List(Of Integer) From {0}
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim dr As OleDbDataReader = New OleDbCommand("SELECT ID,Nome FROM Magazzino ORDER BY Nome", objConnection).ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,Nome FROM Magazzino ORDER BY Nome")
         While dr.Read()
             ComboBox1.Items.Add(dr(1).ToString)
             magazzini.Add(CInt(dr(0)))

@@ -43,8 +43,7 @@ Partial Public Class ModMerce
         ModuloROL = If(Principale.RiceraOnLineToolStripMenuItem.Enabled, 1, 0)
         Riempi(objConnection, ComboBox1, "SELECT Nome FROM Magazzino ORDER BY Nome")
         Dim fornitori As New List(Of Object)
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim dr As OleDbDataReader = New OleDbCommand("SELECT ID,RagioneSociale FROM Fornitori", objConnection).ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,RagioneSociale FROM Fornitori")
         While dr.Read()
             ComboBox2.Items.Add(dr(1).ToString)
             fornitori.Add(dr(0))
@@ -58,11 +57,7 @@ Partial Public Class ModMerce
     'LE VARIANTI (ID, taglia, colore) DEL CODICE A BARRE O INTERNO SCRITTO
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         DataGridView1.Rows.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT ID,Campo4,Campo3 FROM Merce WHERE CODBAR=? OR (CODINT=? AND CODINT<>'') ORDER BY ID", objConnection)
-        cmd.Parameters.AddWithValue("?", TextBox1.Text)
-        cmd.Parameters.AddWithValue("?", TextBox1.Text)
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,Campo4,Campo3 FROM Merce WHERE CODBAR=? OR (CODINT=? AND CODINT<>'') ORDER BY ID", TextBox1.Text, TextBox1.Text)
         While dr.Read()
             DataGridView1.Rows.Add(dr(0), dr(1).ToString, dr(2).ToString)
         End While

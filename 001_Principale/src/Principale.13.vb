@@ -91,12 +91,7 @@ Partial Public Class Principale
                 If Not IsNumeric(risposta) Then Exit Sub
                 valori(i) = CInt(risposta)
             Next
-            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-            Dim cmd As New OleDbCommand("UPDATE OpzioniIva SET IVA1=?,IVA2=?,IVA3=?,IVA4=? WHERE ID=0", objConnection)
-            For Each v In valori
-                cmd.Parameters.AddWithValue("?", v)
-            Next
-            cmd.ExecuteScalar()
+            Esegui(objConnection, "UPDATE OpzioniIva SET IVA1=?,IVA2=?,IVA3=?,IVA4=? WHERE ID=0", valori(0), valori(1), valori(2), valori(3))
             objConnection.Close()
             ImpostaIva()
         Else
@@ -121,11 +116,7 @@ Partial Public Class Principale
         UltimoAllarme = minuto
         Dim conn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Database.mdb;Persist Security Info=False")
         conn.Open()
-        Dim cmd As New OleDbCommand("SELECT Descrizione FROM Allarme WHERE OK=1 AND Data1=? AND Ora1=? AND Min1=?", conn)
-        cmd.Parameters.AddWithValue("?", Today)
-        cmd.Parameters.AddWithValue("?", Now.Hour)
-        cmd.Parameters.AddWithValue("?", Now.Minute)
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(conn, "SELECT Descrizione FROM Allarme WHERE OK=1 AND Data1=? AND Ora1=? AND Min1=?", Today, Now.Hour, Now.Minute)
         Dim avvisi As New List(Of String)
         While dr.Read()
             avvisi.Add(dr(0).ToString)
@@ -190,8 +181,7 @@ Partial Public Class Principale
     'SINCRONIZZA RETE: la giacenza di ogni articolo (codice a barre) di questo negozio nella rete
     Private Sub SincronizzaReteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SincronizzaReteToolStripMenuItem.Click
         Dim articoli As New Dictionary(Of String, Object())
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim dr As OleDbDataReader = New OleDbCommand("SELECT Merce.CODBAR, Merce.Campo1, Movimenti.Tipologia, Movimenti.Quantita, Movimenti.Magazzino1, Movimenti.Magazzino2 FROM Movimenti INNER JOIN Merce ON Merce.ID=Movimenti.Merce", objConnection).ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Merce.CODBAR, Merce.Campo1, Movimenti.Tipologia, Movimenti.Quantita, Movimenti.Magazzino1, Movimenti.Magazzino2 FROM Movimenti INNER JOIN Merce ON Merce.ID=Movimenti.Merce")
         While dr.Read()
             Dim codbar As String = dr(0).ToString
             If Not articoli.ContainsKey(codbar) Then articoli(codbar) = {0, dr(1).ToString}
@@ -232,9 +222,7 @@ Partial Public Class Principale
             Dim testo As String = "Anno " & Today.Year & vbCr
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
             For Each documento In {"Fatture", "FattureR", "Preventivi", "RicevuteFiscali", "DDT", "Ordinazioni"}
-                Dim cmd As New OleDbCommand("SELECT Numero,Giorno,Mese FROM " & documento & " WHERE Anno=? ORDER BY Numero DESC", objConnection)
-                cmd.Parameters.AddWithValue("?", Today.Year)
-                Dim dr As OleDbDataReader = cmd.ExecuteReader()
+                Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Numero,Giorno,Mese FROM " & documento & " WHERE Anno=? ORDER BY Numero DESC", Today.Year)
                 If dr.Read() Then
                     testo &= vbCr & documento & ": N° " & dr(0) & " del " & dr(1) & "/" & dr(2) & "/" & Today.Year
                 Else

@@ -5,14 +5,7 @@ Partial Public Class RevOrdinazione
 
     'SALVA L'ORDINAZIONE REVISIONATA (anno ComboBox1, numero ComboBox7): testata, fornitore, righe
     Private Sub emettifattura()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT ID FROM Ordinazioni WHERE Numero=? AND Anno=?", objConnection)
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox7.Text))
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox1.Text))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
-        dr.Read()
-        Dim idOrdinazione As Integer = dr(0)
-        dr.Close()
+        Dim idOrdinazione As Integer = Conta(objConnection, "SELECT ID FROM Ordinazioni WHERE Numero=? AND Anno=?", CInt(ComboBox7.Text), CInt(ComboBox1.Text))
         Esegui(objConnection, "UPDATE Ordinazioni SET Pagamento=?,ST=?,SIN=?,SIM=?,ARTIVA=?,Validita=? WHERE ID=?", ComboBox4.Text, TextBox15.Text, TextBox16.Text, TextBox17.Text, ComboBox6.Text, TextBox23.Text, idOrdinazione)
         Esegui(objConnection, "UPDATE ClienteOrdinazione SET RagSociale=?,Cognome=?,Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Provincia=? WHERE Fattura=?", TextBox20.Text, TextBox19.Text, TextBox21.Text, TextBox4.Text, TextBox5.Text, TextBox7.Text, TextBox3.Text, TextBox8.Text, TextBox9.Text, TextBox18.Text, TextBox22.Text, idOrdinazione)
         Esegui(objConnection, "DELETE FROM ContenutoOrdinazione WHERE Fattura=?", idOrdinazione)
@@ -49,11 +42,7 @@ Partial Public Class RevOrdinazione
     'L'ORDINAZIONE SCELTA: testata, fornitore, aliquote, righe e totali
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
         cancellafattura()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT ID,Giorno,Pagamento,ST,SIN,SIM,Validita FROM Ordinazioni WHERE Anno=? AND Numero=?", objConnection)
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox1.Text))
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox7.Text))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,Giorno,Pagamento,ST,SIN,SIM,Validita FROM Ordinazioni WHERE Anno=? AND Numero=?", CInt(ComboBox1.Text), CInt(ComboBox7.Text))
         dr.Read()
         Dim idOrdinazione As Integer = dr(0)
         GIORNO = dr(1)
@@ -63,9 +52,7 @@ Partial Public Class RevOrdinazione
         TextBox17.Text = dr(5).ToString
         TextBox23.Text = dr(6).ToString
         dr.Close()
-        cmd = New OleDbCommand("SELECT RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia FROM ClienteOrdinazione WHERE Fattura=?", objConnection)
-        cmd.Parameters.AddWithValue("?", idOrdinazione)
-        dr = cmd.ExecuteReader()
+        dr = Leggi(objConnection, "SELECT RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia FROM ClienteOrdinazione WHERE Fattura=?", idOrdinazione)
         If dr.Read() Then
             Dim caselle() As TextBox = {TextBox20, TextBox19, TextBox21, TextBox4, TextBox5, TextBox7, TextBox3, TextBox8, TextBox9, TextBox18, TextBox22}
             For i As Integer = 0 To caselle.Length - 1
@@ -73,9 +60,7 @@ Partial Public Class RevOrdinazione
             Next
         End If
         dr.Close()
-        cmd = New OleDbCommand("SELECT IVA1,IVA2,IVA3,IVA4 FROM IvaOrdinazioni WHERE IDFattura=?", objConnection)
-        cmd.Parameters.AddWithValue("?", idOrdinazione)
-        dr = cmd.ExecuteReader()
+        dr = Leggi(objConnection, "SELECT IVA1,IVA2,IVA3,IVA4 FROM IvaOrdinazioni WHERE IDFattura=?", idOrdinazione)
         If dr.Read() Then
             FIVA1 = dr(0) : FIVA2 = dr(1) : FIVA3 = dr(2) : FIVA4 = dr(3)
         End If
@@ -84,9 +69,7 @@ Partial Public Class RevOrdinazione
         For i As Integer = 0 To 3
             DataGridView2.Rows(i).Cells(1).Value = aliquote(i) & "%"
         Next
-        cmd = New OleDbCommand("SELECT Un,Quantità,CODICE,Descrizione,PrezzoUni,AliquotaIVA,Sconto,Prez3,IDMerce FROM ContenutoOrdinazione WHERE Fattura=? ORDER BY ID", objConnection)
-        cmd.Parameters.AddWithValue("?", idOrdinazione)
-        dr = cmd.ExecuteReader()
+        dr = Leggi(objConnection, "SELECT Un,Quantità,CODICE,Descrizione,PrezzoUni,AliquotaIVA,Sconto,Prez3,IDMerce FROM ContenutoOrdinazione WHERE Fattura=? ORDER BY ID", idOrdinazione)
         While dr.Read()
             Dim importo As Double = CDbl(dr(1)) * CDbl(dr(4))
             Dim aliquota As Integer = CInt(CDbl(dr(5)) * 100)

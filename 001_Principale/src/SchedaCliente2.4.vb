@@ -12,10 +12,7 @@ Partial Public Class SchedaCliente2
 
     'DATI ANAGRAFICI DEL CLIENTE E TESSERA
     Private Sub riempicampianagrafica()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT RagioneSociale,Cognome,Nome,Indirizzo,DataNascita,Telefono,Cellulare FROM Anagrafica WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("?", ID)
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT RagioneSociale,Cognome,Nome,Indirizzo,DataNascita,Telefono,Cellulare FROM Anagrafica WHERE ID=?", ID)
         If dr.Read() Then
             TextBox1.Text = dr(0).ToString
             TextBox2.Text = dr(1).ToString
@@ -26,9 +23,7 @@ Partial Public Class SchedaCliente2
             TextBox33.Text = dr(6).ToString
         End If
         dr.Close()
-        Dim cmd2 As New OleDbCommand("SELECT Codice FROM TessereFidelity WHERE IDCliente=?", objConnection)
-        cmd2.Parameters.AddWithValue("?", CStr(ID))
-        Dim dr2 As OleDbDataReader = cmd2.ExecuteReader()
+        Dim dr2 As OleDbDataReader = Leggi(objConnection, "SELECT Codice FROM TessereFidelity WHERE IDCliente=?", CStr(ID))
         If dr2.Read() Then
             TextBox17.Text = dr2(0).ToString
             TESSERA = 1
@@ -43,10 +38,7 @@ Partial Public Class SchedaCliente2
 
     'CONSENSO PRIVACY: senza consenso il dato è segnalato in rosso
     Private Sub cotrolloprivacy()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT Privacy FROM Anagrafica WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("?", ID)
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Privacy FROM Anagrafica WHERE ID=?", ID)
         If dr.Read() AndAlso dr(0).ToString = "SI" Then
             Label21.Text = "Privacy: consenso dato"
             Label21.ForeColor = Color.Black
@@ -61,10 +53,7 @@ Partial Public Class SchedaCliente2
     'ELENCO DEGLI APPUNTAMENTI DEL CLIENTE
     Private Sub riempilistaappuntamenti()
         DataGridView4.Rows.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT ID,Data,Orario,Campo1,Fatto FROM Scadenzario WHERE Cliente=? ORDER BY Data,Orario", objConnection)
-        cmd.Parameters.AddWithValue("?", CStr(ID))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,Data,Orario,Campo1,Fatto FROM Scadenzario WHERE Cliente=? ORDER BY Data,Orario", CStr(ID))
         While dr.Read()
             DataGridView4.Rows.Add(dr(0), CDate(dr(1)).ToShortDateString, dr(2) & ":00", dr(3).ToString, dr(4).ToString)
         End While
@@ -75,10 +64,7 @@ Partial Public Class SchedaCliente2
     'DATI DELL'APPUNTAMENTO SCELTO NELL'ELENCO
     Private Sub riempidatiappuntamento()
         If DataGridView4.CurrentRow Is Nothing Then Exit Sub
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT Data,Orario,Campo1,Campo2,Campo3,Campo4,Campo5,Campo6,Nota1,Nota2,Nota3,Nota4,Datainserimento,Fatto,DataFatto FROM Scadenzario WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("?", CInt(DataGridView4.CurrentRow.Cells(0).Value))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Data,Orario,Campo1,Campo2,Campo3,Campo4,Campo5,Campo6,Nota1,Nota2,Nota3,Nota4,Datainserimento,Fatto,DataFatto FROM Scadenzario WHERE ID=?", CInt(DataGridView4.CurrentRow.Cells(0).Value))
         If dr.Read() Then
             DateTimePicker2.Value = CDate(dr(0))
             ComboBox2.Text = dr(1) & ":00"
@@ -126,17 +112,8 @@ Partial Public Class SchedaCliente2
 
     'SALVA I DATI ANAGRAFICI MODIFICATI
     Private Sub salvamodificheanagarafica()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("UPDATE Anagrafica SET RagioneSociale=?,Cognome=?,Nome=?,Indirizzo=?,DataNascita=?,Telefono=?,Cellulare=? WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("?", TextBox1.Text)
-        cmd.Parameters.AddWithValue("?", TextBox2.Text)
-        cmd.Parameters.AddWithValue("?", TextBox3.Text)
-        cmd.Parameters.AddWithValue("?", TextBox31.Text)
-        cmd.Parameters.AddWithValue("?", DateTimePicker4.Value.Date)
-        cmd.Parameters.AddWithValue("?", TextBox32.Text)
-        cmd.Parameters.AddWithValue("?", TextBox33.Text)
-        cmd.Parameters.AddWithValue("?", ID)
-        cmd.ExecuteScalar()
+        Esegui(objConnection, "UPDATE Anagrafica SET RagioneSociale=?,Cognome=?,Nome=?,Indirizzo=?,DataNascita=?,Telefono=?,Cellulare=? WHERE ID=?",
+               TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox31.Text, DateTimePicker4.Value.Date, TextBox32.Text, TextBox33.Text, ID)
         objConnection.Close()
         MsgBox("I dati del cliente sono stati salvati.")
     End Sub
@@ -170,24 +147,11 @@ Partial Public Class SchedaCliente2
 
     'SALVA LE TAGLIE DEL CLIENTE (Taglie CampoA1..A10)
     Private Sub Button5s_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button5s.Click
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim conta As New OleDbCommand("SELECT count(*) FROM Taglie WHERE IDCliente=?", objConnection)
-        conta.Parameters.AddWithValue("?", CStr(ID))
-        Dim dr As OleDbDataReader = conta.ExecuteReader()
-        dr.Read()
-        Dim righe As Integer = dr(0)
-        dr.Close()
-        If righe = 0 Then
-            Dim nuova As New OleDbCommand("INSERT INTO Taglie (IDCliente) VALUES (?)", objConnection)
-            nuova.Parameters.AddWithValue("?", CStr(ID))
-            nuova.ExecuteScalar()
+        If Conta(objConnection, "SELECT count(*) FROM Taglie WHERE IDCliente=?", CStr(ID)) = 0 Then
+            Esegui(objConnection, "INSERT INTO Taglie (IDCliente) VALUES (?)", CStr(ID))
         End If
-        Dim cmd As New OleDbCommand("UPDATE Taglie SET CampoA1=?,CampoA2=?,CampoA3=?,CampoA4=?,CampoA5=?,CampoA6=?,CampoA7=?,CampoA8=?,CampoA9=?,CampoA10=? WHERE IDCliente=?", objConnection)
-        For Each t As TextBox In New TextBox() {TextBox18, TextBox19, TextBox20, TextBox24, TextBox25, TextBox28, TextBox27, TextBox21, TextBox22, TextBox23}
-            cmd.Parameters.AddWithValue("?", t.Text)
-        Next
-        cmd.Parameters.AddWithValue("?", CStr(ID))
-        cmd.ExecuteScalar()
+        Esegui(objConnection, "UPDATE Taglie SET CampoA1=?,CampoA2=?,CampoA3=?,CampoA4=?,CampoA5=?,CampoA6=?,CampoA7=?,CampoA8=?,CampoA9=?,CampoA10=? WHERE IDCliente=?",
+               TextBox18.Text, TextBox19.Text, TextBox20.Text, TextBox24.Text, TextBox25.Text, TextBox28.Text, TextBox27.Text, TextBox21.Text, TextBox22.Text, TextBox23.Text, CStr(ID))
         objConnection.Close()
         MsgBox("Le taglie sono state salvate.")
     End Sub

@@ -31,11 +31,7 @@ Partial Public Class VisualDDT
     'CLIENTE SCELTO NELL'ELENCO E INTESTAZIONE REGISTRATA NEL DDT
     Private Sub riempicampicliente()
         If ComboBox8.SelectedIndex >= 0 Then TextBox6.Text = CStr(CLIENTE(ComboBox8.SelectedIndex))
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT Intestazione FROM ClienteDDT INNER JOIN DDT ON DDT.ID=ClienteDDT.Fattura WHERE DDT.Numero=? AND DDT.Anno=?", objConnection)
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox7.Text))
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox1.Text))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Intestazione FROM ClienteDDT INNER JOIN DDT ON DDT.ID=ClienteDDT.Fattura WHERE DDT.Numero=? AND DDT.Anno=?", CInt(ComboBox7.Text), CInt(ComboBox1.Text))
         If dr.Read() AndAlso dr(0).ToString = "R" Then
             RadioButton1.Checked = True
         Else
@@ -46,11 +42,7 @@ Partial Public Class VisualDDT
 
     'RIGHE DEL DDT E TOTALI PER ALIQUOTA (righe di DataGridView2 = IVA1..IVA4 del DDT)
     Private Sub riempirighefattura()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT Un,Quantità,CODICE,Descrizione,PrezzoUni,AliquotaIVA,Sconto FROM ContenutoDDT INNER JOIN DDT ON DDT.ID=ContenutoDDT.Fattura WHERE DDT.Numero=? AND DDT.Anno=? ORDER BY ContenutoDDT.ID", objConnection)
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox7.Text))
-        cmd.Parameters.AddWithValue("?", CInt(ComboBox1.Text))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Un,Quantità,CODICE,Descrizione,PrezzoUni,AliquotaIVA,Sconto FROM ContenutoDDT INNER JOIN DDT ON DDT.ID=ContenutoDDT.Fattura WHERE DDT.Numero=? AND DDT.Anno=? ORDER BY ContenutoDDT.ID", CInt(ComboBox7.Text), CInt(ComboBox1.Text))
         While dr.Read()
             Dim imponibile As Double = CDbl(dr(1)) * CDbl(dr(4))
             Dim aliquota As Double = Math.Round(CDbl(dr(5)) * 100, 2)
@@ -70,10 +62,7 @@ Partial Public Class VisualDDT
 
     'ELENCO DEI DDT DELL'ANNO SCELTO
     Private Sub riempiGRIGLIAfatture()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("SELECT DDT.Anno,DDT.Mese,DDT.Giorno,DDT.Numero,ClienteDDT.RagSociale,ClienteDDT.Cognome,ClienteDDT.Nome FROM DDT INNER JOIN ClienteDDT ON DDT.ID=ClienteDDT.Fattura WHERE DDT.Anno=? ORDER BY DDT.Numero", objConnection)
-        cmd.Parameters.AddWithValue("?", CInt(Val(ComboBox10.Text)))
-        Dim dr As OleDbDataReader = cmd.ExecuteReader()
+        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT DDT.Anno,DDT.Mese,DDT.Giorno,DDT.Numero,ClienteDDT.RagSociale,ClienteDDT.Cognome,ClienteDDT.Nome FROM DDT INNER JOIN ClienteDDT ON DDT.ID=ClienteDDT.Fattura WHERE DDT.Anno=? ORDER BY DDT.Numero", CInt(Val(ComboBox10.Text)))
         While dr.Read()
             DataGridView4.Rows.Add(dr(0), dr(1), dr(2), dr(3), Trim(dr(4).ToString & " " & dr(5).ToString & " " & dr(6).ToString))
         End While
