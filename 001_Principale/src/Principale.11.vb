@@ -150,10 +150,9 @@ Partial Public Class Principale
         data11 = "Data1<#" & DateAdd(DateInterval.Day, 1, Date.Today).Month & "/" & DateAdd(DateInterval.Day, 1, Date.Today).Day & "/" & DateAdd(DateInterval.Day, 1, Date.Today).Year & "#"
         ora11 = "Ora1<" & DateAdd(DateInterval.Hour, 1, (Date.Now)).Hour & ""
         min11 = "Min1<" & DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute & ""
-        ' Minute of day is the next minute plus hour times 60. At 14:30 that is 31 + 840 = 871. At
-        ' 14:59 the next minute wraps to 0, which gives 840. This condition applies to every row,
-        ' whatever its date.
-        estore = "(Min1+(Ora1*60))<" & (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute) + (Int(Date.Now().Hour) * 60)) & ""
+        ' Minute of day of the next minute: at 14:30 that is 31 + 840 = 871, at 14:59 it is 900.
+        ' This condition applies to every row, whatever its date.
+        estore = "(Min1+(Ora1*60))<" & (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute) + (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Hour) * 60)) & ""
 
 
         selezione = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((" & data11 & ") AND (" & data11 & " AND " & estore & ")))"
@@ -172,7 +171,7 @@ Partial Public Class Principale
         data11 = "Data1>#" & DateAdd(DateInterval.Day, -1, Date.Today).Month & "/" & DateAdd(DateInterval.Day, -1, Date.Today).Day & "/" & DateAdd(DateInterval.Day, -1, Date.Today).Year & "#"
         ora11 = "Ora1>" & DateAdd(DateInterval.Hour, -1, (Date.Now)).Hour & ""
         min11 = "Min1>" & DateAdd(DateInterval.Minute, -1, (Date.Now)).Minute & ""
-        estore = "(Min1+(Ora1*60))>" & (Int(DateAdd(DateInterval.Minute, -1, (Date.Now)).Minute) + (Int(Date.Now().Hour) * 60)) & ""
+        estore = "(Min1+(Ora1*60))>" & (Int(DateAdd(DateInterval.Minute, -1, (Date.Now)).Minute) + (Int(DateAdd(DateInterval.Minute, -1, (Date.Now)).Hour) * 60)) & ""
         data2 = "Data1>#" & DateAdd(DateInterval.Day, 0, Date.Today).Month & "/" & DateAdd(DateInterval.Day, 0, Date.Today).Day & "/" & DateAdd(DateInterval.Day, 0, Date.Today).Year & "#"
 
         ' This counts active alarms dated today or later whose minute of day is past the previous
