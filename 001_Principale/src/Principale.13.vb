@@ -33,15 +33,15 @@ Partial Public Class Principale
 
     'DOWNLOAD DEI FILE DEL PROGRAMMA SMS (indirizzo nel file di configurazione)
     Private Sub downloadSMS1()
-        SMS001.DownloadFile(Configuration.ConfigurationManager.AppSettings("IndirizzoDownload") & "Sms_Pub.exe", Application.StartupPath & "\Sms_Pub.exe")
+        Scarica(SMS001, "Sms_Pub.exe")
     End Sub
 
     Private Sub downloadSMS2()
-        SMS002.DownloadFile(Configuration.ConfigurationManager.AppSettings("IndirizzoDownload") & "Sms_Pub.exe.config", Application.StartupPath & "\Sms_Pub.exe.config")
+        Scarica(SMS002, "Sms_Pub.exe.config")
     End Sub
 
     Private Sub downloadSMS3()
-        SMS003.DownloadFile(Configuration.ConfigurationManager.AppSettings("IndirizzoDownload") & "Dati_SMS.mdb", Application.StartupPath & "\Dati_SMS.mdb")
+        Scarica(SMS003, "Dati_SMS.mdb")
     End Sub
 
     ''' <summary>
@@ -251,31 +251,14 @@ Partial Public Class Principale
         SMSToolStripMenuItem.Enabled = (TextBoxSMS.Text = "1")
     End Sub
 
-    'SITUAZIONI VENDITE, come la Scheda Attività
-    Private Sub ToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem6.Click
-        If controlli() = 0 Then
-            Vendita.MdiParent = Me
-            Vendita.Show()
-        Else
-            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
-        End If
-        ReFunControlli = 0
-    End Sub
-
-    'DOWNLOAD IN BACKGROUND (indirizzo nel file di configurazione)
-    Private Sub Scarica(ByVal nome As String)
-        Dim client As New System.Net.WebClient
+    'UN FILE DEL PROGRAMMA SCARICATO ACCANTO ALL'ESEGUIBILE (indirizzo nel file di configurazione)
+    Private Sub Scarica(ByVal client As System.Net.WebClient, ByVal nome As String)
         client.DownloadFile(Configuration.ConfigurationManager.AppSettings("IndirizzoDownload") & nome, Application.StartupPath & "\" & nome)
     End Sub
 
-    'Vagg.txt segnala un nuovo programma di aggiornamento: LorviTia.exe
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        Scarica("LorviTia.exe")
-    End Sub
-
-    'LorviTia.exe manca
-    Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
-        Scarica("LorviTia.exe")
+    'LorviTia.exe: Vagg.txt segnala un nuovo programma di aggiornamento (1), oppure manca (2)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork, BackgroundWorker2.DoWork
+        Scarica(New System.Net.WebClient, "LorviTia.exe")
     End Sub
 
     'METEO: la pagina del meteo nel WebBrowser1, letta da WebBrowser1_DocumentCompleted

@@ -789,7 +789,7 @@ Partial Public Class Principale
 
     End Sub
 
-    Private Sub SchedaAttivitàToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SchedaAttivitàToolStripMenuItem.Click
+    Private Sub SchedaAttivitàToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SchedaAttivitàToolStripMenuItem.Click, ToolStripMenuItem6.Click
 
         If controlli() = 0 Then
 

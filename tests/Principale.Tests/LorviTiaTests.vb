@@ -26,18 +26,23 @@ Public Class LorviTiaTests
         IO.File.Delete(IO.Path.Combine(Folder, "ProvaAGG.exe"))
     End Sub
 
+    ' LorviTia as Principale starts it, until its message has been shown and its box has closed.
+    Private Shared Sub Aggiorna(messaggio As String)
+        Ui.Run(Sub()
+                   Dim f As New LorviTia.Form1
+                   f.Show()
+                   Assert.True(WaitUntil(Function() Shown(messaggio)))
+                   ' The worker's message box closes before the test thread ends.
+                   Assert.True(WaitUntil(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm")))
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub UpdateBacksUpDownloadsAndReplacesTheProgram()
         Dim url As String = Nothing
         Dim listener = Serve("NEW", url)
         Prepare(url)
-        Ui.Run(Sub()
-                   Dim f As New LorviTia.Form1
-                   f.Show()
-                   Assert.True(WaitUntil(Function() Shown("Aggiornamento Terminato")))
-                   ' The worker's message box closes before the test thread ends.
-                   Assert.True(WaitUntil(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm")))
-               End Sub)
+        Aggiorna("Aggiornamento Terminato")
         listener.Stop()
         Assert.Equal("NEW", IO.File.ReadAllText(IO.Path.Combine(Folder, "Prova.exe")))
         Dim backup = IO.Directory.GetFiles(IO.Path.Combine(Folder, "OLD"), "Prova*.exe").Single()
@@ -47,13 +52,7 @@ Public Class LorviTiaTests
     <Fact>
     Public Sub AnAddressThatDoesNotAnswerTakesTheProblemPath()
         Prepare("http://127.0.0.1:9/ProvaAGG.exe")
-        Ui.Run(Sub()
-                   Dim f As New LorviTia.Form1
-                   f.Show()
-                   Assert.True(WaitUntil(Function() Shown("Problema durante l'aggiornamento")))
-                   ' The worker's message box closes before the test thread ends.
-                   Assert.True(WaitUntil(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm")))
-               End Sub)
+        Aggiorna("Problema durante l'aggiornamento")
         Assert.Equal("OLD", IO.File.ReadAllText(IO.Path.Combine(Folder, "Prova.exe")))
     End Sub
 End Class
