@@ -32,13 +32,7 @@ Partial Public Class InsOrdinazione
     'PULISCE LA FORM PER LA PROSSIMA ORDINAZIONE
     Private Sub cancellatutto()
         DataGridView1.Rows.Clear()
-        For i As Integer = 0 To 3
-            DataGridView2.Rows(i).Cells(0).Value = "0,00"
-            DataGridView2.Rows(i).Cells(2).Value = "0,00"
-            DataGridView2.Rows(i).Cells(3).Value = "0,00"
-        Next
-        DataGridView3.Rows(0).Cells(0).Value = "0,00"
-        DataGridView3.Rows(0).Cells(1).Value = "0,00"
+        AzzeraTotali(DataGridView2, DataGridView3)
         For Each t As TextBox In New TextBox() {TextBox20, TextBox19, TextBox21, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox18, TextBox8, TextBox9, TextBox22, TextBox23, TextBox13}
             t.Text = ""
         Next

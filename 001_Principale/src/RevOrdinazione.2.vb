@@ -46,15 +46,9 @@ Partial Public Class RevOrdinazione
 
     Private Sub cancellafattura()
         DataGridView1.Rows.Clear()
-        For i As Integer = 0 To 3
-            ' Assumes DataGridView2 has at least four rows and DataGridView3 at least one;
-            ' otherwise the indexing throws. Values are comma-decimal text, not numbers.
-            DataGridView2.Rows(i).Cells(0).Value = "0,00"
-            DataGridView2.Rows(i).Cells(2).Value = "0,00"
-            DataGridView2.Rows(i).Cells(3).Value = "0,00"
-        Next
-        DataGridView3.Rows(0).Cells(0).Value = "0,00"
-        DataGridView3.Rows(0).Cells(1).Value = "0,00"
+        ' Assumes DataGridView2 has at least four rows and DataGridView3 at least one;
+        ' otherwise the indexing throws.
+        AzzeraTotali(DataGridView2, DataGridView3)
         cancelladaticliente()
         Button2.Visible = False
     End Sub

@@ -77,11 +77,7 @@ Partial Public Class RevOrdinazione
             Dim totale As Double = Math.Round(netto + netto * aliquota / 100, 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows.Add(dr(0).ToString, dr(1), dr(2).ToString, dr(3).ToString, dr(4), importo, aliquota, dr(6), totale, dr(7), dr(8))
             Dim riga As Integer = Math.Max(0, Array.IndexOf(aliquote, aliquota))
-            DataGridView2.Rows(riga).Cells(0).Value = DataGridView2.Rows(riga).Cells(0).Value + importo
-            DataGridView2.Rows(riga).Cells(2).Value = DataGridView2.Rows(riga).Cells(2).Value + CDbl(dr(6))
-            DataGridView2.Rows(riga).Cells(3).Value = DataGridView2.Rows(riga).Cells(3).Value + totale
-            DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + CDbl(dr(6))
-            DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + totale
+            SommaTotali(DataGridView2, DataGridView3, riga, importo, CDbl(dr(6)), totale)
         End While
         dr.Close()
         objConnection.Close()

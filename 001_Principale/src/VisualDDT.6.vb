@@ -5,13 +5,7 @@ Partial Public Class VisualDDT
 
     Private Sub cancellafattura()
         DataGridView1.Rows.Clear()
-        For i As Integer = 0 To 3
-            DataGridView2.Rows(i).Cells(0).Value = "0,00"
-            DataGridView2.Rows(i).Cells(2).Value = "0,00"
-            DataGridView2.Rows(i).Cells(3).Value = "0,00"
-        Next
-        DataGridView3.Rows(0).Cells(0).Value = "0,00"
-        DataGridView3.Rows(0).Cells(1).Value = "0,00"
+        AzzeraTotali(DataGridView2, DataGridView3)
         cancelladaticliente()
         Button2.Visible = False
     End Sub
@@ -51,11 +45,7 @@ Partial Public Class VisualDDT
             DataGridView1.Rows.Add(dr(0).ToString, dr(1).ToString, dr(2).ToString, dr(3).ToString, dr(4).ToString, imponibile, aliquota, dr(6).ToString, totale)
             Dim riga As Integer = Array.IndexOf(New Integer() {FIVA1, FIVA2, FIVA3, FIVA4}, CInt(aliquota))
             If riga < 0 Then riga = 0
-            DataGridView2.Rows(riga).Cells(0).Value = DataGridView2.Rows(riga).Cells(0).Value + imponibile
-            DataGridView2.Rows(riga).Cells(2).Value = DataGridView2.Rows(riga).Cells(2).Value + CDbl(dr(6))
-            DataGridView2.Rows(riga).Cells(3).Value = DataGridView2.Rows(riga).Cells(3).Value + totale
-            DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + CDbl(dr(6))
-            DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + totale
+            SommaTotali(DataGridView2, DataGridView3, riga, imponibile, CDbl(dr(6)), totale)
         End While
         dr.Close()
     End Sub
