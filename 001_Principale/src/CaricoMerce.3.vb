@@ -69,7 +69,28 @@ Partial Public Class CaricoMerce
         TextBox14.Text = GiacenzaMerce(objConnection, TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text, ComboBox1.Text)
     End Sub
 
+    'IL CODICE SCRITTO O CERCATO ("..."): LE SUE VARIANTI NELLA GRIGLIA E IL SECONDO PASSO
+    Private Sub cercacodice()
+        If CaricoDaMerce = 1 Then Exit Sub
+        Varianti(objConnection, DataGridView1, TextBox1.Text, TextBox2.Text)
+        If TextBox1.Text <> "" Or TextBox2.Text <> "" Then attivasecondostep()
+        provabottone()
+        calcolagiacenza()
+    End Sub
+
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        cercacodice()
+    End Sub
+
+    Private Sub TextBox13_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox13.TextChanged
+        provabottone()
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
+        cercacodice()
+    End Sub
+
     Private Function IDVariante() As Integer
-        Return Conta(objConnection, "SELECT ID FROM Merce WHERE (CODBAR=? OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text)
+        Return Conta(objConnection, "SELECT ID FROM Merce WHERE ((CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text)
     End Function
 End Class

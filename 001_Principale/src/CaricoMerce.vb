@@ -8,7 +8,7 @@ Partial Public Class CaricoMerce
     ''' Each method below opens this connection only if it is closed and closes it again at its end.
     ''' </summary>
     Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
-    Dim LUNGHEZZA As Integer
+    Dim LUNGHEZZA As Integer = 13
     ''' <summary>
     ''' Entry i holds the ID of the warehouse shown at index i in ComboBox1; it must hold at least
     ''' as many entries as Magazzino has rows.
@@ -334,6 +334,8 @@ errorHandler:
             ' Assigning Text fires this handler again; a code made only of spaces becomes empty
             ' and takes the branch below.
             TextBox2.Text = (TextBox2.Text).TrimStart(" "c)
+            If Conta(objConnection, "SELECT count(*) FROM Merce WHERE CODINT=?", TextBox2.Text) > 0 Then CaricoDaMerce = 1 : riempicampi2() : CaricoDaMerce = 0
+            cercacodice()
         Else
             If TextBox1.Text = "" Then
                 disattivasecondostep()

@@ -6,7 +6,7 @@ Module Giacenza
 
     Friend Function GiacenzaMerce(ByVal conn As OleDbConnection, ByVal codbar As String, ByVal codint As String, ByVal taglia As String, ByVal colore As String, ByVal magazzino As String) As Integer
         ' IDs start at 1: 0 is no row.
-        Dim merce As Integer = Conta(conn, "SELECT ID FROM Merce WHERE (CODBAR=? OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", codbar, codint, taglia, colore)
+        Dim merce As Integer = Conta(conn, "SELECT ID FROM Merce WHERE ((CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", codbar, codint, taglia, colore)
         Dim idMagazzino As Integer = Conta(conn, "SELECT ID FROM Magazzino WHERE Nome=?", magazzino)
         If merce = 0 Or idMagazzino = 0 Then Return 0
         Dim somma As String = "SELECT sum(Quantita) FROM Movimenti WHERE Merce=? AND Tipologia=? AND "
@@ -15,4 +15,15 @@ Module Giacenza
              + Conta(conn, somma & "Magazzino2=?", merce, "SPOSTAMENTO", idMagazzino) _
              - Conta(conn, somma & "Magazzino1=?", merce, "SPOSTAMENTO", idMagazzino)
     End Function
+
+    ' The variants (ID, size, colour) of an article by its barcode or internal code, into the grid.
+    Friend Sub Varianti(ByVal conn As OleDbConnection, ByVal griglia As DataGridView, ByVal codbar As String, ByVal codint As String)
+        griglia.Rows.Clear()
+        Dim dr As OleDbDataReader = Leggi(conn, "SELECT ID,Campo4,Campo3 FROM Merce WHERE (CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'') ORDER BY ID", codbar, codint)
+        While dr.Read()
+            griglia.Rows.Add(dr(0), dr(1).ToString, dr(2).ToString)
+        End While
+        dr.Close()
+        conn.Close()
+    End Sub
 End Module

@@ -6,7 +6,7 @@ Partial Public Class InsOrdinazione
     Private objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents Button2 As System.Windows.Forms.Button
-    Dim NumPagParziale As Integer
+    Dim NumPagParziale As Integer = 1
     Dim STARTC As Integer
     Dim ENDC As Integer
     Dim RIGHEfatte As Integer

@@ -195,6 +195,7 @@ L0:
         ' Columns 0, 1 and 2 of the current row are passed as ID, size and colour.
         TextBox15.Text = DataGridView1(0, DataGridView1.CurrentRow.Index).Value
         riempicampidaGriglia(CInt(DataGridView1(0, DataGridView1.CurrentRow.Index).Value), CStr(DataGridView1(1, DataGridView1.CurrentRow.Index).Value), CStr(DataGridView1(2, DataGridView1.CurrentRow.Index).Value))
+        provabottone()
     End Sub
 
     Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)

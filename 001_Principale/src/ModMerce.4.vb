@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 Partial Public Class ModMerce
     Inherits System.Windows.Forms.Form
 
-    Dim LUNGHEZZA As Integer
+    Dim LUNGHEZZA As Integer = 13
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
 
@@ -56,13 +56,10 @@ Partial Public Class ModMerce
 
     'LE VARIANTI (ID, taglia, colore) DEL CODICE A BARRE O INTERNO SCRITTO
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
-        DataGridView1.Rows.Clear()
-        Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,Campo4,Campo3 FROM Merce WHERE CODBAR=? OR (CODINT=? AND CODINT<>'') ORDER BY ID", TextBox1.Text, TextBox1.Text)
-        While dr.Read()
-            DataGridView1.Rows.Add(dr(0), dr(1).ToString, dr(2).ToString)
-        End While
-        dr.Close()
-        objConnection.Close()
+        Button3.Text = If(TextBox1.Text.Length = 12, "Stampa UPC", "Stampa EAN-13")
+        ' A row being loaded from the grid keeps the grid and the connection its reader is on.
+        If CaricoDaMerce = 1 Then Exit Sub
+        Varianti(objConnection, DataGridView1, TextBox1.Text, TextBox1.Text)
         provabottone()
     End Sub
 
@@ -76,6 +73,7 @@ Partial Public Class ModMerce
         caricamerce()
         caricaMateriale()
         If Val(TextBox13.Text) > 0 Then movimento()
+        TextBox13.Text = "0"
         calcolagiacenza()
         MsgBox("La merce è stata modificata.")
     End Sub

@@ -8,7 +8,7 @@ Partial Public Class RevOrdinazione
     Dim FIVA3 As Integer
     Dim FIVA1 As Integer, FIVA2 As Integer, FIVA4 As Integer
     Dim GIORNO As Integer
-    Dim NumPagParziale As Integer
+    Dim NumPagParziale As Integer = 1
     Dim STARTC As Integer
     Dim ENDC As Integer
     Dim RIGHEfatte As Integer

@@ -301,9 +301,9 @@ ErrorHandler:
         TextBox4.Text = objReader2(3).ToString
         TextBox5.Text = objReader2(4).ToString
         TextBox7.Text = objReader2(5).ToString
-        TextBox18.Text = objReader2(7).ToString
-        TextBox8.Text = objReader2(8).ToString
-        TextBox9.Text = objReader2(9).ToString
+        TextBox18.Text = objReader2(9).ToString
+        TextBox8.Text = objReader2(7).ToString
+        TextBox9.Text = objReader2(8).ToString
         TextBox22.Text = objReader2(10).ToString
         objReader2.Close()
 

@@ -43,9 +43,9 @@ Partial Public Class VisualDDT
             InsFattura.DataGridView1.Rows.Item(i).Cells(9).Value = DataGridView1.Rows.Item(i).Cells(4).Value
 
             j = 0
-            ' The combo text is compared with each rate in turn; if it matches none, j stays 0 and
-            ' the row's amounts go into the first VAT row.
-            Select Case InsFattura.ComboBox3.Text
+            ' The row's own rate is compared with each rate in turn; if it matches none, j stays 0
+            ' and the row's amounts go into the first VAT row.
+            Select Case DataGridView1.Rows.Item(i).Cells(6).Value
 
                 Case FIVA1
 
@@ -76,15 +76,15 @@ Partial Public Class VisualDDT
             End Select
             ' Totals build on what each cell already holds, so the per-rate and overall sums grow
             ' row by row.
-            InsFattura.DataGridView2.Rows(j).Cells(0).Value = (InsFattura.DataGridView2.Rows(j).Cells(0).Value + InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(5).Value) * (1)
-            InsFattura.DataGridView2.Rows(j).Cells(2).Value = InsFattura.DataGridView2.Rows(j).Cells(2).Value + InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * (1)
-            InsFattura.DataGridView2.Rows(j).Cells(3).Value = (InsFattura.DataGridView2.Rows(j).Cells(3).Value + InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value) * (1)
+            InsFattura.DataGridView2.Rows(j).Cells(0).Value = (InsFattura.DataGridView2.Rows(j).Cells(0).Value + InsFattura.DataGridView1.Rows(i).Cells(5).Value) * (1)
+            InsFattura.DataGridView2.Rows(j).Cells(2).Value = InsFattura.DataGridView2.Rows(j).Cells(2).Value + InsFattura.DataGridView1.Rows(i).Cells(7).Value * (1)
+            InsFattura.DataGridView2.Rows(j).Cells(3).Value = (InsFattura.DataGridView2.Rows(j).Cells(3).Value + InsFattura.DataGridView1.Rows(i).Cells(8).Value) * (1)
 
 
 
-            InsFattura.DataGridView3.Rows(0).Cells(0).Value = InsFattura.DataGridView3.Rows(0).Cells(0).Value + InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * (1)
+            InsFattura.DataGridView3.Rows(0).Cells(0).Value = InsFattura.DataGridView3.Rows(0).Cells(0).Value + InsFattura.DataGridView1.Rows(i).Cells(7).Value * (1)
 
-            InsFattura.DataGridView3.Rows(0).Cells(1).Value = InsFattura.DataGridView3.Rows(0).Cells(1).Value + InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value * (1)
+            InsFattura.DataGridView3.Rows(0).Cells(1).Value = InsFattura.DataGridView3.Rows(0).Cells(1).Value + InsFattura.DataGridView1.Rows(i).Cells(8).Value * (1)
 
 
 

@@ -7,7 +7,7 @@ Partial Public Class VisualDDT
     Dim CLIENTE() As Integer         'ID fornitore                                - tabella:Fornitori
     Dim NumeroRighe As Integer       'Stampa del DDT-> numero righe
     Dim NumPagine As Integer         'Stampa del DDT-> numero pagine
-    Dim NumPagParziale As Integer
+    Dim NumPagParziale As Integer = 1
     Dim STARTC As Integer
     Dim ENDC As Integer
     Dim RIGHEfatte As Integer

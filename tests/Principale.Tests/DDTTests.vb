@@ -5,6 +5,7 @@ Public Class DDTTests
         Sql("INSERT INTO DDT (ID,Numero,Anno,Mese,Giorno,Pagamento,ST,SIN,SIM,nota01) VALUES (1,1,2026,3,5,'Contanti','0','0','0','Nota A'),(2,2,2026,4,1,'Bonifico','0','0','0','Nota B')")
         Sql("INSERT INTO ClienteDDT (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES " &
             "(1,'Alfa Srl','Bianchi','Paolo','Verdi','3','20100','Milano','111','BNC','Italia','MI','R'),(2,'','Neri','Sara','Po','9','10100','Torino','','NRS','Italia','TO','CN')")
+        Sql("INSERT INTO DatiDDT (Nome,Via,N,CAP,Citta,Provincia,Piva,CF,Reg,Logo) VALUES ('Boutique Srl','Corso','1','00100','Roma','RM','123','BTQ','','')")
         Sql("INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22),(2,0,4,10,22)")
         Sql("INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE) VALUES " &
             "(1,'Maglia','pz',2,10,0.22,0,'M1'),(1,'Gonna','pz',1,30,0.22,5,'G1'),(2,'Sciarpa','pz',3,5,0.1,0,'S1'),(2,'Cappello','pz',1,8,0.04,0,'C1')")
@@ -26,6 +27,7 @@ Public Class DDTTests
                    Dim f = Forms.VisualDDT
                    Scegli(f, 3, 1)
                    Assert.Equal({"Alfa Srl", "Bianchi", "Paolo", "Verdi", "3", "20100", "Milano"}, {f.TextBox20.Text, f.TextBox19.Text, f.TextBox21.Text, f.TextBox4.Text, f.TextBox5.Text, f.TextBox7.Text, f.TextBox3.Text})
+                   Assert.Equal({"Italia", "111", "BNC"}, {f.TextBox18.Text, f.TextBox8.Text, f.TextBox9.Text})
                    Assert.Equal("Contanti", f.ComboBox4.Text)
                    Assert.Equal({"Vendita", "Franco", "Sede", "Vettore"}, {f.TextBox23.Text, f.TextBox26.Text, f.TextBox25.Text, f.TextBox24.Text})
                    Assert.Equal({"Maglia", "Gonna"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)))
@@ -44,8 +46,11 @@ Public Class DDTTests
                    Assert.True(fattura.Visible)
                    Assert.Equal("Neri", fattura.TextBox19.Text)
                    Assert.Equal(2, fattura.DataGridView1.Rows.Count)
+                   ' Totals by rate: 4% and 10% rows, then the whole.
+                   Assert.Equal({8.0, 15.0}, {CDbl(fattura.DataGridView2.Rows(1).Cells(0).Value), CDbl(fattura.DataGridView2.Rows(2).Cells(0).Value)})
+                   Assert.Equal(24.82, CDbl(fattura.DataGridView3.Rows(0).Cells(1).Value), 2)
                End Sub)
         Assert.True(Shown("Anteprima"))
-        Assert.True(pagine > 0)
+        Assert.Equal(1, pagine)
     End Sub
 End Class

@@ -6,8 +6,8 @@ Public Class MerceTests
         Sql("INSERT INTO Fornitori (RagioneSociale) VALUES ('Tessuti Srl')")
     End Sub
 
-    Private Shared Sub Carica(f As Global.Principale.CaricoMerce, taglia As String, quantita As String, Optional colore As String = "Rosso")
-        f.TextBox1.Text = "800000000012"
+    Private Shared Sub Carica(f As Global.Principale.CaricoMerce, taglia As String, quantita As String, Optional colore As String = "Rosso", Optional codice As String = "800000000012")
+        f.TextBox1.Text = codice
         f.TextBox3.Text = "Maglia"
         f.TextBox5.Text = colore
         f.TextBox6.Text = taglia
@@ -49,9 +49,93 @@ Public Class MerceTests
                    f.TextBox9.Text = "19,90"
                    f.Button1.PerformClick()
                    f.Button3.PerformClick()
-                   Assert.True(Forms.CodBarCreator.Visible)
+                   Assert.True(Forms.CodBarCreatorUPC.Visible)
                End Sub)
         Assert.Equal("19,90", Sql("SELECT Campo7 FROM Merce WHERE Campo4='L'")(0)(0))
+        Assert.Equal("25,00", Sql("SELECT Campo7 FROM Merce WHERE Campo4='M'")(0)(0))
+    End Sub
+
+    ' Carico Merce by internal code: two such articles of the same size and colour keep their own
+    ' rows and stock; typing a code again fills the fields and loads onto that article.
+    <Fact>
+    Public Sub LoadByInternalCodeOntoTheRightArticle()
+        Input()
+        Ui.Run(Sub()
+                   Avvia().CaricoToolStripMenuItem.PerformClick()
+                   Dim f = Forms.CaricoMerce
+                   For Each codice In {"INT1", "INT2"}
+                       f.RadioButton2.Checked = True
+                       f.TextBox2.Text = codice
+                       f.TextBox3.Text = "Giacca " & codice
+                       f.TextBox5.Text = "Blu"
+                       f.TextBox6.Text = "M"
+                       f.TextBox4.Text = "10,00"
+                       f.TextBox9.Text = "30,00"
+                       f.TextBox13.Text = "2"
+                       f.Button1.PerformClick()
+                   Next
+                   f.RadioButton2.Checked = True
+                   f.TextBox2.Text = "INT1"
+                   Assert.Equal("Giacca INT1", f.TextBox3.Text)
+                   Assert.True(f.TextBox3.Enabled)
+                   Assert.Equal(1, f.DataGridView1.Rows.Count)
+                   f.TextBox13.Text = "4"
+                   Assert.True(f.Button1.Enabled)
+                   f.Button1.PerformClick()
+               End Sub)
+        Dim merce = Sql("SELECT ID, CODINT FROM Merce ORDER BY ID")
+        Assert.Equal({"INT1", "INT2"}, merce.Select(Function(r) CStr(r(1))))
+        Assert.Equal(6L, Sql("SELECT sum(Quantita) FROM Movimenti WHERE Merce=?", merce(0)(0))(0)(0))
+        Assert.Equal(2L, Sql("SELECT sum(Quantita) FROM Movimenti WHERE Merce=?", merce(1)(0))(0)(0))
+        Assert.Equal(2L, Sql("SELECT count(*) FROM Materiale")(0)(0))
+    End Sub
+
+    ' Carico Merce of an existing article by its barcode: its variant chosen in the grid.
+    ' Modifica Merce of an article without barcode, after another one: its own values are saved
+    ' once; the quantity is not repeated by the next save.
+    <Fact>
+    Public Sub ChooseAVariantOfAnExistingArticleThenModifyOneWithoutBarcode()
+        Input()
+        Ui.Run(Sub()
+                   Avvia().CaricoToolStripMenuItem.PerformClick()
+                   Dim f = Forms.CaricoMerce
+                   Carica(f, "M", "5", codice:="8000000000012")
+                   Carica(f, "L", "3", codice:="8000000000012")
+                   f.RadioButton2.Checked = True
+                   f.TextBox2.Text = "SENZA"
+                   f.TextBox3.Text = "Sciarpa"
+                   f.TextBox5.Text = "Verde"
+                   f.TextBox6.Text = "U"
+                   f.TextBox13.Text = "1"
+                   f.Button1.PerformClick()
+                   f.RadioButton1.Checked = True
+                   f.TextBox1.Text = "8000000000012"
+                   Assert.Equal(2, f.DataGridView1.Rows.Count)
+                   Clicca(f.DataGridView1, 0)
+                   Assert.Equal("M", f.TextBox6.Text)
+                   f.TextBox13.Text = "7"
+                   f.Button1.PerformClick()
+
+                   Forms.Principale.ModificaMerceToolStripMenuItem.PerformClick()
+                   Dim m = Forms.ModMerce
+                   m.TextBox1.Text = "8000000000012"
+                   Clicca(m.DataGridView1, 0)
+                   Assert.Equal("Stampa EAN-13", m.Button3.Text)
+                   m.TextBox1.Text = "SENZA"
+                   Clicca(m.DataGridView1, 0)
+                   Assert.Equal({"Sciarpa", "U"}, {m.TextBox3.Text, m.TextBox6.Text})
+                   m.TextBox9.Text = "15,00"
+                   m.Button1.PerformClick()
+                   m.TextBox1.Text = "8000000000012"
+                   Clicca(m.DataGridView1, 0)
+                   m.TextBox13.Text = "2"
+                   m.Button1.PerformClick()
+                   m.Button1.PerformClick()
+               End Sub)
+        Assert.False(Shown("Unexpected error"))
+        Assert.Equal(3L, Sql("SELECT count(*) FROM Merce")(0)(0))
+        Assert.Equal({14L, 3L}, Sql("SELECT sum(Quantita) FROM Movimenti GROUP BY Merce ORDER BY Merce LIMIT 2").Select(Function(r) CLng(r(0))))
+        Assert.Equal({"Sciarpa", "15,00"}, Sql("SELECT Campo1,Campo7 FROM Merce WHERE CODINT='SENZA'")(0).Select(Function(v) CStr(v)))
         Assert.Equal("25,00", Sql("SELECT Campo7 FROM Merce WHERE Campo4='M'")(0)(0))
     End Sub
 
