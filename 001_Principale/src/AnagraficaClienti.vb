@@ -15,6 +15,9 @@ Public Class AnagraficaClienti
         DataGridView1.Columns.Add("Nome", "Nome")
         Controls.Add(DataGridView1)
         Controls.Add(Button1)
+        ' A binding context of its own: the card's opening, which makes the main window's, does not
+        ' rebind the list and move its current row back to the first before the card reads it.
+        BindingContext = New BindingContext
     End Sub
 
     'ELENCO CLIENTI

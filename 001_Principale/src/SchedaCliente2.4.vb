@@ -25,8 +25,8 @@ Partial Public Class SchedaCliente2
         dr.Close()
         Dim dr2 As OleDbDataReader = Leggi(objConnection, "SELECT Codice FROM TessereFidelity WHERE IDCliente=?", CStr(ID))
         If dr2.Read() Then
-            TextBox17.Text = dr2(0).ToString
             TESSERA = 1
+            TextBox17.Text = dr2(0).ToString
             Label36.ForeColor = Color.Black
         Else
             TESSERA = 0
@@ -82,8 +82,8 @@ Partial Public Class SchedaCliente2
         dr.Close()
         objConnection.Close()
         attivacampi()
-        CheckBox1.Visible = True
-        TextBox12.Visible = True
+        CheckBox1.Visible = CheckBox1.Checked
+        TextBox12.Visible = CheckBox1.Checked
     End Sub
 
     Private Sub cancellacampi()

@@ -57,14 +57,17 @@ Partial Class SchedaCliente2
         TextBox26 = Campo(Me, "Note", New TextBox With {.Multiline = True, .Height = 50}, 0, 15, 630)
         Button5 = Campo(Me, "", New Button With {.Text = "Nuovo"}, 0, 17, 90)
         Button9 = Campo(Me, "", New Button With {.Text = "Salva nuovo", .Enabled = False}, 0, 17, 90)
-        Button9.Left = 210
+        Button9.Left = 120
         Button8 = Campo(Me, "", New Button With {.Text = "Modifica", .Enabled = False}, 1, 17, 90)
+        Button8.Left = 230
         Button7 = Campo(Me, "", New Button With {.Text = "Duplica", .Enabled = False}, 1, 17, 90)
-        Button7.Left = 460
+        Button7.Left = 340
         Button6 = Campo(Me, "", New Button With {.Text = "Fatto", .Enabled = False}, 2, 17, 90)
+        Button6.Left = 450
         Button3 = Campo(Me, "", New Button With {.Text = "Elimina", .Enabled = False}, 2, 17, 90)
-        Button3.Left = 710
+        Button3.Left = 560
         Button1 = Campo(Me, "", New Button With {.Text = "Pulisci"}, 3, 17, 90)
+        Button1.Left = 670
         PrintDocument1 = New System.Drawing.Printing.PrintDocument
         PrintPreviewDialog1 = New PrintPreviewDialog With {.Document = PrintDocument1}
     End Sub

@@ -28,7 +28,10 @@ Public Class SchedaClienteTests
         Input()
         Ui.Run(Sub()
                    Avvia()
-                   Dim f = Apri(0)
+                   Dim f = Apri(1)
+                   Assert.Equal("Verdi", f.TextBox2.Text)
+                   f.Close()
+                   f = Apri(0)
                    Assert.Equal({"Bianchi", "Anna", "Via Po 1", "333"}, {f.TextBox2.Text, f.TextBox3.Text, f.TextBox31.Text, f.TextBox33.Text})
                    Assert.Equal("Privacy: consenso dato", f.Label21.Text)
                    Appuntamento(f, "Prova abito", 3)
@@ -74,5 +77,32 @@ Public Class SchedaClienteTests
         Assert.Equal("1", Sql("SELECT IDCliente FROM TessereFidelity WHERE Codice='CARD001'")(0)(0))
         Assert.Equal("0112", Sql("SELECT Telefono FROM Anagrafica WHERE ID=1")(0)(0))
         Assert.True(Shown("Il Contatto è stato eliminato."))
+    End Sub
+
+    ' Gestione > Scadenzario: the day's appointment opens its customer's card; a not-done
+    ' appointment duplicated stays not done; a customer's card can't be registered twice.
+    <Fact>
+    Public Sub CardFromTheScheduleDuplicateAndLoyaltyCard()
+        Input()
+        Sql("INSERT INTO Scadenzario (Data,Orario,Campo1,Cliente,Fatto) VALUES (?,10,'Prova','2','')", Today.ToString("yyyy-MM-dd HH:mm:ss"))
+        Sql("INSERT INTO TessereFidelity (Codice,IDCliente) VALUES ('CARD9','2')")
+        Ui.Run(Sub()
+                   Avvia().ScadenzarioToolStripMenuItem.PerformClick()
+                   Dim s = Forms.Scadenzario
+                   Assert.Equal(1, s.DataGridView1.Rows.Count)
+                   s.Button1.PerformClick()
+                   Dim f = Forms.SchedaCliente2
+                   Assert.Equal({"Verdi", "CARD9"}, {f.TextBox2.Text, f.TextBox17.Text})
+                   Assert.False(f.Button41.Enabled)
+                   Dim pulsanti = {f.Button5, f.Button9, f.Button8, f.Button7, f.Button6, f.Button3, f.Button1}
+                   Assert.All(pulsanti, Sub(b) Assert.Equal(1, pulsanti.Where(Function(c) c.Bounds.IntersectsWith(b.Bounds)).Count))
+                   Clicca(f.DataGridView4, 0)
+                   Assert.False(f.CheckBox1.Visible)
+                   f.Button7.PerformClick()
+                   f.Close()
+                   Assert.Equal(2, s.DataGridView1.Rows.Count)
+               End Sub)
+        Assert.Equal({"", ""}, Sql("SELECT Fatto FROM Scadenzario").Select(Function(r) r(0).ToString))
+        Assert.Equal(1L, Sql("SELECT count(*) FROM TessereFidelity")(0)(0))
     End Sub
 End Class
