@@ -78,6 +78,11 @@ Partial Public Class Principale
     'AGGIORNAMENTO DEL SOFTWARE: il programma di aggiornamento (scaricato se manca), poi LorviTia
     Private Sub AggiornamentoSoftwareToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AggiornamentoSoftwareToolStripMenuItem.Click
         AggiornamentoPerAggiornamenti()
+        ' While LorviTia.exe is being downloaded, AutoAGG waits for the download to end.
+        If Not BackgroundWorker2.IsBusy Then AutoAGG()
+    End Sub
+
+    Private Sub BackgroundWorker2_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
         AutoAGG()
     End Sub
 
@@ -241,7 +246,7 @@ Partial Public Class Principale
     'INVIO SMS: i file del programma SMS (scaricati se mancano), poi il programma
     Private Sub SMSToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SMSToolStripMenuItem.Click
         If ControllaFileSMS() = True And File.Exists(Application.StartupPath & "\Sms_Pub.exe") Then
-            Process.Start(Application.StartupPath & "\Sms_Pub.exe")
+            Process.Start(Path.Combine(Application.StartupPath, "Sms_Pub.exe"))
         Else
             MsgBox("Impossibile trovare il file Sms_Pub.exe", MsgBoxStyle.Critical)
         End If
@@ -252,8 +257,12 @@ Partial Public Class Principale
     End Sub
 
     'UN FILE DEL PROGRAMMA SCARICATO ACCANTO ALL'ESEGUIBILE (indirizzo nel file di configurazione)
+    ' Downloaded beside it first, so that a failed download leaves the file that was there.
     Private Sub Scarica(ByVal client As System.Net.WebClient, ByVal nome As String)
-        client.DownloadFile(Configuration.ConfigurationManager.AppSettings("IndirizzoDownload") & nome, Application.StartupPath & "\" & nome)
+        Dim destinazione As String = Application.StartupPath & "\" & nome
+        client.DownloadFile(Configuration.ConfigurationManager.AppSettings("IndirizzoDownload") & nome, destinazione & ".download")
+        If File.Exists(destinazione) Then File.Delete(destinazione)
+        File.Move(destinazione & ".download", destinazione)
     End Sub
 
     'LorviTia.exe: Vagg.txt segnala un nuovo programma di aggiornamento (1), oppure manca (2)

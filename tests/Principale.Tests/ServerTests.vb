@@ -44,12 +44,61 @@ Public Class ServerTests
         Finally
             IO.File.WriteAllText(IO.Path.Combine(Web, "V.txt"), "1000014" & vbCrLf)
             IO.File.Delete(IO.Path.Combine(Web, "Nuovo.exe"))
-            For Each p In Process.GetProcesses()
-                Try
-                    If p.ProcessName.StartsWith("mono") AndAlso p.Id <> Process.GetCurrentProcess().Id AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("LorviTia.exe") Then p.Kill()
-                Catch
-                End Try
-            Next
+            FermaLorviTia()
+        End Try
+    End Sub
+
+    ' The LorviTia that the program started, stopped at the end of its test.
+    Private Shared Sub FermaLorviTia()
+        For Each p In Process.GetProcesses()
+            Try
+                If p.ProcessName.StartsWith("mono") AndAlso p.Id <> Process.GetCurrentProcess().Id AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("LorviTia.exe") Then p.Kill()
+            Catch
+            End Try
+        Next
+    End Sub
+
+    ' Aggiorna Software with LorviTia.exe missing: it is downloaded from the stand-in, then started.
+    <Fact>
+    Public Sub AMissingUpdaterIsDownloadedThenStarted()
+        DopoPrimoAvvio()
+        Sql("UPDATE TABAGG SET URL='http://127.0.0.1:9/ProvaAGG.exe' WHERE ID=0")
+        Dim updater = IO.Path.Combine(Folder, "LorviTia.exe")
+        Dim originale = IO.File.ReadAllBytes(updater)
+        IO.File.Delete(updater)
+        Try
+            Ui.Run(Sub()
+                       Dim p = Avvia()
+                       p.AggiornamentoSoftwareToolStripMenuItem.PerformClick()
+                       Assert.True(WaitUntil(Function() p.IsDisposed, 30))
+                   End Sub)
+            Assert.False(Shown("non è stato installato"))
+            Assert.Equal(originale, IO.File.ReadAllBytes(updater))
+        Finally
+            FermaLorviTia()
+            IO.File.WriteAllBytes(updater, originale)
+        End Try
+    End Sub
+
+    ' Vagg.txt announces a newer updater that the download address does not serve: the
+    ' LorviTia.exe that was there stays.
+    <Fact>
+    Public Sub AFailedUpdaterDownloadKeepsTheOldOne()
+        DopoPrimoAvvio()
+        Dim updater = IO.Path.Combine(Folder, "LorviTia.exe")
+        Dim originale = IO.File.ReadAllBytes(updater)
+        IO.File.Move(IO.Path.Combine(Web, "LorviTia.exe"), IO.Path.Combine(Web, "LorviTia.exe.off"))
+        IO.File.WriteAllText(IO.Path.Combine(Web, "Vagg.txt"), "5" & vbCrLf)
+        Try
+            Ui.Run(Sub()
+                       Dim p = Avvia()
+                       Assert.True(WaitUntil(Function() Not p.BackgroundWorker1.IsBusy))
+                   End Sub)
+            Assert.Equal(originale, IO.File.ReadAllBytes(updater))
+        Finally
+            IO.File.Move(IO.Path.Combine(Web, "LorviTia.exe.off"), IO.Path.Combine(Web, "LorviTia.exe"))
+            IO.File.WriteAllText(IO.Path.Combine(Web, "Vagg.txt"), "0" & vbCrLf)
+            IO.File.WriteAllBytes(updater, originale)
         End Try
     End Sub
 

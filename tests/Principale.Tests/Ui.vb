@@ -19,6 +19,11 @@ Friend Module Ui
         ' Message boxes may come from any thread (LorviTia's worker): a thread timer answers them.
         Dim risposte As New Threading.Timer(Sub() CloseMessageBoxes(), Nothing, 200, 200)
         Dim t As New Thread(Sub()
+                                ' Mono posts a BackgroundWorker's completion through one control made on the first
+                                ' UI thread; the program has one, each test a thread of its own: this test's control.
+                                Dim invio As New Control
+                                invio.CreateControl()
+                                GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, invio)
                                 ' Print previews are this thread's: a WinForms timer, which ticks inside modal loops.
                                 Dim watcher As New Windows.Forms.Timer With {.Interval = 200}
                                 AddHandler watcher.Tick, AddressOf ClosePreviews
