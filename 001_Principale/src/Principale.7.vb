@@ -211,26 +211,6 @@ Partial Public Class Principale
         End If
 
         If NumUtentiAttivi = 1 Then
-            '***Abilitazione dei Menu in base all'utente inserito***
-            ClientiToolStripMenuItem.Enabled = True
-            MerceToolStripMenuItem.Enabled = True
-            MagazzinoToolStripMenuItem.Enabled = True
-            OrdinazioniToolStripMenuItem.Enabled = True
-            FatturazioneToolStripMenuItem1.Enabled = True
-            DatiInterniToolStripMenuItem.Enabled = True
-            ToolStripMenuItem54.Enabled = True
-            ToolStripMenuItem46.Enabled = True
-
-            ToolStripMenuItem48.Enabled = True
-            ToolStripMenuItem49.Enabled = True
-            ToolStripMenuItem50.Enabled = True
-            ToolStripMenuItem51.Enabled = True
-            ToolStripMenuItem52.Enabled = True
-            ToolStripMenuItem53.Enabled = True
-            ToolStripMenuItem57.Enabled = True
-            ElencoUtentiToolStripMenuItem.Enabled = True
-            ToolStripMenuItem47.Enabled = False
-            TextBox1.Text = "Amministratore"
             Dim NomeUtente As String
             Dim cmdNomeUtente As OleDbCommand
             Dim drNomeUtente As OleDbDataReader
@@ -242,7 +222,7 @@ Partial Public Class Principale
             drNomeUtente.Read()
             NomeUtente = drNomeUtente(0)
             drNomeUtente.Close()
-            TextBox6.Text = NomeUtente
+            AvviaUtente(NomeUtente, "Amministratore")
 
             comando = "SELECT count(*) FROM Utente WHERE Attivo='NO'"
             Dim cmdUtenteDisattivato As OleDbCommand
@@ -256,26 +236,6 @@ Partial Public Class Principale
             If NumUtentiAttivi > 0 Then
                 ToolStripMenuItem52.Enabled = True
             End If
-
-            'Inserimento Operazione Utente Amministratore
-            Dim cnndatabase As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
-            If cnndatabase.State = ConnectionState.Closed Then
-                cnndatabase.Open()
-            End If
-            Dim cmdSaveOperazioni As OleDbCommand
-            Dim da1 As OleDbDataAdapter
-            Dim testo As String = TextBox6.Text
-            ' Quotes are doubled because the name is placed inside an SQL string literal.
-            testo = testo.Replace("'", "''")
-
-            ' Date and time are written as text. Now.Date is formatted by the current culture, and
-            ' minutes are not zero-padded, so 9:05 is stored as "9:5".
-            comando = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','L''Utente Amministratore ha avviato il Software','" & testo & "');"
-
-            cmdSaveOperazioni = New OleDbCommand(comando, cnndatabase)
-            da1 = cmdSaveOperazioni.ExecuteScalar
-
-            If cnndatabase.State = ConnectionState.Open Then cnndatabase.Close()
         Else
             If NumUtentiAttivi > 1 Then
                 '***Disabilitazione dei Menu in base all'utente inserito***
@@ -301,6 +261,55 @@ Partial Public Class Principale
             End If
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The user who starts the software, the only active one (ControlloUtenti) or the one chosen
+    ''' in SelUtente: every menu on, name and role shown, the start logged in Operazioni.
+    ''' </summary>
+    Friend Sub AvviaUtente(ByVal NomeUtente As String, ByVal Ruolo As String)
+        Dim comando As String
+        '***Abilitazione dei Menu in base all'utente inserito***
+        ClientiToolStripMenuItem.Enabled = True
+        MerceToolStripMenuItem.Enabled = True
+        MagazzinoToolStripMenuItem.Enabled = True
+        OrdinazioniToolStripMenuItem.Enabled = True
+        FatturazioneToolStripMenuItem1.Enabled = True
+        DatiInterniToolStripMenuItem.Enabled = True
+        ToolStripMenuItem54.Enabled = True
+        ToolStripMenuItem46.Enabled = True
+
+        ToolStripMenuItem48.Enabled = True
+        ToolStripMenuItem49.Enabled = True
+        ToolStripMenuItem50.Enabled = True
+        ToolStripMenuItem51.Enabled = True
+        ToolStripMenuItem52.Enabled = True
+        ToolStripMenuItem53.Enabled = True
+        ToolStripMenuItem57.Enabled = True
+        ElencoUtentiToolStripMenuItem.Enabled = True
+        ToolStripMenuItem47.Enabled = False
+        TextBox1.Text = Ruolo
+        TextBox6.Text = NomeUtente
+
+        'Inserimento Operazione Utente Amministratore
+        Dim cnndatabase As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+        If cnndatabase.State = ConnectionState.Closed Then
+            cnndatabase.Open()
+        End If
+        Dim cmdSaveOperazioni As OleDbCommand
+        Dim da1 As OleDbDataAdapter
+        Dim testo As String = TextBox6.Text
+        ' Quotes are doubled because the name is placed inside an SQL string literal.
+        testo = testo.Replace("'", "''")
+
+        ' Date and time are written as text. Now.Date is formatted by the current culture, and
+        ' minutes are not zero-padded, so 9:05 is stored as "9:5".
+        comando = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','L''Utente Amministratore ha avviato il Software','" & testo & "');"
+
+        cmdSaveOperazioni = New OleDbCommand(comando, cnndatabase)
+        da1 = cmdSaveOperazioni.ExecuteScalar
+
+        If cnndatabase.State = ConnectionState.Open Then cnndatabase.Close()
     End Sub
 
     ''' <summary>

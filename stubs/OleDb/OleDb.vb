@@ -48,7 +48,9 @@ Namespace Global.System.Data.OleDb
             If Not Registered OrElse Not Global.System.IO.File.Exists(FilePath) Then
                 Throw New InvalidOperationException("Could not find file '" & FilePath & "'.")
             End If
-            Sqlite = New SqliteConnection("Data Source=" & FilePath & ";Version=3")
+            ' WAL as the schema sets it (Mono.Data.Sqlite would set Delete): a reader left open on one
+            ' connection does not block another's writes, as in Jet.
+            Sqlite = New SqliteConnection("Data Source=" & FilePath & ";Version=3;Journal Mode=WAL")
             Sqlite.Open()
             Triggers.Clear()
             Using c As New SqliteCommand("PRAGMA busy_timeout=30000;", Sqlite)

@@ -5,10 +5,13 @@ Public Class PrincipaleTests
         DopoPrimoAvvio()
         Ui.Run(Sub()
                    Dim p = Avvia()
+                   ' About open (its reader left open) does not hold up the checks of the next menus.
+                   p.ToolStripMenuItem56.PerformClick()
+                   Dim inizio = Now
                    p.ElencoUtentiToolStripMenuItem.PerformClick()
                    p.OpzioniStrategieToolStripMenuItem.PerformClick()
                    p.ToolStripMenuItem6.PerformClick()
-                   p.ToolStripMenuItem56.PerformClick()
+                   Assert.True(Now < inizio.AddSeconds(10))
                    Assert.True(Forms.ElencoUtenti.Visible)
                    Assert.True(Forms.OpzioniStrategie.Visible)
                    Assert.True(Forms.Vendita.Visible)

@@ -73,15 +73,44 @@ Public Class StartBranchTests
         Assert.Equal(-1L, Sql("SELECT Licenza FROM DatiSoftware")(0)(0))
     End Sub
 
+    ' Several active users: the chosen one logs in with the password; a wrong one is refused.
     <Fact>
     Public Sub MoreThanOneActiveUserAsksWhoIsWorking()
         DopoPrimoAvvio()
         Sql("INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Attivo) VALUES ('anna','-','y','Dipendente','SI')")
         Ui.Run(Sub()
                    Dim p = Avvia()
-                   Assert.True(Forms.SelUtente.Visible)
+                   Dim s = Forms.SelUtente
+                   Assert.True(s.Visible)
                    Assert.False(p.MerceToolStripMenuItem.Enabled)
+                   s.ComboBox1.SelectedItem = "anna"
+                   s.TextBox1.Text = "x"
+                   s.Button1.PerformClick()
+                   Assert.True(Shown("Password errata."))
+                   Assert.False(p.MerceToolStripMenuItem.Enabled)
+                   s.TextBox1.Text = "y"
+                   s.Button1.PerformClick()
+                   Assert.False(s.Visible)
+                   Assert.True(p.MerceToolStripMenuItem.Enabled)
+                   Assert.Equal({"anna", "Dipendente"}, {p.TextBox6.Text, p.TextBox1.Text})
                End Sub)
+        Assert.Equal(1L, Sql("SELECT count(*) FROM Operazioni WHERE Utente='anna' AND Testo LIKE '%avviato il Software'")(0)(0))
+    End Sub
+
+    ' A custom background chosen before (Table19 'Sfondo', Sfondo.png) shows at the start.
+    <Fact>
+    Public Sub TheCustomBackgroundShowsAtTheStart()
+        DopoPrimoAvvio()
+        Sql("DELETE FROM Table19 WHERE CODICE='Sfondo'")
+        Sql("INSERT INTO Table19 (CODICE,CampoA1,CampoA2) VALUES ('Sfondo','SfondoPersonalizzato','png')")
+        Using b As New Bitmap(40, 30)
+            b.Save(IO.Path.Combine(Folder, "Sfondo.png"), Imaging.ImageFormat.Png)
+        End Using
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   Assert.Equal(New Size(40, 30), p.BackgroundImage.Size)
+               End Sub)
+        Assert.False(Shown("Unexpected error"))
     End Sub
 
     <Fact>

@@ -124,7 +124,7 @@ Friend Module Ui
     ' Input rows written into the database directly, as a try would.
     Public Function Sql(text As String, ParamArray values() As Object) As List(Of Object())
         Dim rows As New List(Of Object())
-        Using c As New SqliteConnection("Data Source=" & IO.Path.Combine(Folder, "Database.mdb") & ";Version=3")
+        Using c As New SqliteConnection("Data Source=" & IO.Path.Combine(Folder, "Database.mdb") & ";Version=3;Journal Mode=WAL")
             c.Open()
             Using cmd As New SqliteCommand(text, c)
                 For Each v In values
