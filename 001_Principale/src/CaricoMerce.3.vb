@@ -91,6 +91,6 @@ Partial Public Class CaricoMerce
     End Sub
 
     Private Function IDVariante() As Integer
-        Return Conta(objConnection, "SELECT ID FROM Merce WHERE ((CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text)
+        Return Giacenza.IDVariante(objConnection, TextBox1.Text, TextBox2.Text, TextBox6.Text, TextBox5.Text)
     End Function
 End Class

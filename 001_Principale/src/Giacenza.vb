@@ -5,8 +5,7 @@ Imports System.Data.OleDb
 Module Giacenza
 
     Friend Function GiacenzaMerce(ByVal conn As OleDbConnection, ByVal codbar As String, ByVal codint As String, ByVal taglia As String, ByVal colore As String, ByVal magazzino As String) As Integer
-        ' IDs start at 1: 0 is no row.
-        Dim merce As Integer = Conta(conn, "SELECT ID FROM Merce WHERE ((CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", codbar, codint, taglia, colore)
+        Dim merce As Integer = IDVariante(conn, codbar, codint, taglia, colore)
         Dim idMagazzino As Integer = Conta(conn, "SELECT ID FROM Magazzino WHERE Nome=?", magazzino)
         If merce = 0 Or idMagazzino = 0 Then Return 0
         Dim somma As String = "SELECT sum(Quantita) FROM Movimenti WHERE Merce=? AND Tipologia=? AND "
@@ -14,6 +13,11 @@ Module Giacenza
              - Conta(conn, somma & "Magazzino2=?", merce, "SCARICO", idMagazzino) _
              + Conta(conn, somma & "Magazzino2=?", merce, "SPOSTAMENTO", idMagazzino) _
              - Conta(conn, somma & "Magazzino1=?", merce, "SPOSTAMENTO", idMagazzino)
+    End Function
+
+    ' The Merce row of one variant, by a code that is not empty; IDs start at 1: 0 is no row.
+    Friend Function IDVariante(ByVal conn As OleDbConnection, ByVal codbar As String, ByVal codint As String, ByVal taglia As String, ByVal colore As String) As Integer
+        Return Conta(conn, "SELECT ID FROM Merce WHERE ((CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'')) AND Campo4=? AND Campo3=?", codbar, codint, taglia, colore)
     End Function
 
     ' The variants (ID, size, colour) of an article by its barcode or internal code, into the grid.
