@@ -52,7 +52,7 @@ Partial Public Class CaricoMerce
     'MOVIMENTO DI CARICO NEL MAGAZZINO SCELTO
     Private Sub movimento()
         Dim magazzino As Integer = Conta(objConnection, "SELECT ID FROM Magazzino WHERE Nome=?", ComboBox1.Text)
-        Esegui(objConnection, "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (?,?,'CARICO',?,?,?)", IDVariante(), DateTimePicker1.Value.Date, CInt(TextBox13.Text), magazzino, magazzino)
+        Esegui(objConnection, "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (?,?,'CARICO',?,?,?)", IDVariante(), DateTimePicker1.Value.Date, CInt(If(TextBox13.Text = "", "0", TextBox13.Text)), magazzino, magazzino)
         Esegui(objConnection, "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", Today, Now.Hour & ":" & Now.Minute, "Movimento CARICO merce: " & TextBox1.Text & "  Q.tà " & TextBox13.Text & "  Data " & DateTimePicker1.Value & " Magazzino: " & ComboBox1.Text, Principale.TextBox6.Text)
     End Sub
 
@@ -79,6 +79,13 @@ Partial Public Class CaricoMerce
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        cercacodice()
+    End Sub
+
+    'IL CODICE INTERNO FINITO DI SCRIVERE (lasciando la casella): L'ARTICOLO CHE LO HA E LE SUE VARIANTI
+    Private Sub TextBox2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox2.Leave
+        If TextBox2.Text = "" Then Exit Sub
+        If Conta(objConnection, "SELECT count(*) FROM Merce WHERE CODINT=?", TextBox2.Text) > 0 Then CaricoDaMerce = 1 : riempicampi2() : CaricoDaMerce = 0
         cercacodice()
     End Sub
 

@@ -334,8 +334,6 @@ errorHandler:
             ' Assigning Text fires this handler again; a code made only of spaces becomes empty
             ' and takes the branch below.
             TextBox2.Text = (TextBox2.Text).TrimStart(" "c)
-            If Conta(objConnection, "SELECT count(*) FROM Merce WHERE CODINT=?", TextBox2.Text) > 0 Then CaricoDaMerce = 1 : riempicampi2() : CaricoDaMerce = 0
-            cercacodice()
         Else
             If TextBox1.Text = "" Then
                 disattivasecondostep()

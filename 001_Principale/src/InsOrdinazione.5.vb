@@ -25,6 +25,8 @@ Partial Public Class InsOrdinazione
             Dim anteprima As New PrintPreviewDialog
             anteprima.Document = PrintDocument1
             If My.Forms.Principale.TextBox8.Text <> "" Then PrintDocument1.PrinterSettings.PrinterName = My.Forms.Principale.TextBox8.Text
+            ' Mono's preview leaves its print controller on the document: cleared, this preview draws its pages.
+            PrintDocument1.PrintController = Nothing
             anteprima.ShowDialog()
         End If
     End Sub

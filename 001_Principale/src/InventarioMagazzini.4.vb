@@ -45,6 +45,8 @@ Partial Public Class InventarioMagazzini
         If NumPagine = 0 Then NumPagine = 1
         RIGHEfatte = 0
         Dim anteprima As New PrintPreviewDialog With {.Document = PrintDocument1}
+        ' Mono's preview leaves its print controller on the document: cleared, this preview draws its pages.
+        PrintDocument1.PrintController = Nothing
         anteprima.ShowDialog()
     End Sub
 End Class

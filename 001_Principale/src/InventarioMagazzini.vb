@@ -118,7 +118,9 @@ Partial Public Class InventarioMagazzini
                 ' back to 0, so later pages stay silent.
                 If SAllert = 0 Then
 
-                    MsgBox("Impossibile Stampare l'intestazione." & Chr(13) & "I dati non sono ancora stati inseriti!", MsgBoxStyle.Exclamation)
+                    ' Shown once the page is drawn: a message box inside the preview's drawing makes
+                    ' it draw again inside its own drawing, which Mono does not survive.
+                    BeginInvoke(Sub() MsgBox("Impossibile Stampare l'intestazione." & Chr(13) & "I dati non sono ancora stati inseriti!", MsgBoxStyle.Exclamation))
                     SAllert = 1
                 End If
             End If

@@ -3,19 +3,12 @@ Imports System.Data.OleDb
 Partial Public Class ModMerce
     Inherits System.Windows.Forms.Form
 
-    Dim LUNGHEZZA As Integer = 13
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
 
-    'SALVATAGGIO POSSIBILE CON UNA VARIANTE SCELTA E UN MAGAZZINO (come in Carico Merce)
+    'SALVATAGGIO POSSIBILE CON UNA VARIANTE SCELTA E UN MAGAZZINO
     Private Sub provabottone()
-        Dim qta As Object = TextBox13.Text
-        If TextBox13.Text = "" Then qta = "0"
-        If (Int(qta) > 0 And ComboBox1.Enabled And ComboBox1.Text <> "" And TextBox1.Text.Length = LUNGHEZZA Or TextBox1.Text.Length = 12 Or TextBox2.Text <> "" And ComboBox1.Enabled) Then
-            Button1.Enabled = True
-        Else
-            Button1.Enabled = False
-        End If
+        Button1.Enabled = TextBox15.Text <> "" And ComboBox1.Text <> ""
     End Sub
 
     Private Sub canc2()
@@ -59,6 +52,7 @@ Partial Public Class ModMerce
         Button3.Text = If(TextBox1.Text.Length = 12, "Stampa UPC", "Stampa EAN-13")
         ' A row being loaded from the grid keeps the grid and the connection its reader is on.
         If CaricoDaMerce = 1 Then Exit Sub
+        TextBox15.Text = ""
         Varianti(objConnection, DataGridView1, TextBox1.Text, TextBox1.Text)
         provabottone()
     End Sub

@@ -90,6 +90,8 @@ Partial Public Class RevOrdinazione
         NumPagine = Math.Max(1, Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
         Dim anteprima As New PrintPreviewDialog With {.Document = PrintDocument1}
         If My.Forms.Principale.TextBox8.Text <> "" Then PrintDocument1.PrinterSettings.PrinterName = My.Forms.Principale.TextBox8.Text
+        ' Mono's preview leaves its print controller on the document: cleared, this preview draws its pages.
+        PrintDocument1.PrintController = Nothing
         anteprima.ShowDialog()
     End Sub
 End Class

@@ -267,6 +267,8 @@ fine:
         ' The printer name is set only when the main form gives one; otherwise PrinterSettings
         ' keeps the default printer.
         If My.Forms.Principale.TextBox8.Text <> "" Then PrintPreviewDialog1.Document.PrinterSettings.PrinterName = My.Forms.Principale.TextBox8.Text
+        ' Mono's preview leaves its print controller on the document: cleared, this preview draws its pages.
+        PrintDocument1.PrintController = Nothing
         PrintPreviewDialog1.ShowDialog()
     End Sub
 End Class

@@ -103,8 +103,9 @@ Namespace Global.System.Data.OleDb
             Return cmd
         End Function
 
-        ' Runs the statements that one Jet statement becomes; the last one's reader is handed back.
-        Private Function Run() As SqliteDataReader
+        ' Runs the statements that one Jet statement becomes; the last one's rows are handed back.
+        ' As Jet writes each change into the .mdb itself, a write is checkpointed into the file.
+        Private Function Run() As OleDbDataReader
             Dim statements = JetSql.Translate(CommandText)
             Dim table = JetSql.WrittenTable(statements(0))
             Dim ddl = JetSql.IsDdl(statements(0))
@@ -112,19 +113,24 @@ Namespace Global.System.Data.OleDb
             For i = 0 To statements.Count - 2
                 Prepare(statements(i)).ExecuteNonQuery()
             Next
-            Dim reader = Prepare(statements(statements.Count - 1)).ExecuteReader()
+            Dim reader As New OleDbDataReader(Prepare(statements(statements.Count - 1)).ExecuteReader(), Connection)
             If ddl Then JetSql.DropTriggers(Connection, table)
+            If Not JetSql.IsQuery(CommandText) Then
+                Using c As New SqliteCommand("PRAGMA wal_checkpoint(PASSIVE);", Connection.Sqlite)
+                    c.ExecuteNonQuery()
+                End Using
+            End If
             Return reader
         End Function
 
         Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(Run())
+            Return Run()
         End Function
 
         ' Jet gives nothing back for the DDL and writes the code runs through here.
         Public Function ExecuteScalar() As Object
             Dim query = JetSql.IsQuery(CommandText)
-            Dim reader As New OleDbDataReader(Run())
+            Dim reader = Run()
             If query Then Return reader.FirstValue()
             reader.Close()
             Return Nothing
@@ -137,23 +143,51 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbDataReader
         Implements IDisposable
 
-        Private ReadOnly Reader As SqliteDataReader
-        Private OnRow As Boolean
+        ' The rows are read at once and SQLite's reader closed: a reader the code leaves open holds
+        ' no snapshot of the file, so it neither blocks a write nor keeps it out of the .mdb.
+        Private ReadOnly Rows As New List(Of Object())
+        Private ReadOnly DeclaredTypes As New List(Of String)
+        Private ReadOnly Connection As OleDbConnection
+        Private ReadOnly Sqlite As SqliteConnection
+        Private Index As Integer = -1
+        Private OnRow, Closed As Boolean
 
-        Friend Sub New(ByVal reader As SqliteDataReader)
-            Me.Reader = reader
+        Friend Sub New(ByVal reader As SqliteDataReader, ByVal connection As OleDbConnection)
+            Me.Connection = connection
+            Sqlite = connection.Sqlite
+            Try
+                While reader.Read()
+                    Dim row(reader.FieldCount - 1) As Object
+                    For i = 0 To row.Length - 1
+                        If Rows.Count = 0 Then DeclaredTypes.Add(reader.GetDataTypeName(i).ToUpperInvariant())
+                        row(i) = reader.GetValue(i)
+                    Next
+                    Rows.Add(row)
+                End While
+            Finally
+                reader.Close()
+            End Try
+        End Sub
+
+        ' As Jet's, a reader whose connection was closed reads no more.
+        Private Sub CheckOpen()
+            If Closed Then Throw New InvalidOperationException("The reader is closed.")
+            If Connection.Sqlite IsNot Sqlite Then Throw New InvalidOperationException("Connection was closed, statement was terminated")
         End Sub
 
         Public Function Read() As Boolean
-            OnRow = Reader.Read()
+            CheckOpen()
+            Index += 1
+            OnRow = Index < Rows.Count
             Return OnRow
         End Function
 
         Default Public ReadOnly Property Item(ByVal ordinal As Integer) As Object
             Get
+                CheckOpen()
                 If Not OnRow Then Throw New InvalidOperationException("No data exists for the row/column.")
-                Dim v As Object = Reader.GetValue(ordinal)
-                Dim declared = Reader.GetDataTypeName(ordinal).ToUpperInvariant()
+                Dim v As Object = Rows(Index)(ordinal)
+                Dim declared = DeclaredTypes(ordinal)
                 If TypeOf v Is Long AndAlso CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue Then
                     Return CInt(v)
                 End If
@@ -174,10 +208,7 @@ Namespace Global.System.Data.OleDb
 
         ' Jet lets a reader be closed after its connection: nothing is left to close then.
         Public Sub Close()
-            Try
-                If Not Reader.IsClosed Then Reader.Close()
-            Catch ex As ObjectDisposedException
-            End Try
+            Closed = True
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose

@@ -46,6 +46,21 @@ Public Class InventarioTests
         Assert.True(pagine > 0)
     End Sub
 
+    ' Without company data (no DatiFatture row) the print warns once and shows the rows, no header.
+    <Fact>
+    Public Sub PrintWithoutCompanyData()
+        Input()
+        Sql("DELETE FROM DatiFatture")
+        Ui.Run(Sub()
+                   Avvia().InventarioMagazzinoToolStripMenuItem.PerformClick()
+                   Dim f = Forms.InventarioMagazzini
+                   Lista(f, "Tutti", 0)
+                   f.Button2.PerformClick()
+               End Sub)
+        Assert.Equal(1, Messages.Where(Function(m) m.StartsWith("Impossibile Stampare l'intestazione.")).Count)
+        Assert.True(Shown("Anteprima"))
+    End Sub
+
     <Fact>
     Public Sub FiltersBelowAQuantityAndOnlyInStock()
         Input()

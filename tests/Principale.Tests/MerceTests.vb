@@ -76,6 +76,7 @@ Public Class MerceTests
                    Next
                    f.RadioButton2.Checked = True
                    f.TextBox2.Text = "INT1"
+                   f.ActiveControl = f.TextBox3
                    Assert.Equal("Giacca INT1", f.TextBox3.Text)
                    Assert.True(f.TextBox3.Enabled)
                    Assert.Equal(1, f.DataGridView1.Rows.Count)
@@ -137,6 +138,57 @@ Public Class MerceTests
         Assert.Equal({14L, 3L}, Sql("SELECT sum(Quantita) FROM Movimenti GROUP BY Merce ORDER BY Merce LIMIT 2").Select(Function(r) CLng(r(0))))
         Assert.Equal({"Sciarpa", "15,00"}, Sql("SELECT Campo1,Campo7 FROM Merce WHERE CODINT='SENZA'")(0).Select(Function(v) CStr(v)))
         Assert.Equal("25,00", Sql("SELECT Campo7 FROM Merce WHERE Campo4='M'")(0)(0))
+    End Sub
+
+    ' Carico Merce by the barcode of an article with an internal code: the variant clicked in the
+    ' grid is the one loaded. A new internal code is looked up once typed, not at each keystroke.
+    ' An empty quantity is loaded as 0.
+    <Fact>
+    Public Sub TheClickedVariantANewCodeTypedThroughAnExistingOneAndAnEmptyQuantity()
+        Input()
+        Ui.Run(Sub()
+                   Avvia().CaricoToolStripMenuItem.PerformClick()
+                   Dim f = Forms.CaricoMerce
+                   For Each taglia In {"M", "L"}
+                       f.TextBox2.Text = "MAG-01"
+                       Carica(f, taglia, "5")
+                   Next
+                   f.TextBox1.Text = "800000000012"
+                   Clicca(f.DataGridView1, 1)
+                   Assert.Equal("L", f.TextBox6.Text)
+                   f.TextBox13.Text = "4"
+                   f.Button1.PerformClick()
+
+                   f.TextBox1.Text = "800000000098"
+                   f.ActiveControl = f.TextBox2
+                   For i = 1 To "MAG-012".Length
+                       f.TextBox2.Text = "MAG-012".Substring(0, i)
+                   Next
+                   f.ActiveControl = f.TextBox3
+                   Assert.Equal("800000000098", f.TextBox1.Text)
+                   Carica(f, "S", "", codice:="800000000098")
+               End Sub)
+        Assert.False(Shown("Unexpected error"))
+        Assert.Equal({"M 5", "L 9", "S 0"}, Sql("SELECT Campo4, sum(Quantita) FROM Merce JOIN Movimenti ON Merce.ID=Movimenti.Merce GROUP BY Merce.ID ORDER BY Merce.ID").Select(Function(r) r(0) & " " & r(1)))
+        Assert.Equal({"800000000012", "800000000012", "800000000098"}, Sql("SELECT CODBAR FROM Merce ORDER BY ID").Select(Function(r) CStr(r(0))))
+    End Sub
+
+    ' Modifica Merce: a chosen variant of an EAN-13 article is saved with no quantity given.
+    <Fact>
+    Public Sub ModifyAPriceWithNoQuantity()
+        Input()
+        Sql("INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo3,Campo4,Campo7,FornitoreNome) VALUES ('8000000000098','','Giacca','Nero','M','29,00','Non definito')")
+        Ui.Run(Sub()
+                   Avvia().ModificaMerceToolStripMenuItem.PerformClick()
+                   Dim f = Forms.ModMerce
+                   f.TextBox1.Text = "8000000000098"
+                   Assert.False(f.Button1.Enabled)
+                   Clicca(f.DataGridView1, 0)
+                   f.TextBox9.Text = "27,00"
+                   f.Button1.PerformClick()
+               End Sub)
+        Assert.True(Shown("La merce è stata modificata."))
+        Assert.Equal("27,00", Sql("SELECT Campo7 FROM Merce")(0)(0))
     End Sub
 
     <Fact>

@@ -47,7 +47,8 @@ Public Class OrdinazioniTests
                    Assert.Equal(0, f.DataGridView1.Rows.Count)
                End Sub)
         Assert.True(Shown("Ordinazione emessa"))
-        Assert.True(Shown("Anteprima"))
+        ' The second order's preview, opened in the same window, shows its page too.
+        Assert.Equal({"Anteprima", "Anteprima"}, Messages.Where(Function(m) m.Contains("pagina") Or m = "Anteprima"))
         Assert.Equal(2, pagine)
         Assert.Equal({1L, 2L}, Sql("SELECT Numero FROM Ordinazioni ORDER BY Numero").Select(Function(r) CLng(r(0))))
         Assert.Equal(4L, Sql("SELECT count(*) FROM ContenutoOrdinazione")(0)(0))

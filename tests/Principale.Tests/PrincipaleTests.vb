@@ -36,12 +36,19 @@ Public Class PrincipaleTests
         If IO.File.Exists(backup) Then IO.File.Delete(backup)
         Ui.Run(Sub()
                    Dim p = Avvia()
+                   ' What is saved in the session, with About's reader open, is in the backup.
+                   p.ToolStripMenuItem56.PerformClick()
+                   p.ToolStripMenuItem5.PerformClick()
+                   Forms.DatiMerce.Button1.PerformClick()
                    p.ToolStripMenuItem48.PerformClick()
                    Assert.False(p.MerceToolStripMenuItem.Enabled)
                    p.ExitToolStripMenuItem.PerformClick()
                    Assert.True(p.IsDisposed)
                End Sub)
-        Assert.True(IO.File.Exists(backup))
+        Using copia As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & backup & ";Version=3")
+            copia.Open()
+            Assert.Equal(1L, New Mono.Data.Sqlite.SqliteCommand("SELECT count(*) FROM Table04", copia).ExecuteScalar())
+        End Using
         Assert.True(Sql("SELECT count(*) FROM Operazioni WHERE Testo LIKE '%disconnesso%' OR Testo LIKE '%Disconnes%'")(0)(0) > 0)
     End Sub
 
