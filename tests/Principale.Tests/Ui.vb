@@ -55,12 +55,12 @@ Friend Module Ui
                 If ok IsNot Nothing Then ok.PerformClick()
             End If
             If TypeOf f Is PrintPreviewDialog AndAlso f.Visible Then
-                ' A print preview is looked at for a second, then closed, as a user would; one that
-                ' shows no page (a grey area) is told apart.
+                ' A print preview is looked at for a second once its pages are made (or ten without),
+                ' then closed, as a user would; one that shows no page (a grey area) is told apart.
                 If Not Anteprime.ContainsKey(f) Then Anteprime(f) = Now
-                If Now > Anteprime(f).AddSeconds(1) Then
+                Dim pagine = CType(GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(CType(f, PrintPreviewDialog).PrintPreviewControl), Array)
+                If Now > Anteprime(f).AddSeconds(If(pagine Is Nothing, 10, 1)) Then
                     Anteprime.Remove(f)
-                    Dim pagine = CType(GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(CType(f, PrintPreviewDialog).PrintPreviewControl), Array)
                     SyncLock Messages
                         Messages.Add(If(pagine Is Nothing OrElse pagine.Length = 0, "Nessuna pagina", "Anteprima"))
                     End SyncLock
