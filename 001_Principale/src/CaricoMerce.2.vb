@@ -215,6 +215,7 @@ Partial Public Class CaricoMerce
                 CheckBox2.Checked = False
             End If
 
+            ComboBox2.Text = ""
             ComboBox2.SelectedItem = reader4.Item(17).ToString
 
             ' If no list item matched the stored value, the combo's text is still empty, so the
@@ -239,7 +240,9 @@ Partial Public Class CaricoMerce
 fine:
         ' This label is also reached on success. An Err.Number of 0 means no error occurred, and
         ' nothing is shown.
+        CaricoDaMerce = 0
         If Err.Number <> 0 Then
+            objConnection.Close()
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" + CStr(DateTime.Now.Hour) + ":" + CStr(DateTime.Now.Minute) + " - Error Number: " + Err.Number.ToString + " Line:" + Err.Erl.ToString + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
         Else

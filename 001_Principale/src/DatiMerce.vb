@@ -105,8 +105,8 @@ Public Class DatiMerce
                 objConnection.Open()
             End If
 
-            ' No ID is given here, so the next load finds this row only if it gets ID 1.
-            sql = "INSERT INTO Table04 (CampoA1,CampoA2,CampoA3,CampoA4,CampoA5,CampoA6) VALUES ('" & TextBox1.Text.Replace("'", "''") & "','" & TextBox2.Text.Replace("'", "''") & "','" & TextBox3.Text.Replace("'", "''") & "','" & TextBox4.Text.Replace("'", "''") & "','" & TextBox5.Text.Replace("'", "''") & "','" & TextBox6.Text.Replace("'", "''") & "')"
+            ' The row is given ID 1, the one that the load and the update read.
+            sql = "INSERT INTO Table04 (ID,CampoA1,CampoA2,CampoA3,CampoA4,CampoA5,CampoA6) VALUES (1,'" & TextBox1.Text.Replace("'", "''") & "','" & TextBox2.Text.Replace("'", "''") & "','" & TextBox3.Text.Replace("'", "''") & "','" & TextBox4.Text.Replace("'", "''") & "','" & TextBox5.Text.Replace("'", "''") & "','" & TextBox6.Text.Replace("'", "''") & "')"
             Dim sqlcmd6 As New OleDbCommand(sql, objConnection)
             Dim da6 As OleDbDataAdapter
             da6 = sqlcmd6.ExecuteScalar

@@ -168,8 +168,8 @@ Capterr:
             commiss = ",00"
         End If
         ' The multiplication turns the discount text into a number before the suffix is joined as
-        ' text, so "5" is stored as "5,00". Empty or non-numeric text raises here, and the row
-        ' added above stays partly filled.
+        ' text, so "5" is stored as "5,00". Empty or non-numeric text raises here, and the handler
+        ' takes the row added above out again.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * (TextBox14.Text) & commiss
 
         ' Cells 1 and 4 hold text, and * converts both to numbers: price times the 2-decimal
@@ -179,8 +179,8 @@ Capterr:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(10).Value = RicavaIDMerce(ComboBox5.Text.Replace("'", "''"), ComboBox7.Text.Replace("'", "''"), ComboBox8.Text.Replace("'", "''"))
 
         ' Gross minus discount gives the taxable amount. The branch below is chosen by Int of the
-        ' discount text, which truncates, so a discount such as 0,5 counts as none and takes the
-        ' else branch.
+        ' discount text, which truncates, so a discount such as 0,5 takes the else branch, which
+        ' gives the same total.
         AS1Perc = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
         'SCONTO 2 IMPONIBILE
@@ -214,10 +214,10 @@ Capterr:
         Else
             Double.TryParse(TextBox12.Text, qtadoppiapezzi)
             qtadoppiapezzi = Math.Round(qtadoppiapezzi, 3, MidpointRounding.AwayFromZero)
-            ' Without a whole-unit discount the total is (quantity + quantity*rate/100 - discount)
-            ' * price, rounded to 2 decimals. The discount is taken from the quantity before the
-            ' price is applied. Quantity 2, rate 22, discount 0 and price 10 give 24,40.
-            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((qtadoppiapezzi + ((DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero), 2, MidpointRounding.AwayFromZero)
+            ' Without a whole-unit discount the total is (price * quantity - discount) * (1 +
+            ' rate/100), rounded to 2 decimals. Quantity 2, rate 22, discount 0,50 and price 10
+            ' give 23,79.
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round((qtadoppiapezzi * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value) * (1 + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100), 2, MidpointRounding.AwayFromZero)
         End If
 
 
@@ -228,7 +228,8 @@ Capterr:
             MsgBox("Unexpected error " + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Errfile As String = Application.StartupPath + "\Error.log"
             File.AppendAllText(Errfile, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " + Err.Number.ToString + " Line:" + Err.Erl.ToString + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
-
+            ' The row added at the start is taken out again: it is not a line of the order.
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         Else
 
         End If

@@ -32,7 +32,7 @@ Partial Public Class InsOrdinazione
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents CheckBox4 As System.Windows.Forms.CheckBox
 
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         On Error GoTo GestioneErrore
         Dim anno As Integer
         Dim aliquota As Double
@@ -85,7 +85,6 @@ Partial Public Class InsOrdinazione
         If CheckBox4.Checked Then
             confermato = "SI"
         End If
-        ComboBox4.Text = ComboBox4.Text.Replace("'", "''")
         Dim cmdDati As OleDbCommand
         Dim drDati As OleDbDataReader
         Dim cmdFornitore, cmdCliente As OleDbCommand
@@ -101,10 +100,8 @@ Partial Public Class InsOrdinazione
         Dim daContenuto As OleDbDataAdapter
         Dim riga, idMerce As Integer
         Dim prezzo, prez3, quantita, sconto, un, testo, validita As String
-        sql = "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Validita,Confermato,Consegnata) VALUES (" & TextBox1.Text & "," & giorno & "," & mese & "," & anno & ",'" & ComboBox4.Text & "','" & TextBox15.Text & "','" & TextBox16.Text & "','" & TextBox17.Text & "','" & ComboBox6.Text & "','" & TextBox23.Text.Replace("'", "''") & "','" & confermato & "',0)"
-        cmdOrdinazione = New OleDbCommand(sql, objConnection)
-        daOrdinazione = cmdOrdinazione.ExecuteScalar
-        ComboBox4.Text = ComboBox4.Text.Replace("''", "'")
+        sql = "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Validita,Confermato,Consegnata) VALUES (" & TextBox1.Text & "," & giorno & "," & mese & "," & anno & ",?,?,?,?,?,?,'" & confermato & "',0)"
+        Esegui(objConnection, sql, ComboBox4.Text, TextBox15.Text, TextBox16.Text, TextBox17.Text, ComboBox6.Text, TextBox23.Text)
         sql = "SELECT ID FROM Ordinazioni WHERE Numero=" & TextBox1.Text & " AND Anno=" & anno & ""
         cmdID = New OleDbCommand(sql, objConnection)
         drID = cmdID.ExecuteReader
@@ -201,7 +198,7 @@ Partial Public Class InsOrdinazione
             cmdCliente = New OleDbCommand(sql, objConnection)
             daCliente = cmdCliente.ExecuteScalar
         Else
-            If idCliente = 0 Then
+            If idCliente <> 0 Then
                 MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & vbCr & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             End If
             ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
@@ -250,12 +247,9 @@ Partial Public Class InsOrdinazione
             iva = DataGridView1.Rows(riga).Cells(6).Value
             sconto = DataGridView1.Rows(riga).Cells(7).Value
             idMerce = DataGridView1.Rows(riga).Cells(10).Value
-            descrizione = descrizione.Replace("'", "''")
             aliquota = DataGridView1.Rows(riga).Cells(6).Value / 100
-            un = un.Replace("'", "''")
-            sql = "INSERT INTO ContenutoOrdinazione (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3,IDMerce) VALUES (" & idFattura & ",'" & descrizione & "','" & un & "','" & quantita & "','" & prezzo & "','" & aliquota & "','" & sconto & "','" & codice & "','" & prez3 & "'," & idMerce & ")"
-            cmdContenuto = New OleDbCommand(sql, objConnection)
-            daContenuto = cmdContenuto.ExecuteScalar
+            sql = "INSERT INTO ContenutoOrdinazione (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3,IDMerce) VALUES (" & idFattura & ",?,?,?,?,'" & aliquota & "',?,?,?," & idMerce & ")"
+            Esegui(objConnection, sql, descrizione, un, quantita, prezzo, sconto, codice, prez3)
         Next
         sql = "SELECT max(ID) FROM Ordinazioni"
         cmdMax = New OleDbCommand(sql, objConnection)
@@ -297,11 +291,12 @@ Partial Public Class InsOrdinazione
             controllaMerceOrdinata(idOrdinazione)
         End If
 GestioneErrore:
+        emettifattura = (Err.Number = 0)
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
-    End Sub
+    End Function
 
     Private Sub TextBox15_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then
@@ -350,7 +345,7 @@ GestioneErrore:
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
         Immediata = If(ComboBox1.SelectedIndex < 0, 1, 0)
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Ordinazione emessa", MsgBoxStyle.OkOnly)
             richiedistampa()
             cancellatutto()

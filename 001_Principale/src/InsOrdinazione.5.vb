@@ -126,7 +126,8 @@ Partial Public Class InsOrdinazione
     End Sub
 
     Private Sub Button5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button5.Click
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 End Class

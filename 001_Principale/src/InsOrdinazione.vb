@@ -213,10 +213,9 @@ Partial Public Class InsOrdinazione
                 ' The VAT breakdown is drawn once, at the row index ENDC - 1. On the last page
                 ' ENDC equals NumeroRighe.
                 If p = ENDC - 1 Then
-                    ' Takes the text up to one digit after the comma, used only to measure width
-                    ' for alignment. "1234,5" stays "1234,5". With no comma, IndexOf gives -1 and
-                    ' only the first character is kept: 1234 gives "1".
-                    aliquotaimposta = ivaImponibile1.ToString.Substring(0, ivaImponibile1.ToString.IndexOf(",") + 2)
+                    ' The whole amount as text: its decimals after the comma choose the zeros to
+                    ' append, and its length the alignment.
+                    aliquotaimposta = ivaImponibile1.ToString
                     If UBound(Split(ivaImponibile1, ",")) = 1 Then
                         If aliquotaimposta.LastIndexOf(",") = aliquotaimposta.Length - 2 Then
                             Aumento = 10
@@ -239,7 +238,7 @@ Partial Public Class InsOrdinazione
                     IVA1 = "0,00"
                     e.Graphics.DrawString(IVA1 & ",00", FontAzienda, Brushes.Black, 300 - Int(IVA1.ToString.Length) * 5 + Aumento, 873)
 
-                    aliquotaimposta = ivaImponibile2.ToString.Substring(0, ivaImponibile2.ToString.IndexOf(",") + 2)
+                    aliquotaimposta = ivaImponibile2.ToString
                     If UBound(Split(ivaImponibile2, ",")) = 1 Then
                         If aliquotaimposta.LastIndexOf(",") = aliquotaimposta.Length - 2 Then
                             Aumento = 10
@@ -263,7 +262,7 @@ Partial Public Class InsOrdinazione
                     ' AwayFromZero rounds exact halves up in magnitude, instead of the default
                     ' round-half-to-even.
                     IVA2 = Math.Round(IVA2, 2, MidpointRounding.AwayFromZero)
-                    TotImp = IVA2.ToString.Substring(0, IVA2.ToString.IndexOf(",") + 2)
+                    TotImp = IVA2.ToString
                     If UBound(Split(IVA2, ",")) = 1 Then
                         If TotImp.LastIndexOf(",") = TotImp.Length - 2 Then
                             Aumento = 10
@@ -280,7 +279,7 @@ Partial Public Class InsOrdinazione
                     End If
                     e.Graphics.DrawString(IVA2 & CifreDec, FontAzienda, Brushes.Black, 300 - Int(TotImp.ToString.Length) * 5 + Aumento, 895)
 
-                    aliquotaimposta = ivaImponibile3.ToString.Substring(0, ivaImponibile3.ToString.IndexOf(",") + 2)
+                    aliquotaimposta = ivaImponibile3.ToString
                     If UBound(Split(ivaImponibile3, ",")) = 1 Then
                         If aliquotaimposta.LastIndexOf(",") = aliquotaimposta.Length - 2 Then
                             Aumento = 10
@@ -299,7 +298,7 @@ Partial Public Class InsOrdinazione
                     e.Graphics.DrawString(ivaImponibile3 & CifreDec, FontAzienda, Brushes.Black, 210 - Int(aliquotaimposta.ToString.Length) * 5 + Aumento, 917)
                     IVA3 = (ivaImponibile3 - TotParzImp3) / 100 * Principale.IVA3.Text
                     IVA3 = Math.Round(IVA3, 2, MidpointRounding.AwayFromZero)
-                    TotImp = IVA3.ToString.Substring(0, IVA3.ToString.IndexOf(",") + 2)
+                    TotImp = IVA3.ToString
                     If UBound(Split(IVA3, ",")) = 1 Then
                         If TotImp.LastIndexOf(",") = TotImp.Length - 2 Then
                             Aumento = 10
@@ -316,7 +315,7 @@ Partial Public Class InsOrdinazione
                     End If
                     e.Graphics.DrawString(IVA3 & CifreDec, FontAzienda, Brushes.Black, 300 - Int(TotImp.ToString.Length) * 5 + Aumento, 917)
 
-                    aliquotaimposta = ivaImponibile4.ToString.Substring(0, ivaImponibile4.ToString.IndexOf(",") + 2)
+                    aliquotaimposta = ivaImponibile4.ToString
                     If UBound(Split(aliquotaimposta, ",")) = 1 Then
                         If aliquotaimposta.LastIndexOf(",") = aliquotaimposta.Length - 2 Then
                             Aumento = 10
@@ -335,7 +334,7 @@ Partial Public Class InsOrdinazione
                     e.Graphics.DrawString(ivaImponibile4 & CifreDec, FontAzienda, Brushes.Black, 210 - Int(aliquotaimposta.ToString.Length) * 5 + Aumento, 939)
                     IVA4 = (ivaImponibile4 - TotParzImp4) / 100 * Principale.IVA4.Text
                     IVA4 = Math.Round(IVA4, 2, MidpointRounding.AwayFromZero)
-                    TotImp = IVA4.ToString.Substring(0, IVA4.ToString.IndexOf(",") + 2)
+                    TotImp = IVA4.ToString
                     If UBound(Split(IVA4, ",")) = 1 Then
                         If TotImp.LastIndexOf(",") = TotImp.Length - 2 Then
                             Aumento = 10
@@ -356,7 +355,7 @@ Partial Public Class InsOrdinazione
             ' TotIVA is rebuilt from the four buckets, replacing the running sum. Rows whose rate
             ' matched none of the four are left out.
             TotIVA = TotParzImp1 + TotParzImp2 + TotParzImp3 + TotParzImp4
-            TotIVA2 = TotIVA.ToString.Substring(0, TotIVA.ToString.IndexOf(",") + 2)
+            TotIVA2 = TotIVA.ToString
             If UBound(Split(TotIVA, ",")) = 1 Then
                 If TotIVA2.LastIndexOf(",") = TotIVA2.Length - 2 Then
                     Aumento = 10
@@ -374,7 +373,7 @@ Partial Public Class InsOrdinazione
             e.Graphics.DrawString(TotIVA & CifreDec, FontAzienda, Brushes.Black, 250 - Int(TotIVA2.ToString.Length) * 5 + Aumento, 807)
 
             TotImp62 = ivaImponibile1 + ivaImponibile2 + ivaImponibile3 + ivaImponibile4
-            TotImp1 = TotImp62.ToString.Substring(0, TotImp62.ToString.IndexOf(",") + 2)
+            TotImp1 = TotImp62.ToString
             If UBound(Split(TotImp62, ",")) = 1 Then
                 If TotImp1.LastIndexOf(",") = TotImp1.Length - 2 Then
                     Aumento = 10
@@ -391,10 +390,10 @@ Partial Public Class InsOrdinazione
             End If
             e.Graphics.DrawString(TotImp62 & CifreDec, FontAzienda, Brushes.Black, 90 - Int(TotImp1.ToString.Length) * 5 + Aumento, 807)
 
-            ' Taxable total plus the three extra charges. "* 1" forces the text into a number, and
-            ' empty or non-numeric text raises an error that jumps to L0.
-            TotImpT = TotImp62 - TotIVA + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            TotImpT1 = TotImpT.ToString.Substring(0, TotImpT.ToString.IndexOf(",") + 2)
+            ' Taxable total plus the three extra charges. "* 1" forces the text into a number; an
+            ' empty box counts as 0, and non-numeric text raises an error that jumps to L0.
+            TotImpT = TotImp62 - TotIVA + (If(TextBox15.Text = "", 0, TextBox15.Text) * 1) + (If(TextBox16.Text = "", 0, TextBox16.Text) * 1) + (If(TextBox17.Text = "", 0, TextBox17.Text) * 1)
+            TotImpT1 = TotImpT.ToString
             If UBound(Split(TotImpT, ",")) = 1 Then
                 If TotImpT1.LastIndexOf(",") = TotImpT1.Length - 2 Then
                     Aumento = 10
@@ -412,7 +411,7 @@ Partial Public Class InsOrdinazione
             e.Graphics.DrawString(TotImpT & CifreDec, FontAzienda, Brushes.Black, 700 - Int(TotImpT.ToString.Length) * 5 + Aumento, 807)
 
             TotIVAF = IVA1 + IVA2 + IVA3 + IVA4
-            TotIVAF1 = TotIVAF.ToString.Substring(0, TotIVAF.ToString.IndexOf(",") + 2)
+            TotIVAF1 = TotIVAF.ToString
             If UBound(Split(TotIVAF, ",")) = 1 Then
                 If TotIVAF1.LastIndexOf(",") = TotIVAF1.Length - 2 Then
                     Aumento = 10
@@ -496,8 +495,8 @@ Partial Public Class InsOrdinazione
             NumPagParziale = 1
             NumeroRighe = DataGridView1.Rows.Count
             ' Ceiling of rows/20 without a Ceiling call. 40 rows gives Int(2.99) = 2, 41 rows
-            ' gives Int(3.04) = 3, and 0 rows gives 0.
-            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+            ' gives Int(3.04) = 3, and 0 rows gives the one page that is printed.
+            NumPagine = Math.Max(1, Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01)))
             RIGHEfatte = 0
         Else
             ' More pages follow. STARTC and ENDC keep their values so the next call continues from
@@ -512,6 +511,11 @@ L0:
         ' Shows the error number and appends one line to Error.log in the startup folder. The date
         ' is written day/month/year without zero padding.
         If Err.Number <> 0 Then
+            ' The next print starts again from the first row and page.
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & _
                  "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & _

@@ -390,7 +390,7 @@ Partial Public Class InventarioMagazzini
 
                 ' Price times quantity is worked out per row. Rows whose product does not parse
                 ' add nothing to the total and are listed instead.
-                Dim valoreriga As String = (DataGridView1.Rows(x).Cells(5).Value.ToString() * DataGridView1.Rows(x).Cells(1).Value.ToString())
+                Dim valoreriga As String = If(IsNumeric(DataGridView1.Rows(x).Cells(5).Value) And IsNumeric(DataGridView1.Rows(x).Cells(1).Value), DataGridView1.Rows(x).Cells(5).Value.ToString() * DataGridView1.Rows(x).Cells(1).Value.ToString(), "")
                 If Double.TryParse(valoreriga, calcolovalore) = True Then
 
                     totvalore = totvalore + calcolovalore
@@ -431,8 +431,8 @@ Partial Public Class InventarioMagazzini
             NumeroRighe = DataGridView1.Rows.Count
 
             ' This is a ceiling of rows over SRighe. With SRighe 10, 20 rows give Int(2.99)=2
-            ' pages, 21 rows give Int(3.09)=3, and 0 rows give 0.
-            NumPagine = Int(1 + ((DataGridView1.Rows.Count / SRighe) - 0.01))
+            ' pages, 21 rows give Int(3.09)=3, and 0 rows give the one page that is printed.
+            NumPagine = Math.Max(1, Int(1 + ((DataGridView1.Rows.Count / SRighe) - 0.01)))
             RIGHEfatte = 0
         Else
             e.HasMorePages = True
@@ -449,6 +449,11 @@ Partial Public Class InventarioMagazzini
 ' this page.
 L0:
         If Err.Number Then
+            ' The next print starts again from the first row and page.
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             ' Appends one line per error to Error.log in the program folder. The file is created

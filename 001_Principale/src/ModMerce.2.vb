@@ -96,8 +96,8 @@ Partial Public Class ModMerce
         Dim fornitore_id As Integer
         fornitore_nome = ComboBox2.Text
         ' FornitoriID must be in the same order as the ComboBox2 items, because the selected index
-        ' is used to look up the ID.
-        If ComboBox2.Text <> "Non definito" Then
+        ' is used to look up the ID. A text that is no item of the list keeps ID 0.
+        If ComboBox2.Text <> "Non definito" And ComboBox2.SelectedIndex >= 0 Then
             fornitore_id = FornitoriID(ComboBox2.SelectedIndex)
         End If
         ' An empty or "Non definito" supplier is stored as ID -1 with the name "Non definito".

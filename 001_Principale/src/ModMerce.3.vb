@@ -156,6 +156,7 @@ Partial Public Class ModMerce
             TextBox12.Text = reader(12).ToString
             ' If the stored value is not one of the list items, SelectedItem leaves the text
             ' empty, so the next line writes the raw value instead.
+            ComboBox2.Text = ""
             ComboBox2.SelectedItem = reader(17).ToString
             If ComboBox2.Text = "" Then ComboBox2.Text = reader(17).ToString
             ' Only a stored "1" ticks the box. Null or any other value leaves it unticked.
@@ -182,6 +183,7 @@ Partial Public Class ModMerce
 ' With On Error GoTo L0, success also arrives here, but then Err.Number is 0 and nothing is shown
 ' or logged.
 L0:
+        CaricoDaMerce = 0
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & _
                   "Contattare il Fornitore del Software per segnalare l'errore.")

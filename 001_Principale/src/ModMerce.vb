@@ -45,9 +45,8 @@ Partial Public Class ModMerce
             ' An empty code gets the placeholder "CODEST" before the suffix is added.
             If TextBox8.Text = "" Then TextBox8.Text = "CODEST"
             ' The suffix is max(ID)+1, used only to make the code distinct, not as a key. For
-            ' example, text "ABC" with a highest ID of 41 becomes "ABC(42)". Quotes are already
-            ' doubled here, so the doubled form is what ends up in TextBox8.
-            codestNEW = TextBox8.Text.Replace("'", "''") & "(" & nextID + 1 & ")"
+            ' example, text "ABC" with a highest ID of 41 becomes "ABC(42)".
+            codestNEW = TextBox8.Text & "(" & nextID + 1 & ")"
             MsgBox("Attenzione il codice esterno inserito è già associato ad un altro articolo." & vbCr & "Il codice sarà modificato in automatico in " & codestNEW, MsgBoxStyle.Exclamation)
             TextBox8.Text = codestNEW
 

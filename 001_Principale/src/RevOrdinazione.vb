@@ -290,7 +290,7 @@ Partial Public Class RevOrdinazione
 
 
                     'TASSABILE20
-                    DIVIDEND = TASSABILE20.ToString.Substring(0, TASSABILE20.ToString.IndexOf(",") + 2)
+                    DIVIDEND = TASSABILE20.ToString
                     If UBound(Split(TASSABILE20, ",")) = 1 Then
                         If DIVIDEND.LastIndexOf(",") = DIVIDEND.Length - 2 Then
                             liv1 = 10
@@ -316,7 +316,7 @@ Partial Public Class RevOrdinazione
 
                     'SECONDO TASSABILE10
 
-                    DIVIDEND = TASSABILE10.ToString.Substring(0, TASSABILE10.ToString.IndexOf(",") + 2)
+                    DIVIDEND = TASSABILE10.ToString
                     If UBound(Split(TASSABILE10, ",")) = 1 Then
                         If DIVIDEND.LastIndexOf(",") = DIVIDEND.Length - 2 Then
                             liv1 = 10
@@ -341,7 +341,7 @@ Partial Public Class RevOrdinazione
                     ' 10,00.
                     TASSABILE10EUROVATE = (TASSABILE10 - TOTPCTUNITARIOEVASOFIVA2) / 100 * FIVA2
                     TASSABILE10EUROVATE = Math.Round(TASSABILE10EUROVATE, 2, MidpointRounding.AwayFromZero)
-                    TOTIVA = TASSABILE10EUROVATE.ToString.Substring(0, TASSABILE10EUROVATE.ToString.IndexOf(",") + 2)
+                    TOTIVA = TASSABILE10EUROVATE.ToString
                     If UBound(Split(TASSABILE10EUROVATE, ",")) = 1 Then
                         If TOTIVA.LastIndexOf(",") = TOTIVA.Length - 2 Then
                             liv1 = 10
@@ -363,7 +363,7 @@ Partial Public Class RevOrdinazione
 
                     'TERZO TASSABILE4
 
-                    DIVIDEND = TASSABILE4.ToString.Substring(0, TASSABILE4.ToString.IndexOf(",") + 2)
+                    DIVIDEND = TASSABILE4.ToString
                     If UBound(Split(TASSABILE4, ",")) = 1 Then
                         If DIVIDEND.LastIndexOf(",") = DIVIDEND.Length - 2 Then
                             liv1 = 10
@@ -386,7 +386,7 @@ Partial Public Class RevOrdinazione
 
                     TASSABILE4EUROVATE = (TASSABILE4 - TOTPCTUNITARIOEVASOFIVA3) / 100 * FIVA3
                     TASSABILE4EUROVATE = Math.Round(TASSABILE4EUROVATE, 2, MidpointRounding.AwayFromZero)
-                    TOTIVA = TASSABILE4EUROVATE.ToString.Substring(0, TASSABILE4EUROVATE.ToString.IndexOf(",") + 2)
+                    TOTIVA = TASSABILE4EUROVATE.ToString
                     If UBound(Split(TASSABILE4EUROVATE, ",")) = 1 Then
                         If TOTIVA.LastIndexOf(",") = TOTIVA.Length - 2 Then
                             liv1 = 10
@@ -407,7 +407,7 @@ Partial Public Class RevOrdinazione
 
 
                     'QUARTO TASSABILE22
-                    DIVIDEND = TASSABILE22.ToString.Substring(0, TASSABILE22.ToString.IndexOf(",") + 2)
+                    DIVIDEND = TASSABILE22.ToString
                     If UBound(Split(DIVIDEND, ",")) = 1 Then
                         If DIVIDEND.LastIndexOf(",") = DIVIDEND.Length - 2 Then
                             liv1 = 10
@@ -429,7 +429,7 @@ Partial Public Class RevOrdinazione
 
                     TASSABILE22EUROVATE = (TASSABILE22 - TOTPCTUNITARIOEVASOFIVA4) / 100 * FIVA4
                     TASSABILE22EUROVATE = Math.Round(TASSABILE22EUROVATE, 2, MidpointRounding.AwayFromZero)
-                    TOTIVA = TASSABILE22EUROVATE.ToString.Substring(0, TASSABILE22EUROVATE.ToString.IndexOf(",") + 2)
+                    TOTIVA = TASSABILE22EUROVATE.ToString
                     If UBound(Split(TASSABILE22EUROVATE, ",")) = 1 Then
                         If TOTIVA.LastIndexOf(",") = TOTIVA.Length - 2 Then
                             liv1 = 10
@@ -455,7 +455,7 @@ Partial Public Class RevOrdinazione
             ' whose cell 6 matches no FIVA value therefore drops out of this total.
             TOTPCTUNITARIOEVASO = TOTPCTUNITARIOEVASOFIVA1 + TOTPCTUNITARIOEVASOFIVA2 + TOTPCTUNITARIOEVASOFIVA3 + TOTPCTUNITARIOEVASOFIVA4
 
-            TOTIMPONIBILE = TOTPCTUNITARIOEVASO.ToString.Substring(0, TOTPCTUNITARIOEVASO.ToString.IndexOf(",") + 2)
+            TOTIMPONIBILE = TOTPCTUNITARIOEVASO.ToString
 
             If UBound(Split(TOTPCTUNITARIOEVASO, ",")) = 1 Then
                 If TOTIMPONIBILE.LastIndexOf(",") = TOTIMPONIBILE.Length - 2 Then
@@ -479,7 +479,7 @@ Partial Public Class RevOrdinazione
             TOTNETTO = TASSABILE20 + TASSABILE10 + TASSABILE4 + TASSABILE22
 
 
-            TOTALEFINALEEVASO = TOTNETTO.ToString.Substring(0, TOTNETTO.ToString.IndexOf(",") + 2)
+            TOTALEFINALEEVASO = TOTNETTO.ToString
 
             If UBound(Split(TOTNETTO, ",")) = 1 Then
                 If TOTALEFINALEEVASO.LastIndexOf(",") = TOTALEFINALEEVASO.Length - 2 Then
@@ -498,13 +498,13 @@ Partial Public Class RevOrdinazione
                 virg = ",00"
             End If
             e.Graphics.DrawString(TOTNETTO & virg, Printfont3, Brushes.Black, 90 - Int(TOTALEFINALEEVASO.ToString().Length * 5) + liv1, 807)
-            ' "* 1" turns each text box into a number before adding it. An empty or non-numeric
-            ' box raises an error, which jumps to ErrorHandler and leaves the rest of the totals
-            ' undrawn.
-            SCONTOCODFILTRO = TOTNETTO - TOTPCTUNITARIOEVASO + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' "* 1" turns each text box into a number before adding it; an empty box counts as 0.
+            ' A non-numeric box raises an error, which jumps to ErrorHandler and leaves the rest of
+            ' the totals undrawn.
+            SCONTOCODFILTRO = TOTNETTO - TOTPCTUNITARIOEVASO + (If(TextBox15.Text = "", 0, TextBox15.Text) * 1) + (If(TextBox16.Text = "", 0, TextBox16.Text) * 1) + (If(TextBox17.Text = "", 0, TextBox17.Text) * 1)
 
 
-            SCONTOTESTO = SCONTOCODFILTRO.ToString.Substring(0, SCONTOTESTO.ToString.IndexOf(",") + 2)
+            SCONTOTESTO = SCONTOCODFILTRO.ToString
 
             If UBound(Split(SCONTOCODFILTRO, ",")) = 1 Then
                 If SCONTOTESTO.LastIndexOf(",") = SCONTOTESTO.Length - 2 Then
@@ -527,7 +527,7 @@ Partial Public Class RevOrdinazione
             ' Sum of the four per-rate VAT amounts.
             APPUNTOEVASO = TASSABILE20EUROVATE + TASSABILE10EUROVATE + TASSABILE4EUROVATE + TASSABILE22EUROVATE
 
-            TOTDADICHIARARETASSABILE = APPUNTOEVASO.ToString.Substring(0, APPUNTOEVASO.ToString.IndexOf(",") + 2)
+            TOTDADICHIARARETASSABILE = APPUNTOEVASO.ToString
 
             If UBound(Split(APPUNTOEVASO, ",")) = 1 Then
                 If TOTDADICHIARARETASSABILE.LastIndexOf(",") = TOTDADICHIARARETASSABILE.Length - 2 Then
@@ -633,7 +633,7 @@ Partial Public Class RevOrdinazione
             ' Page count for the next run. For example, 40 rows gives Int(1+2-0.01)=2 and 41 rows
             ' gives Int(1+2.05-0.01)=3. The -0.01 stops an exact multiple of 20 from adding an
             ' empty page.
-            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            NumPagine = Math.Max(1, Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
 
             RIGHEfatte = 0
         Else
@@ -650,6 +650,11 @@ Partial Public Class RevOrdinazione
 ' Also reached after a normal finish. Err.Number is 0 then, so nothing is shown or logged.
 ErrorHandler:
         If Err.Number <> 0 Then
+            ' The next print starts again from the first row and page.
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " + Me.Name.ToString() + Chr(13) _
                    + Chr(10) + "Contattare il Fornitore del Software per segnalare l'errore.")
 

@@ -43,7 +43,6 @@ Partial Public Class SchedaCliente2
         Dim identificativo As Integer = 0
         Dim da3 As OleDbDataAdapter
         Dim comand3 As OleDbCommand
-        TextBox26.Text = TextBox26.Text.Replace("'", "''")
         For i As Integer = 0 To 3 Step 1
 
             If (TextBox26.Text.Length - 250 * i > 250) Then
@@ -53,33 +52,18 @@ Partial Public Class SchedaCliente2
                 Exit For
             End If
         Next
-        TextBox26.Text = TextBox26.Text.Replace("''", "'")
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        TextBox16.Text = TextBox16.Text.Replace("'", "''")
-        TextBox15.Text = TextBox15.Text.Replace("'", "''")
-        TextBox14.Text = TextBox14.Text.Replace("'", "''")
-        TextBox11.Text = TextBox11.Text.Replace("'", "''")
-        TextBox10.Text = TextBox10.Text.Replace("'", "''")
-        TextBox4.Text = TextBox4.Text.Replace("'", "''")
 
         Dim inviodatamodifica As Date = DateTimePicker3.Value.Date
         Dim inviodatamodificafinale2 = inviodatamodifica.Month & "/" & inviodatamodifica.Day & "/" & inviodatamodifica.Year
         Dim invioorariomodifica = Replace(ComboBox2.Text, ":00", "")
         Dim inviodatamodifica2 As Date = DateTimePicker2.Value.Date
         Dim inviodatamodificafinale22 = inviodatamodifica2.Month & "/" & inviodatamodifica2.Day & "/" & inviodatamodifica2.Year
-        identificativoordine = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente) VALUES (#" & inviodatamodificafinale22 & "#," & CInt(invioorariomodifica) & ",'" & TextBox16.Text & "','" & TextBox15.Text & "','" & TextBox14.Text & "','" & messaggio(0) & "','" & messaggio(1) & "','" & messaggio(2) & "','" & messaggio(3) & "',#" & inviodatamodificafinale2 & "#,'" & TextBox11.Text & "','" & TextBox10.Text & "','" & TextBox4.Text & "','" & ID & "')"
-        comand = New OleDbCommand(identificativoordine, objConnection)
-        da = CType(comand.ExecuteScalar(), OleDbDataAdapter)
-
-        TextBox16.Text = TextBox16.Text.Replace("''", "'")
-        TextBox15.Text = TextBox15.Text.Replace("''", "'")
-        TextBox14.Text = TextBox14.Text.Replace("''", "'")
-        TextBox11.Text = TextBox11.Text.Replace("''", "'")
-        TextBox10.Text = TextBox10.Text.Replace("''", "'")
-        TextBox4.Text = TextBox4.Text.Replace("''", "'")
+        identificativoordine = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente) VALUES (#" & inviodatamodificafinale22 & "#," & CInt(invioorariomodifica) & ",?,?,?,?,?,?,?,#" & inviodatamodificafinale2 & "#,?,?,?,'" & ID & "')"
+        Esegui(objConnection, identificativoordine, TextBox16.Text, TextBox15.Text, TextBox14.Text, messaggio(0), messaggio(1), messaggio(2), messaggio(3), TextBox11.Text, TextBox10.Text, TextBox4.Text)
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -98,15 +82,8 @@ Partial Public Class SchedaCliente2
         querycommand2reader.Close()
         nome2 = nome2.Replace("'", "''")
 
-        TextBox1.Text = TextBox1.Text.Replace("'", "''")
-        TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        TextBox3.Text = TextBox3.Text.Replace("'", "''")
-        identificativoordine = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Inserito il contatto: " & TextBox1.Text & " " & TextBox2.Text & " " & TextBox3.Text & " Del " & DateTimePicker2.Value.Date & " Ore:" & ComboBox2.Text.Replace("'", "''") & "','" & nome2 & "');"
-        comand3 = New OleDbCommand(identificativoordine, objConnection)
-        da3 = comand3.ExecuteScalar()
-        TextBox1.Text = TextBox1.Text.Replace("''", "'")
-        TextBox2.Text = TextBox2.Text.Replace("''", "'")
-        TextBox3.Text = TextBox3.Text.Replace("''", "'")
+        identificativoordine = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,'" & nome2 & "');"
+        Esegui(objConnection, identificativoordine, "Inserito il contatto: " & TextBox1.Text & " " & TextBox2.Text & " " & TextBox3.Text & " Del " & DateTimePicker2.Value.Date & " Ore:" & ComboBox2.Text)
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -142,7 +119,6 @@ oops:
         Dim identificativo As Integer = 0
         Dim da3 As OleDbDataAdapter
         Dim comand3 As OleDbCommand
-        TextBox26.Text = TextBox26.Text.Replace("'", "''")
         For i As Integer = 0 To 3 Step 1
 
             If (TextBox26.Text.Length - 250 * i > 250) Then
@@ -152,7 +128,6 @@ oops:
                 Exit For
             End If
         Next
-        TextBox26.Text = TextBox26.Text.Replace("''", "'")
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -167,27 +142,13 @@ oops:
             datafinefinale2 = (DateTime.Today.Month & "/" & DateTime.Today.Day & "/" & DateTime.Today.Year).ToString
         End If
 
-        TextBox16.Text = TextBox16.Text.Replace("'", "''")
-        TextBox15.Text = TextBox15.Text.Replace("'", "''")
-        TextBox14.Text = TextBox14.Text.Replace("'", "''")
-        TextBox11.Text = TextBox11.Text.Replace("'", "''")
-        TextBox10.Text = TextBox10.Text.Replace("'", "''")
-        TextBox4.Text = TextBox4.Text.Replace("'", "''")
         Dim inviodatamodifica As Date = DateTimePicker3.Value.Date
         Dim inviodatamodificafinale2 = inviodatamodifica.Month & "/" & inviodatamodifica.Day & "/" & inviodatamodifica.Year
         Dim invioorariomodifica = Replace(ComboBox2.Text, ":00", "")
         Dim inviodatamodifica2 As Date = DateTimePicker2.Value.Date
         Dim inviodatamodificafinale22 = inviodatamodifica2.Month & "/" & inviodatamodifica2.Day & "/" & inviodatamodifica2.Year
-        identificativoordine = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Fatto,Datafatto,Cliente) VALUES (#" & inviodatamodificafinale22 & "#," & CInt(invioorariomodifica) & ",'" & TextBox16.Text & "','" & TextBox15.Text & "','" & TextBox14.Text & "','" & messaggio(0) & "','" & messaggio(1) & "','" & messaggio(2) & "','" & messaggio(3) & "',#" & inviodatamodificafinale2 & "#,'" & TextBox11.Text & "','" & TextBox10.Text & "','" & TextBox4.Text & "','" & datafinefinale & "',#" & datafinefinale2 & "#,'" & ID & "')"
-        comand = New OleDbCommand(identificativoordine, objConnection)
-        da = CType(comand.ExecuteScalar(), OleDbDataAdapter)
-
-        TextBox16.Text = TextBox16.Text.Replace("''", "'")
-        TextBox15.Text = TextBox15.Text.Replace("''", "'")
-        TextBox14.Text = TextBox14.Text.Replace("''", "'")
-        TextBox11.Text = TextBox11.Text.Replace("''", "'")
-        TextBox10.Text = TextBox10.Text.Replace("''", "'")
-        TextBox4.Text = TextBox4.Text.Replace("''", "'")
+        identificativoordine = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Fatto,Datafatto,Cliente) VALUES (#" & inviodatamodificafinale22 & "#," & CInt(invioorariomodifica) & ",?,?,?,?,?,?,?,#" & inviodatamodificafinale2 & "#,?,?,?,'" & datafinefinale & "',#" & datafinefinale2 & "#,'" & ID & "')"
+        Esegui(objConnection, identificativoordine, TextBox16.Text, TextBox15.Text, TextBox14.Text, messaggio(0), messaggio(1), messaggio(2), messaggio(3), TextBox11.Text, TextBox10.Text, TextBox4.Text)
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -206,16 +167,8 @@ oops:
         querycommand2reader.Close()
         nome2 = nome2.Replace("'", "''")
 
-        TextBox1.Text = TextBox1.Text.Replace("'", "''")
-        TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        TextBox3.Text = TextBox3.Text.Replace("'", "''")
-
-        identificativoordine = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Duplicato il contatto: " & TextBox1.Text & " " & TextBox2.Text & " " & TextBox3.Text & " Del " & DateTimePicker2.Value.Date & " Ore:" & ComboBox2.Text.Replace("'", "''") & "','" & nome2 & "');"
-        comand3 = New OleDbCommand(identificativoordine, objConnection)
-        da3 = comand3.ExecuteScalar()
-        TextBox1.Text = TextBox1.Text.Replace("''", "'")
-        TextBox2.Text = TextBox2.Text.Replace("''", "'")
-        TextBox3.Text = TextBox3.Text.Replace("''", "'")
+        identificativoordine = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,'" & nome2 & "');"
+        Esegui(objConnection, identificativoordine, "Duplicato il contatto: " & TextBox1.Text & " " & TextBox2.Text & " " & TextBox3.Text & " Del " & DateTimePicker2.Value.Date & " Ore:" & ComboBox2.Text)
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()

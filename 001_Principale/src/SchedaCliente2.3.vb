@@ -34,9 +34,6 @@ Partial Public Class SchedaCliente2
 
         Dim c As Integer
         c = 0
-        ' Quotes are doubled before the note is split, so each 250-character piece already carries
-        ' the SQL escaping and the lengths count the doubled quotes.
-        TextBox26.Text = TextBox26.Text.Replace("'", "''")
         Dim note As Integer
         Dim length As Integer
 
@@ -48,7 +45,7 @@ Partial Public Class SchedaCliente2
         r(3) = ""
         ' The note is cut into up to four 250-character pieces for Nota1 to Nota4. For example,
         ' 600 characters become 250, 250, 100 and an empty fourth piece. An empty note gives four
-        ' empty pieces, and text beyond 1000 characters is not stored.
+        ' empty pieces; the note box takes no more than the 1000 characters they hold.
         For note = 0 To 3
             If length - (250 * note) > 250 Then
                 r(note) = TextBox26.Text.Substring(250 * note, 250)
@@ -58,17 +55,9 @@ Partial Public Class SchedaCliente2
             End If
         Next
 
-        ' Restores the note box to what the user typed once the escaped pieces are built.
-        TextBox26.Text = TextBox26.Text.Replace("''", "'")
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        TextBox16.Text = TextBox16.Text.Replace("'", "''")
-        TextBox15.Text = TextBox15.Text.Replace("'", "''")
-        TextBox14.Text = TextBox14.Text.Replace("'", "''")
-        TextBox11.Text = TextBox11.Text.Replace("'", "''")
-        TextBox10.Text = TextBox10.Text.Replace("'", "''")
-        TextBox4.Text = TextBox4.Text.Replace("'", "''")
         data3 = DateTimePicker3.Value.Date
         ' Access date literals between # are read month first, so the 3rd of February is written
         ' 2/3/year whatever the system culture.
@@ -88,30 +77,21 @@ Partial Public Class SchedaCliente2
             data2 = CDate(TextBox12.Text)
             datafatto = CStr(data2.Month) & "/" & CStr(data2.Day) & "/" & CStr(data2.Year)
             StrSQL = "UPDATE Scadenzario SET "
-            StrSQL = StrSQL & "Data=#" & dataappuntamento & "#,Orario=" & campo & ",Campo1='" & TextBox16.Text & "',Campo2='" & TextBox15.Text & "',Campo3='" & TextBox14.Text & "',"
-            StrSQL = StrSQL & "Nota1='" & r(0) & "',Nota2='" & r(1) & "',Nota3='" & r(2) & "',Nota4='" & r(3) & "',Datainserimento=#" & datainserimento & "#,"
+            StrSQL = StrSQL & "Data=#" & dataappuntamento & "#,Orario=" & campo & ",Campo1=?,Campo2=?,Campo3=?,"
+            StrSQL = StrSQL & "Nota1=?,Nota2=?,Nota3=?,Nota4=?,Datainserimento=#" & datainserimento & "#,"
             StrSQL = StrSQL & "Fatto='S',DataFatto=#" & datafatto & "#,"
-            StrSQL = StrSQL & "Campo4='" & TextBox11.Text & "',Campo5='" & TextBox10.Text & "',Campo6='" & TextBox4.Text & "' WHERE ID=" & c
+            StrSQL = StrSQL & "Campo4=?,Campo5=?,Campo6=? WHERE ID=" & c
 
-            objCommand2 = New OleDbCommand(StrSQL, objConnection)
-            objAdapter2 = objCommand2.ExecuteScalar
+            Esegui(objConnection, StrSQL, TextBox16.Text, TextBox15.Text, TextBox14.Text, r(0), r(1), r(2), r(3), TextBox11.Text, TextBox10.Text, TextBox4.Text)
         Else
             StrSQL = "UPDATE Scadenzario SET "
-            StrSQL = StrSQL & "Data=#" & dataappuntamento & "#,Orario=" & campo & ",Campo1='" & TextBox16.Text & "',Campo2='" & TextBox15.Text & "',Campo3='" & TextBox14.Text & "',"
-            StrSQL = StrSQL & "Nota1='" & r(0) & "',Nota2='" & r(1) & "',Nota3='" & r(2) & "',Nota4='" & r(3) & "',Datainserimento=#" & datainserimento & "#,"
+            StrSQL = StrSQL & "Data=#" & dataappuntamento & "#,Orario=" & campo & ",Campo1=?,Campo2=?,Campo3=?,"
+            StrSQL = StrSQL & "Nota1=?,Nota2=?,Nota3=?,Nota4=?,Datainserimento=#" & datainserimento & "#,"
             StrSQL = StrSQL & "Fatto='N',"
-            StrSQL = StrSQL & "Campo4='" & TextBox11.Text & "',Campo5='" & TextBox10.Text & "',Campo6='" & TextBox4.Text & "' WHERE ID=" & c
+            StrSQL = StrSQL & "Campo4=?,Campo5=?,Campo6=? WHERE ID=" & c
 
-            objCommand2 = New OleDbCommand(StrSQL, objConnection)
-            objAdapter2 = objCommand2.ExecuteScalar
+            Esegui(objConnection, StrSQL, TextBox16.Text, TextBox15.Text, TextBox14.Text, r(0), r(1), r(2), r(3), TextBox11.Text, TextBox10.Text, TextBox4.Text)
         End If
-        ' Undoes the quote doubling so the boxes show the user's text again.
-        TextBox16.Text = TextBox16.Text.Replace("''", "'")
-        TextBox15.Text = TextBox15.Text.Replace("''", "'")
-        TextBox14.Text = TextBox14.Text.Replace("''", "'")
-        TextBox11.Text = TextBox11.Text.Replace("''", "'")
-        TextBox10.Text = TextBox10.Text.Replace("''", "'")
-        TextBox4.Text = TextBox4.Text.Replace("''", "'")
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -129,17 +109,10 @@ Partial Public Class SchedaCliente2
         utentecanc = objReader2(0)
         objReader2.Close()
         utentecanc = utentecanc.Replace("'", "''")
-        TextBox1.Text = TextBox1.Text.Replace("'", "''")
-        TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        TextBox3.Text = TextBox3.Text.Replace("'", "''")
         ' Ora is hour and minute without padding, so 9:05 is stored as "9:5". Data is Now.Date
         ' written as text in the current culture.
-        StrSQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Modificato il contatto: " & TextBox1.Text & " " & TextBox2.Text & " " & TextBox3.Text & " Del " & DateTimePicker2.Value.Date & " Ore:" & ComboBox2.Text.Replace("'", "''") & "','" & utentecanc & "');"
-        objCommand = New OleDbCommand(StrSQL, objConnection)
-        objAdapter = objCommand.ExecuteScalar
-        TextBox1.Text = TextBox1.Text.Replace("''", "'")
-        TextBox2.Text = TextBox2.Text.Replace("''", "'")
-        TextBox3.Text = TextBox3.Text.Replace("''", "'")
+        StrSQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,'" & utentecanc & "');"
+        Esegui(objConnection, StrSQL, "Modificato il contatto: " & TextBox1.Text & " " & TextBox2.Text & " " & TextBox3.Text & " Del " & DateTimePicker2.Value.Date & " Ore:" & ComboBox2.Text)
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If

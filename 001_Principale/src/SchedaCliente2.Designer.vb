@@ -54,7 +54,7 @@ Partial Class SchedaCliente2
         TextBox11 = Campo(Me, "Dato 4", New TextBox, 0, 14)
         TextBox10 = Campo(Me, "Dato 5", New TextBox, 1, 14)
         TextBox4 = Campo(Me, "Dato 6", New TextBox, 2, 14)
-        TextBox26 = Campo(Me, "Note", New TextBox With {.Multiline = True, .Height = 50}, 0, 15, 630)
+        TextBox26 = Campo(Me, "Note", New TextBox With {.Multiline = True, .Height = 50, .MaxLength = 1000}, 0, 15, 630)
         Button5 = Campo(Me, "", New Button With {.Text = "Nuovo"}, 0, 17, 90)
         Button9 = Campo(Me, "", New Button With {.Text = "Salva nuovo", .Enabled = False}, 0, 17, 90)
         Button9.Left = 120

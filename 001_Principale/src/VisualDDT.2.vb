@@ -352,10 +352,10 @@ ESEGUI_LOGO_OKBASE:
             End If
             e.Graphics.DrawString(CType(risultato & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 90 - (Int(risultato_formattato.ToString.Length) * 5) + spazio, 807) 'Scrive il testo
 
-            ' Multiplying the text by 1 converts it to a number with the current culture. An empty
-            ' or non-numeric box raises an error and jumps to okbin2.
-            porto = ((risultato - imponibilelordo) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1))
-            porto_formattato = porto.ToString.Substring(0, porto_formattato.ToString.IndexOf(",") + 2)
+            ' Multiplying the text by 1 converts it to a number with the current culture; an empty
+            ' box counts as 0. A non-numeric box raises an error and jumps to okbin2.
+            porto = ((risultato - imponibilelordo) + (If(TextBox15.Text = "", 0, TextBox15.Text) * 1) + (If(TextBox16.Text = "", 0, TextBox16.Text) * 1) + (If(TextBox17.Text = "", 0, TextBox17.Text) * 1))
+            porto_formattato = porto.ToString.Substring(0, porto.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(porto), ",")) = 1 Then
                 spazio = 20
                 spaziostringa = ""
@@ -428,8 +428,9 @@ ESEGUI_LOGO_OKBASE:
             NumPagParziale = 1
             NumeroRighe = DataGridView1.Rows.Count
             ' Pages needed at 20 rows each: 40 rows gives Int(2.99) = 2, 41 rows gives Int(3.04) =
-            ' 3, and 0 rows gives 0. These values serve the next print job, not this one.
-            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+            ' 3, and 0 rows gives the one page that is printed. These values serve the next print
+            ' job, not this one.
+            NumPagine = Math.Max(1, Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01)))
             RIGHEfatte = 0
         Else
             ' Makes PrintDocument raise PrintPage again for the next page.
@@ -443,6 +444,11 @@ okbin2:
         ' Normal flow also falls through to this label, with no error, and exits. On error the
         ' user gets a message box and a line is appended to Error.log in the application folder.
         If Err.Number <> 0 Then
+            ' The next print starts again from the first row and page.
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         Else

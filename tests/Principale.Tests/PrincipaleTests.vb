@@ -55,6 +55,9 @@ Public Class PrincipaleTests
     <Fact>
     Public Sub OptionsBackgroundGoodsLabelsAndUsers()
         DopoPrimoAvvio()
+        ' A row saved once and deleted: the counter of Table04 is past 1.
+        Sql("INSERT INTO Table04 (CampoA1) VALUES ('x')")
+        Sql("DELETE FROM Table04")
         Ui.Run(Sub()
                    Dim p = Avvia()
                    p.PredefinitoToolStripMenuItem.PerformClick()
