@@ -306,7 +306,7 @@ errorHandler:
         CheckBox2.Checked = False
         CheckBox3.Checked = False
         NumericUpDown1.Value = 0
-        ComboBox1.SelectedIndex = 0
+        If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
         ' Clearing first forces CheckedChanged to fire again on True even if RadioButton1 was
         ' already checked.
         RadioButton1.Checked = False
@@ -380,10 +380,10 @@ errorHandler:
         Dim qta As Object = TextBox13.Text
         If TextBox13.Text = "" Then qta = "0"
 
-        ' And binds tighter than Or, so a 12-character TextBox1 alone enables Button1, even with
-        ' quantity 0 or no warehouse. All operands are evaluated, and Int on non-numeric text
-        ' raises an error.
-        If (Int(qta) > 0 And ComboBox1.Enabled And ComboBox1.Text <> "" And TextBox1.Text.Length = LUNGHEZZA Or TextBox1.Text.Length = 12 Or TextBox2.Text <> "" And ComboBox1.Enabled) Then
+        ' A warehouse is needed in every case. And binds tighter than Or, so a 12-character
+        ' TextBox1 or an internal code enables Button1 even with quantity 0. All operands are
+        ' evaluated, and Int on non-numeric text raises an error.
+        If ((Int(qta) > 0 And TextBox1.Text.Length = LUNGHEZZA Or TextBox1.Text.Length = 12 Or TextBox2.Text <> "") And ComboBox1.Enabled And ComboBox1.Text <> "") Then
             Button1.Enabled = True
         Else
             Button1.Enabled = False

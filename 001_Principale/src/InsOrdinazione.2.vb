@@ -314,6 +314,8 @@ Capterr:
             TextBox10.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value.ToString
             ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString
 
+            ComboBox7.SelectedIndex = -1
+            ComboBox8.SelectedIndex = -1
             ComboBox7.SelectedItem = ricavaTaglia(CInt(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(10).Value.ToString))
             If ComboBox7.Text <> "" Then
                 ComboBox8.SelectedItem = ricavaColore(CInt(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(10).Value.ToString))

@@ -59,7 +59,9 @@ Partial Public Class InsOrdinazione
         If System.IO.File.Exists(ImmagineString) Then
             Dim Stringa As String
 
-            e.Graphics.DrawImage(Image.FromFile(ImmagineString), 40, 10, 200, 100)
+            Using logoImmagine = Image.FromFile(ImmagineString)
+                e.Graphics.DrawImage(logoImmagine, 40, 10, 200, 100)
+            End Using
 
             Stringa = DatiRipartizione(1).ToString
             e.Graphics.DrawString(Stringa, FontLogo, Brushes.Black, 40, 111)

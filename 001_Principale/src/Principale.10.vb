@@ -35,9 +35,9 @@ Partial Public Class Principale
 
                 OpenFileDialog1.InitialDirectory = "C:\"
                 OpenFileDialog1.Filter = "Text Files (*.mdb)|*.mdb"
-                OpenFileDialog1.ShowDialog()
+                Dim sceltaFile As DialogResult = OpenFileDialog1.ShowDialog()
 
-                If OpenFileDialog1.CheckFileExists And OpenFileDialog1.FileName.Contains("Database") = True Then
+                If sceltaFile = DialogResult.OK And OpenFileDialog1.FileName.Contains("Database") = True Then
 
                     If MsgBox("ATTENZIONE !!!" & Chr(13) & "Si sta per impostare il percorso di rete del cliente." & Chr(13) & "PROCEDERE?", MsgBoxStyle.YesNo) = vbYes Then
 
@@ -203,6 +203,8 @@ Partial Public Class Principale
 
             For i As Integer = 0 To totale - 1
                 reader1.Read()
+                ' A customer without a birth date has no birthday to show.
+                If IsDBNull(reader1(5)) Then Continue For
                 dataNascita = CDate(reader1(5))
 
                 If Date.TryParse(dataNascita.Month.ToString & "/" & dataNascita.Day.ToString & "/" & dataNascita.Year.ToString, dataProva) Then

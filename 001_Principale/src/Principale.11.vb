@@ -151,11 +151,11 @@ Partial Public Class Principale
         ora11 = "Ora1<" & DateAdd(DateInterval.Hour, 1, (Date.Now)).Hour & ""
         min11 = "Min1<" & DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute & ""
         ' Minute of day of the next minute: at 14:30 that is 31 + 840 = 871, at 14:59 it is 900.
-        ' This condition applies to every row, whatever its date.
+        ' This condition applies to today's alarms; those of an earlier day are due at any time.
         estore = "(Min1+(Ora1*60))<" & (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute) + (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Hour) * 60)) & ""
 
 
-        selezione = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((" & data11 & ") AND (" & data11 & " AND " & estore & ")))"
+        selezione = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#) OR (" & data11 & " AND " & estore & ")))"
         cmd1 = New OleDb.OleDbCommand(selezione, MyConnection2)
         reader1 = cmd1.ExecuteReader()
         reader1.Read()

@@ -45,7 +45,7 @@ Partial Public Class Principale
                     ip2 = HTMLmeteo(0).IndexOf("<div id=" & """".ToString & (k + 1))
                     HTMLmeteo(k + 1) = HTMLmeteo(0).Substring(ip1, ip2 - ip1)
                 Next
-                ip1 = HTMLmeteo(0).IndexOf("<div id=" + """".ToString + "14")
+                ip1 = HTMLmeteo(0).IndexOf("<div id=" + """".ToString + "13")
                 ' The last day's slice ends at this page text. If the text is missing, IndexOf
                 ' gives -1, Substring throws, and nothing is saved on this load.
                 ip2 = HTMLmeteo(0).IndexOf("Per esprimere il tuo voto")
@@ -97,7 +97,7 @@ Partial Public Class Principale
                     '_________________________________________________________________________________________________
                     'PARTE2_2
                     'Verifica se è già registrata
-                    test0 = "SELECT count(*) FROM " & "DatiMeteo" & " WHERE " & "DataMeteo" & "=#" & Giorno(I).data & "#"
+                    test0 = "SELECT count(*) FROM " & "DatiMeteo" & " WHERE " & "DataMeteo" & "=#" & Giorno(I).data.Month & "/" & Giorno(I).data.Day & "/" & Giorno(I).data.Year & "#"
                     gettoday0 = New OleDbCommand(test0, conn)
                     getri = gettoday0.ExecuteReader
                     getri.Read()
@@ -107,7 +107,7 @@ Partial Public Class Principale
 
                     '_________________________________________________________________________________________________
                     If n0 > 0 Then
-                        test0 = "UPDATE " & "DatiMeteo" & " SET " & "MaxC" & "=" & Giorno(I).Max & ", " & "MinC=" & Giorno(I).Min & ", " & "Tipologia=?" & " WHERE " & "DataMeteo" & "=#" & Giorno(I).data & "#"
+                        test0 = "UPDATE " & "DatiMeteo" & " SET " & "MaxC" & "=" & Giorno(I).Max & ", " & "MinC=" & Giorno(I).Min & ", " & "Tipologia=?" & " WHERE " & "DataMeteo" & "=#" & Giorno(I).data.Month & "/" & Giorno(I).data.Day & "/" & Giorno(I).data.Year & "#"
                     Else
                         test0 = "INSERT INTO " & "DatiMeteo" & " (" & "DataMeteo" & "," & "MaxC" & "," & "MinC" & "," & "Tipologia) VALUES ('" & Giorno(I).data & "'," & Giorno(I).Max & "," & Giorno(I).Min & ",?)"
                     End If
@@ -122,7 +122,7 @@ Partial Public Class Principale
 
                 '_________________________________________________________________________________________________
                 'marca conferma
-                Sql = "SELECT count(*) FROM " & "MeteoOnLine" & " WHERE " & "DataOggi" & "=#" & System.DateTime.Today.Date & "#"
+                Sql = "SELECT count(*) FROM " & "MeteoOnLine" & " WHERE " & "DataOggi" & "=#" & Today.Month & "/" & Today.Day & "/" & Today.Year & "#"
                 gettoday = New OleDbCommand(Sql, conn)
                 sdr = gettoday.ExecuteReader
                 sdr.Read()

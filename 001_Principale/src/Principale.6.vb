@@ -100,6 +100,8 @@ errHandle:
         ' must refresh DatiHardware.CodiceHD before controlloSecutityDEMO compares it with the
         ' serial stored at install time in DatiSoftware.
         ControlloDB()
+        ' Without the database the window closes, and no other check opens it.
+        If ReFunControlli = 1 Then Return ReFunControlli
 
         assegnaDatiHardware()
 

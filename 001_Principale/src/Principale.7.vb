@@ -215,8 +215,8 @@ Partial Public Class Principale
             Dim cmdNomeUtente As OleDbCommand
             Dim drNomeUtente As OleDbDataReader
 
-            ' There is no filter here, so the name comes from the first row returned.
-            comando = "SELECT Nome FROM Utente"
+            ' The name of the one active user.
+            comando = "SELECT Nome FROM Utente WHERE Attivo='SI'"
             cmdNomeUtente = New OleDbCommand(comando, objConnection)
             drNomeUtente = cmdNomeUtente.ExecuteReader
             drNomeUtente.Read()

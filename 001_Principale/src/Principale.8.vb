@@ -80,15 +80,13 @@ Partial Public Class Principale
 
     Private Sub ToolStripMenuItem55_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem55.Click
 
-        ' The path is relative, so it is resolved against the process's current directory, not
-        ' Application.StartupPath as the backup and support paths are. A manual that sits next to
-        ' the executable is found only when the program is started from that folder.
-        If File.Exists("Manuale.pdf") = False Then
+        ' The manual sits next to the executable, as the backup and support files do.
+        If File.Exists(IO.Path.Combine(Application.StartupPath, "Manuale.pdf")) = False Then
             MsgBox("Manuale non disponibile!", MsgBoxStyle.Critical)
         Else
             ' "open" goes to the PDF viewer as a command-line argument. The file itself is opened
             ' through the shell's association for .pdf.
-            Process.Start("Manuale.pdf", "open")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "Manuale.pdf"), "open")
         End If
 
 

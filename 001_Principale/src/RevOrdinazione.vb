@@ -87,7 +87,9 @@ Partial Public Class RevOrdinazione
         ' If the logo file exists, the company details go in small bold type under the logo.
         ' Otherwise they go in larger bold type at the top, in the space the logo would use.
         If System.IO.File.Exists(LOGO) Then
-            e.Graphics.DrawImage(Image.FromFile(LOGO), 40, 10, 200, 100)
+            Using logoImmagine = Image.FromFile(LOGO)
+                e.Graphics.DrawImage(logoImmagine, 40, 10, 200, 100)
+            End Using
 
             LOGODITTA = dr6(1).ToString()
             e.Graphics.DrawString(LOGODITTA, Printfont5, Brushes.Black, 40, 111)

@@ -57,7 +57,9 @@ ESEGUI_LOGO_OKBASE:
         If System.IO.File.Exists(LOGO) Then
 
             '*** Carica Immagine in File ***
-            e.Graphics.DrawImage(System.Drawing.Bitmap.FromFile(LOGO), 40, 10, 200, 100)
+            Using logoImmagine = System.Drawing.Bitmap.FromFile(LOGO)
+                e.Graphics.DrawImage(logoImmagine, 40, 10, 200, 100)
+            End Using
             '***********************************
             dati = rsLOGO(1).ToString
             e.Graphics.DrawString(dati, fontSmall7, System.Drawing.Brushes.Black, 40, 111) 'Scrive il testo

@@ -263,9 +263,9 @@ errore:
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         'controlli inserimento
         On Error Resume Next
-        ' Here the limit for the discount is the unit price, without the quantity.
+        ' As in the text boxes, the discount may reach the price times the quantity.
         Dim prezzo As Double = CDbl(TextBox14.Text)
-        Dim tot As Double = CDbl(TextBox12.Text)
+        Dim tot As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And prezzo <= tot Then
             Button5.Enabled = True
         Else
@@ -277,7 +277,7 @@ errore:
         'controlli inserimento
         On Error Resume Next
         Dim prezzo As Double = CDbl(TextBox14.Text)
-        Dim tot As Double = CDbl(TextBox12.Text)
+        Dim tot As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And prezzo <= tot Then
             Button5.Enabled = True
         Else

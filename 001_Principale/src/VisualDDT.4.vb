@@ -401,10 +401,8 @@ ErrorHandler:
             If DateTime.TryParse(stringacontrollaData, myDate1) Then
                 myDate1 = CDate(stringacontrollaData)
             Else
-                ' When Data01 is null or doesn't parse, today is used, built as day/month/year
-                ' text, so it converts back to today only under a culture that reads the day
-                ' first.
-                myDate1 = Today.Day & "/" & Today.Month & "/" & Today.Year
+                ' When Data01 is null or doesn't parse, today is used.
+                myDate1 = Today
             End If
             DateTimePicker1.Value = myDate1
             objReader1.Close()

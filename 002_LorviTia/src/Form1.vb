@@ -19,8 +19,8 @@ Public Class Form1
     Public WithEvents TCP00 As New System.Net.WebClient
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If ProgressBar1.Value < 100 Then
-            e.Cancel = False
+        If Valore < 100 And BackgroundWorker1.IsBusy Then
+            e.Cancel = True
             MsgBox("Aggiornamento non completato!" & vbCr & "Attendere...", MsgBoxStyle.Exclamation)
         End If
     End Sub
@@ -46,16 +46,6 @@ Public Class Form1
         Scritta(1) = "Fase 1 - Inizializzazione   IN ESECUZIONE"
 
         Dim URL As String = ""
-
-        Dim Count0 As Integer = 0
-        Dim f0 As Process()
-        Do
-            f0 = Process.GetProcessesByName(nomefile) 'ELENCO DELLE ISTANZE
-            If f0.Length <= 0 Then Exit Do
-            Count0 = Count0 - 1
-            Count0 = Count0 + 1
-            If Count0 > 3 Then Exit Do
-        Loop
 
         Valore = 10
         Scritta(1) = "Fase 1 - Inizializzazione   FATTO"
@@ -86,6 +76,17 @@ Public Class Form1
             Problema(URL)
             Exit Sub
         End Try
+
+        'ATTENDE LA CHIUSURA DEL PROGRAMMA, ORA CHE IL SUO NOME E' NOTO
+        Dim Count0 As Integer = 0
+        Dim f0 As Process()
+        Do
+            f0 = Process.GetProcessesByName(nomefile) 'ELENCO DELLE ISTANZE
+            If f0.Length <= 0 Then Exit Do
+            Threading.Thread.Sleep(1000)
+            Count0 = Count0 + 1
+            If Count0 > 3 Then Exit Do
+        Loop
 
         Try
             Scritta(3) = "Fase 3 - Copia di BackUp    IN ESECUZIONE"
@@ -124,7 +125,7 @@ Public Class Form1
             Dim Count4 As Integer = 0
             Do
                 If File.Exists(Application.StartupPath & "\" & nomefile & "AGG.exe") Then Exit Do
-                Count4 = Count4 - 1
+                Threading.Thread.Sleep(1000)
                 Count4 = Count4 + 1
                 If Count4 > 3 Then Exit Do
             Loop
@@ -147,7 +148,7 @@ Public Class Form1
             Dim Count5 As Integer = 0
             Do
                 If Not File.Exists(Application.StartupPath & "\" & nomefile & ".exe") Then Exit Do
-                Count5 = Count5 - 1
+                Threading.Thread.Sleep(1000)
                 Count5 = Count5 + 1
                 If Count5 > 3 Then Exit Do
             Loop
@@ -180,7 +181,7 @@ Public Class Form1
             Dim Count6 As Integer = 0
             Do
                 If File.Exists(Application.StartupPath & "\" & nomefile & ".exe") Then Exit Do
-                Count6 = Count6 - 1
+                Threading.Thread.Sleep(1000)
                 Count6 = Count6 + 1
                 If Count6 > 3 Then Exit Do
             Loop
@@ -195,7 +196,7 @@ Public Class Form1
             Dim Count7 As Integer = 0
             Do
                 If File.Exists(Application.StartupPath & "\" & nomefile & ".exe") Then Exit Do
-                Count7 = Count7 - 1
+                Threading.Thread.Sleep(1000)
                 Count7 = Count7 + 1
                 If Count7 > 3 Then Exit Do
             Loop
@@ -205,6 +206,7 @@ Public Class Form1
             Me.Close()
         End If
 
+        Valore = 100
         Me.Close()
     End Sub
 
@@ -238,8 +240,18 @@ Public Class Form1
         If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
             aggiornamento()
         Else
+            'NOME DEL PROGRAMMA DA RIAVVIARE
+            Try
+                If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+                Dim oread As OleDb.OleDbDataReader = New OleDb.OleDbCommand("SELECT Nome FROM TABAGG WHERE ID=0", objConnection).ExecuteReader()
+                If oread.Read() Then nomefile = oread(0).ToString()
+                oread.Close()
+                objConnection.Close()
+            Catch ex As Exception
+            End Try
             MsgBox("Nessun Collegamento Internet!" & vbCr & "Impossibile Aggiornare il Software " & nomefile, MsgBoxStyle.Critical)
             Process.Start(Application.StartupPath & "/" & nomefile & ".exe", "open")
+            Valore = 100
             Me.Close()
         End If
     End Sub

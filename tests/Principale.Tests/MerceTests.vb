@@ -191,6 +191,24 @@ Public Class MerceTests
         Assert.Equal("27,00", Sql("SELECT Campo7 FROM Merce")(0)(0))
     End Sub
 
+    ' No warehouse, and the user adds none: nothing can be loaded, and the form still clears.
+    <Fact>
+    Public Sub WithoutAWarehouseNothingIsLoaded()
+        DopoPrimoAvvio()
+        Ui.Run(Sub()
+                   Ui.Answer = MsgBoxResult.No
+                   Avvia().CaricoToolStripMenuItem.PerformClick()
+                   Dim f = Forms.CaricoMerce
+                   f.RadioButton2.Checked = True
+                   f.RadioButton1.Checked = True
+                   f.TextBox1.Text = "800000000012"
+                   f.TextBox13.Text = "5"
+                   Assert.False(f.Button1.Enabled)
+                   f.Button2.PerformClick()
+               End Sub)
+        Assert.True(Shown("bisogna inserire almeno un magazzino"))
+    End Sub
+
     <Fact>
     Public Sub AnEmptyColourIsRefused()
         Input()

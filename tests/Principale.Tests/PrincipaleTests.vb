@@ -27,6 +27,16 @@ Public Class PrincipaleTests
                    Assert.False(Forms.ElencoUtenti.Visible)
                End Sub)
         Assert.True(Shown("Problema al DataBase!"))
+        ' The database file gone: the check says so, and no later check opens it.
+        Ui.Run(Sub()
+                   Dim p = Avvia()
+                   For Each f In IO.Directory.GetFiles(Folder, "Database.mdb*")
+                       IO.File.Delete(f)
+                   Next
+                   p.ElencoUtentiToolStripMenuItem.PerformClick()
+                   Assert.False(Forms.ElencoUtenti.Visible)
+               End Sub)
+        Assert.True(Shown("ERRORE 5059"))
     End Sub
 
     <Fact>
@@ -97,6 +107,8 @@ Public Class PrincipaleTests
         DopoPrimoAvvio()
         Sql("DELETE FROM Allarme")
         Sql("INSERT INTO Allarme (ID,Data1,Ora1,Min1,Descrizione,OK) VALUES (9,?,?,?,'Chiamare il fornitore',1)", Today.ToString("yyyy-MM-dd HH:mm:ss"), Now.AddMinutes(1).Hour, Now.AddMinutes(1).Minute)
+        ' Yesterday's alarm late in the day fell due while the program was closed.
+        Sql("INSERT INTO Allarme (ID,Data1,Ora1,Min1,Descrizione,OK) VALUES (8,?,23,59,'Ieri sera',1)", Today.AddDays(-1).ToString("yyyy-MM-dd HH:mm:ss"))
         Ui.Run(Sub()
                    Dim p = Avvia()
                    Assert.True(p.Timer2.Enabled)
@@ -108,6 +120,7 @@ Public Class PrincipaleTests
                    p.NumerazioniDateToolStripMenuItem.PerformClick()
                End Sub)
         Assert.True(Shown("DDT: nessuno"))
+        Assert.True(Shown("scaduti mentre il software non era attivo"))
     End Sub
 
     <Fact>

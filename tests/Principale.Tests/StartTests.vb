@@ -95,6 +95,9 @@ Public Class StartBranchTests
                    Assert.Equal({"anna", "Dipendente"}, {p.TextBox6.Text, p.TextBox1.Text})
                End Sub)
         Assert.Equal(1L, Sql("SELECT count(*) FROM Operazioni WHERE Utente='anna' AND Testo LIKE '%avviato il Software'")(0)(0))
+        ' mario made inactive: anna, the one active user left, is the one who works.
+        Sql("UPDATE Utente SET Attivo='NO' WHERE Nome='mario'")
+        Ui.Run(Sub() Assert.Equal("anna", Avvia().TextBox6.Text))
     End Sub
 
     ' A custom background chosen before (Table19 'Sfondo', Sfondo.png) shows at the start.
@@ -118,6 +121,8 @@ Public Class StartBranchTests
         DopoPrimoAvvio()
         Sql("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Anna',?)", Today.AddYears(-30).ToString("yyyy-MM-dd HH:mm:ss"))
         Sql("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Verdi','Luca',?)", Today.AddDays(1).AddYears(-30).ToString("yyyy-MM-dd HH:mm:ss"))
+        ' A customer whose birth date is not known comes first.
+        Sql("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome) VALUES ('','Bianchi','Sara')")
         Ui.Run(Sub()
                    Avvia()
                    Assert.True(Shown("Rossi Anna"))
