@@ -6,6 +6,7 @@ Public Class DDTTests
         Sql("INSERT INTO ClienteDDT (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES " &
             "(1,'Alfa Srl','Bianchi','Paolo','Verdi','3','20100','Milano','111','BNC','Italia','MI','R'),(2,'','Neri','Sara','Po','9','10100','Torino','','NRS','Italia','TO','CN')")
         Sql("INSERT INTO DatiDDT (Nome,Via,N,CAP,Citta,Provincia,Piva,CF,Reg,Logo) VALUES ('Boutique Srl','Corso','1','00100','Roma','RM','123','BTQ','','')")
+        Sql("INSERT INTO Misura (Nome) VALUES ('pz')")
         Sql("INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22),(2,0,4,10,22)")
         Sql("INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE) VALUES " &
             "(1,'Maglia','pz',2,10,0.22,0,'M1'),(1,'Gonna','pz',1,30,0.22,5,'G1'),(2,'Sciarpa','pz',3,5,0.1,0,'S1'),(2,'Cappello','pz',1,8,0.04,0,'C1')")
@@ -33,6 +34,14 @@ Public Class DDTTests
                    Assert.Equal({"Maglia", "Gonna"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)))
                    Assert.Equal(54.9, CDbl(f.DataGridView3.Rows(0).Cells(1).Value), 2)
                    Assert.Equal(50.0, CDbl(f.DataGridView2.Rows(3).Cells(0).Value), 2)
+                   ' 3 x 10,00 with 20,00 off is a line to add, whichever field is filled last.
+                   f.TextBox11.Text = "Giacca"
+                   f.TextBox10.Text = "3"
+                   f.TextBox12.Text = "10"
+                   f.TextBox14.Text = "20"
+                   f.ComboBox2.SelectedIndex = 0
+                   f.ComboBox3.SelectedIndex = 1
+                   Assert.True(f.Button5.Enabled)
                    Scegli(f, 4, 2)
                    Assert.Equal({"Neri", "Sara", "Torino"}, {f.TextBox19.Text, f.TextBox21.Text, f.TextBox3.Text})
                    Assert.Equal(2, f.DataGridView1.Rows.Count)
@@ -51,6 +60,7 @@ Public Class DDTTests
                    Assert.Equal(24.82, CDbl(fattura.DataGridView3.Rows(0).Cells(1).Value), 2)
                End Sub)
         Assert.True(Shown("Anteprima"))
+        Assert.False(Shown("Unexpected error"))
         Assert.Equal(1, pagine)
     End Sub
 End Class

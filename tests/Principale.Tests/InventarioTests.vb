@@ -25,6 +25,8 @@ Public Class InventarioTests
     <Fact>
     Public Sub StockPerWarehouseAndForAllThenPrint()
         Input()
+        ' An article without a purchase price is listed as such in the printed total.
+        Sql("UPDATE Merce SET Campo2='' WHERE ID=3")
         Dim pagine = 0
         Ui.Run(Sub()
                    Avvia().InventarioMagazzinoToolStripMenuItem.PerformClick()
@@ -43,6 +45,7 @@ Public Class InventarioTests
                    f.Button2.PerformClick()
                End Sub)
         Assert.True(Shown("Anteprima"))
+        Assert.False(Shown("Unexpected error"))
         Assert.True(pagine > 0)
     End Sub
 

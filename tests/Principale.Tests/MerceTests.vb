@@ -177,18 +177,25 @@ Public Class MerceTests
     <Fact>
     Public Sub ModifyAPriceWithNoQuantity()
         Input()
-        Sql("INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo3,Campo4,Campo7,FornitoreNome) VALUES ('8000000000098','','Giacca','Nero','M','29,00','Non definito')")
+        Sql("INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo3,Campo4,Campo7,FornitoreNome) VALUES ('8000000000098','','Giacca','Nero','M','29,00','Non definito'),('8000000000111','','Gonna','Blu','S','15,00','Tessuti Srl')")
         Ui.Run(Sub()
                    Avvia().ModificaMerceToolStripMenuItem.PerformClick()
                    Dim f = Forms.ModMerce
+                   f.TextBox1.Text = "8000000000111"
+                   Clicca(f.DataGridView1, 0)
+                   Assert.Equal("Tessuti Srl", f.ComboBox2.Text)
                    f.TextBox1.Text = "8000000000098"
                    Assert.False(f.Button1.Enabled)
                    Clicca(f.DataGridView1, 0)
+                   ' A supplier that is not in the list shows as stored, not as the one before.
+                   Assert.Equal("Non definito", f.ComboBox2.Text)
                    f.TextBox9.Text = "27,00"
+                   ' No supplier given: saved as "Non definito".
+                   f.ComboBox2.Text = ""
                    f.Button1.PerformClick()
                End Sub)
         Assert.True(Shown("La merce è stata modificata."))
-        Assert.Equal("27,00", Sql("SELECT Campo7 FROM Merce")(0)(0))
+        Assert.Equal({"27,00", "Non definito"}, Sql("SELECT Campo7,FornitoreNome FROM Merce WHERE CODBAR='8000000000098'")(0).Select(Function(v) CStr(v)))
     End Sub
 
     ' No warehouse, and the user adds none: nothing can be loaded, and the form still clears.

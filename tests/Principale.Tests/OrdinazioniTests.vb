@@ -9,14 +9,14 @@ Public Class OrdinazioniTests
         Sql("INSERT INTO DatiOrdinazione (Nome,Via,N,CAP,Citta,Provincia,Piva,CF,Reg,Logo) VALUES ('Boutique Srl','Corso','1','00100','Roma','RM','123','BTQ','','')")
     End Sub
 
-    Private Shared Sub Riga(f As Global.Principale.InsOrdinazione, codice As String, taglia As String, colore As String, quantita As String)
+    Private Shared Sub Riga(f As Global.Principale.InsOrdinazione, codice As String, taglia As String, colore As String, quantita As String, Optional sconto As String = "0")
         f.ComboBox2.Text = "pz"
         f.TextBox10.Text = quantita
         f.ComboBox5.SelectedItem = codice
         f.ComboBox7.SelectedItem = taglia
         f.ComboBox8.SelectedItem = colore
         f.ComboBox3.Text = "22"
-        f.TextBox14.Text = "0"
+        f.TextBox14.Text = sconto
         f.Button5.PerformClick()
     End Sub
 
@@ -45,6 +45,12 @@ Public Class OrdinazioniTests
                    Next
                    Assert.Equal("3", f.TextBox1.Text)
                    Assert.Equal(0, f.DataGridView1.Rows.Count)
+                   ' A discount below one unit comes off the line's amount: (2 x 10,00 - 0,50) + 22%.
+                   Riga(f, "EXT1", "M", "Rosso", "2", "0,50")
+                   Assert.Equal(23.79, CDbl(f.DataGridView1.Rows(0).Cells(8).Value), 2)
+                   ' A line that can't be made (no discount) is not left in the grid.
+                   Riga(f, "EXT2", "S", "Blu", "1", "")
+                   Assert.Equal(1, f.DataGridView1.Rows.Count)
                End Sub)
         Assert.True(Shown("Ordinazione emessa"))
         ' The second order's preview, opened in the same window, shows its page too.
@@ -78,6 +84,7 @@ Public Class OrdinazioniTests
                    f.Button2.PerformClick()
                End Sub)
         Assert.True(Shown("Ordinazione modificata"))
+        Assert.False(Shown("Unexpected error"))
         Assert.Equal(1, pagine)
         Assert.Equal({"Contanti", "Consegna entro maggio"}, Sql("SELECT Pagamento,Validita FROM Ordinazioni WHERE Numero=1")(0).Select(Function(v) CStr(v)))
         Assert.Equal("Bonifico", Sql("SELECT Pagamento FROM Ordinazioni WHERE Numero=2")(0)(0))

@@ -15,9 +15,10 @@ Public Class SchedaClienteTests
         Return Forms.SchedaCliente2
     End Function
 
-    Private Shared Sub Appuntamento(f As Global.Principale.SchedaCliente2, oggetto As String, giorni As Integer)
+    Private Shared Sub Appuntamento(f As Global.Principale.SchedaCliente2, oggetto As String, giorni As Integer, Optional nota As String = "")
         f.Button5.PerformClick()
         f.TextBox16.Text = oggetto
+        f.TextBox26.Text = nota
         f.DateTimePicker2.Value = Today.AddDays(giorni)
         f.ComboBox2.Text = "10:00"
         f.Button9.PerformClick()
@@ -34,7 +35,8 @@ Public Class SchedaClienteTests
                    f = Apri(0)
                    Assert.Equal({"Bianchi", "Anna", "Via Po 1", "333"}, {f.TextBox2.Text, f.TextBox3.Text, f.TextBox31.Text, f.TextBox33.Text})
                    Assert.Equal("Privacy: consenso dato", f.Label21.Text)
-                   Appuntamento(f, "Prova abito", 3)
+                   ' The note's apostrophe falls on the end of its first 250-character piece.
+                   Appuntamento(f, "Prova abito", 3, New String("a"c, 249) & "'orlo")
                    Appuntamento(f, "Ritiro", 5)
                    Assert.Equal(2, f.DataGridView4.Rows.Count)
                    Clicca(f.DataGridView4, 0)
@@ -71,7 +73,7 @@ Public Class SchedaClienteTests
                    Assert.Equal({"M", "42", "CARD001", "0112"}, {f.TextBox18.Text, f.TextBox19.Text, f.TextBox17.Text, f.TextBox32.Text})
                    Assert.Equal(1, f.DataGridView4.Rows.Count)
                End Sub)
-        Assert.Equal({"Prova abito lungo", "S"}, Sql("SELECT Campo1,Fatto FROM Scadenzario WHERE Cliente='1'")(0).Select(Function(v) CStr(v)))
+        Assert.Equal({"Prova abito lungo", "S", New String("a"c, 249) & "'orlo"}, Sql("SELECT Campo1,Fatto,Nota1||Nota2 FROM Scadenzario WHERE Cliente='1'")(0).Select(Function(v) CStr(v)))
         Assert.Equal(1L, Sql("SELECT count(*) FROM Scadenzario")(0)(0))
         Assert.Equal({"M", "42"}, Sql("SELECT CampoA1,CampoA2 FROM Taglie WHERE IDCliente='1'")(0).Select(Function(v) CStr(v)))
         Assert.Equal("1", Sql("SELECT IDCliente FROM TessereFidelity WHERE Codice='CARD001'")(0)(0))
