@@ -41,6 +41,7 @@ Partial Public Class InsOrdinazione
         Exit Sub
 errorHandler:
         If Err.Number <> 0 Then
+            objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ErrorFile As String = (Application.StartupPath & "\Error.log")
             ' Hour and minute are not zero-padded, so 09:05 is logged as "Ora:9:5".

@@ -513,6 +513,7 @@ L0:
         ' Shows the error number and appends one line to Error.log in the startup folder. The date
         ' is written day/month/year without zero padding.
         If Err.Number <> 0 Then
+            objConnection.Close()
             ' The next print starts again from the first row and page.
             STARTC = 0
             ENDC = 0

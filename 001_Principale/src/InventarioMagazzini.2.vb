@@ -204,6 +204,7 @@ Partial Public Class InventarioMagazzini
 ' Normal flow also reaches this label; Err.Number is 0 then, so nothing is shown or logged.
 ERRORI:
         If Err.Number <> 0 Then
+            objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", vbOKOnly)
             Dim percorsoerrore As String = Application.StartupPath & "\Error.log"
             ' The log file is created if it does not exist. Minutes are not zero-padded, so 9:05

@@ -274,6 +274,7 @@ Errore:
         ' On normal fall-through Err.Number is 0, so the message and the log only happen after a
         ' jump.
         If (Err.Number <> 0) Then
+            objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim currentdirectory As String
             currentdirectory = System.Windows.Forms.Application.StartupPath.ToString

@@ -169,6 +169,7 @@ Chiudi:
         ' On success execution also reaches this label, but Err.Number is 0, so nothing is shown
         ' or logged.
         If Err.Number <> 0 Then
+            objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logerror As String = Application.StartupPath & "\Error.log"
             ' Appends one line per error to Error.log in the program folder, with unpadded
@@ -247,6 +248,7 @@ Chiudi:
         End If
 movErrore:
         If Err.Number <> 0 Then
+            objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Dim logerror As String = Application.StartupPath & "\Error.log"

@@ -200,6 +200,7 @@ To_err:
         ' The error is shown to the user and appended as one line to Error.log in the startup
         ' folder. The file is created on first use.
         If Err.Number Then
+            MyConnection2.Close()
             MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                 "Contattare il Fornitore del Software per segnalare l'errore.", 0)
             Dim FINEsw As String

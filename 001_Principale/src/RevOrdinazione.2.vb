@@ -162,6 +162,7 @@ Partial Public Class RevOrdinazione
         Exit Sub
 errore:
         If Err.Number <> 0 Then
+objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logfile As String = Application.StartupPath & "\Error.log"
@@ -219,6 +220,7 @@ errore:
         Exit Sub
 errore:
         If Err.Number <> 0 Then
+objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logfile As String = Application.StartupPath & "\Error.log"

@@ -93,6 +93,7 @@ Partial Public Class SchedaCliente2
         MsgBox("Il Contatto è stato inserito.")
 oops:
         If Err.Number <> 0 Then
+            objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim file As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(file, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
