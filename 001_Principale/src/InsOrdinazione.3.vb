@@ -37,7 +37,7 @@ Partial Public Class InsOrdinazione
         Dim anno As Integer
         Dim aliquota As Double
         Dim cap, cf, citta As String
-        Dim cmdOrdinazione, cmdID, cmdConta, cmdIntestazione, cmdNota, cmdIva, cmdContaFornitore As OleDbCommand
+        Dim cmdID, cmdConta, cmdIntestazione, cmdNota, cmdIva, cmdContaFornitore As OleDbCommand
         Dim cognome, confermato As String
         Dim data As Date
         Dim drConta, drID As OleDbDataReader
@@ -56,7 +56,7 @@ Partial Public Class InsOrdinazione
         Dim daOperazione As OleDbDataAdapter
         Dim piva, ragSociale, reg As String
         Dim cmdMax As OleDbCommand
-        Dim daOrdinazione, daIntestazione, daIva As OleDbDataAdapter
+        Dim daIntestazione, daIva As OleDbDataAdapter
         Dim sql, stato, utente, idCliente As String
         Dim via As String = ""
         civico = ""
@@ -95,9 +95,7 @@ Partial Public Class InsOrdinazione
         Dim daCliente2 As OleDbDataAdapter
         Dim intestazione2 As Object
         Dim iva As String
-        Dim cmdContenuto As OleDbCommand
         Dim codice, descrizione As String
-        Dim daContenuto As OleDbDataAdapter
         Dim riga, idMerce As Integer
         Dim prezzo, prez3, quantita, sconto, un, testo, validita As String
         sql = "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Validita,Confermato,Consegnata) VALUES (" & TextBox1.Text & "," & giorno & "," & mese & "," & anno & ",?,?,?,?,?,?,'" & confermato & "',0)"

@@ -31,8 +31,6 @@ Partial Public Class SchedaCliente2
     Private Sub salvanuono()
         On Error GoTo oops
         Dim messaggio(3) As String
-        Dim da As OleDbDataAdapter
-        Dim comand As OleDbCommand
         messaggio(0) = ""
         messaggio(1) = ""
         messaggio(2) = ""
@@ -41,8 +39,6 @@ Partial Public Class SchedaCliente2
 
         Dim identificativoordine As String
         Dim identificativo As Integer = 0
-        Dim da3 As OleDbDataAdapter
-        Dim comand3 As OleDbCommand
         For i As Integer = 0 To 3 Step 1
 
             If (TextBox26.Text.Length - 250 * i > 250) Then
@@ -108,8 +104,6 @@ oops:
     Private Sub duplica()
         On Error GoTo oops
         Dim messaggio(3) As String
-        Dim da As OleDbDataAdapter
-        Dim comand As OleDbCommand
         messaggio(0) = ""
         messaggio(1) = ""
         messaggio(2) = ""
@@ -118,8 +112,6 @@ oops:
 
         Dim identificativoordine As String
         Dim identificativo As Integer = 0
-        Dim da3 As OleDbDataAdapter
-        Dim comand3 As OleDbCommand
         For i As Integer = 0 To 3 Step 1
 
             If (TextBox26.Text.Length - 250 * i > 250) Then

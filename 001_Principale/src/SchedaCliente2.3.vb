@@ -24,11 +24,7 @@ Partial Public Class SchedaCliente2
         Dim datafatto As Object
         Dim campo As Object
 
-        Dim objCommand As OleDbCommand
 
-        Dim objCommand2 As OleDbCommand
-        Dim objAdapter As OleDbDataAdapter
-        Dim objAdapter2 As OleDbDataAdapter
         Dim StrSQL As String
         Dim data3 As Date
 
