@@ -16,7 +16,7 @@ Public Class Form1
     Dim nomefile As String = ""
     Dim Valore As Integer = 0
     Dim Scritta(10) As String
-    Public WithEvents TCP00 As New System.Net.WebClient
+    Public WithEvents ClientDownload As New System.Net.WebClient
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If Valore < 100 And BackgroundWorker1.IsBusy Then
@@ -34,7 +34,7 @@ Public Class Form1
         'Internet 
         Dim Desc As Integer
 
-        'Condtrolla se il computer è connesso ad Internet
+        'Controlla se il computer è connesso ad Internet
         Connessione = InternetGetConnectedState(Desc, 0)
 
         'registra lo stato 
@@ -57,8 +57,7 @@ Public Class Form1
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
             Valore = 15
-            Dim oCommand As Object = "SELECT * FROM TABAGG WHERE ID=0"
-            Dim oCmd As New OleDb.OleDbCommand(oCommand, objConnection)
+            Dim oCmd As New OleDb.OleDbCommand("SELECT * FROM TABAGG WHERE ID=0", objConnection)
 
             Dim oread As OleDb.OleDbDataReader
             oread = oCmd.ExecuteReader()
@@ -79,10 +78,10 @@ Public Class Form1
 
         'ATTENDE LA CHIUSURA DEL PROGRAMMA, ORA CHE IL SUO NOME E' NOTO
         Dim Count0 As Integer = 0
-        Dim f0 As Process()
+        Dim Istanze As Process()
         Do
-            f0 = Process.GetProcessesByName(nomefile) 'ELENCO DELLE ISTANZE
-            If f0.Length <= 0 Then Exit Do
+            Istanze = Process.GetProcessesByName(nomefile) 'ELENCO DELLE ISTANZE
+            If Istanze.Length <= 0 Then Exit Do
             Threading.Thread.Sleep(1000)
             Count0 = Count0 + 1
             If Count0 > 3 Then Exit Do
@@ -98,14 +97,14 @@ Public Class Form1
             Valore = 25
 
             'CANCELLA LA VECCHIA COPIA DI BACKUP
-            If File.Exists(Application.StartupPath & "\OLD\" & nomefile & Date.Today.Date.ToString.Substring(0, 10).Replace("/", "") & ".exe") Then
-                File.Delete(Application.StartupPath & "\OLD\" & nomefile & Date.Today.Date.ToString.Substring(0, 10).Replace("/", "") & ".exe")
+            If File.Exists(Application.StartupPath & "\OLD\" & nomefile & Date.Today.ToString.Substring(0, 10).Replace("/", "") & ".exe") Then
+                File.Delete(Application.StartupPath & "\OLD\" & nomefile & Date.Today.ToString.Substring(0, 10).Replace("/", "") & ".exe")
             End If
             Valore = 30
 
             'COPIA VECCHIO FILE NELLA CARTELLA BACKUP
             If File.Exists(Application.StartupPath & "\" & nomefile & ".exe") Then
-                File.Copy(Application.StartupPath & "\" & nomefile & ".exe", Application.StartupPath & "\OLD\" & nomefile & Date.Today.Date.ToString.Substring(0, 10).Replace("/", "") & ".exe")
+                File.Copy(Application.StartupPath & "\" & nomefile & ".exe", Application.StartupPath & "\OLD\" & nomefile & Date.Today.ToString.Substring(0, 10).Replace("/", "") & ".exe")
             End If
             Valore = 35
 
@@ -120,7 +119,7 @@ Public Class Form1
         Try
             Scritta(4) = "Fase 4 - Download File      IN ESECUZIONE (Attendere!)"
 
-            TCP00.DownloadFile(URL, Application.StartupPath & "\" & nomefile & "AGG.exe")
+            ClientDownload.DownloadFile(URL, Application.StartupPath & "\" & nomefile & "AGG.exe")
 
             Dim Count4 As Integer = 0
             Do
@@ -175,8 +174,8 @@ Public Class Form1
 
         If File.Exists(Application.StartupPath & "/" & nomefile & ".exe") Then
             Process.Start(Application.StartupPath & "/" & nomefile & ".exe", "open")
-        ElseIf File.Exists(Application.StartupPath & "\OLD\" & nomefile & Date.Today.Date.ToString.Substring(0, 10).Replace("/", "") & ".exe") Then
-            File.Copy(Application.StartupPath & "\OLD\" & nomefile & Date.Today.Date.ToString.Substring(0, 10).Replace("/", "") & ".exe", Application.StartupPath & "\" & nomefile & ".exe")
+        ElseIf File.Exists(Application.StartupPath & "\OLD\" & nomefile & Date.Today.ToString.Substring(0, 10).Replace("/", "") & ".exe") Then
+            File.Copy(Application.StartupPath & "\OLD\" & nomefile & Date.Today.ToString.Substring(0, 10).Replace("/", "") & ".exe", Application.StartupPath & "\" & nomefile & ".exe")
 
             Dim Count6 As Integer = 0
             Do
@@ -191,7 +190,7 @@ Public Class Form1
             Valore = 100
             Me.Close()
         Else
-            TCP00.DownloadFile(URL, Application.StartupPath & "\" & nomefile & ".exe")
+            ClientDownload.DownloadFile(URL, Application.StartupPath & "\" & nomefile & ".exe")
 
             Dim Count7 As Integer = 0
             Do
@@ -237,7 +236,7 @@ Public Class Form1
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Call ConnessioneInternet()
         'COMUNICA SE CONNESSO AD INTERNET SI OPPURE NO
-        If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
             aggiornamento()
         Else
             'NOME DEL PROGRAMMA DA RIAVVIARE
