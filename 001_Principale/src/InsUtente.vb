@@ -26,9 +26,9 @@ Public Class InsUtente
             objConnection.Open()
         End If
         command.Connection = objConnection
-        Dim sqlgtut As String = "SELECT count(*) FROM Utente"
-        Dim commandController As New OleDb.OleDbCommand(sqlgtut, objConnection)
-        Dim myReader As OleDb.OleDbDataReader = commandController.ExecuteReader()
+        Dim sql As String = "SELECT count(*) FROM Utente"
+        Dim commandConta As New OleDb.OleDbCommand(sql, objConnection)
+        Dim myReader As OleDb.OleDbDataReader = commandConta.ExecuteReader()
         Dim result As Integer
         myReader.Read()
         result = CType(myReader.Item(0), Integer)
@@ -57,7 +57,7 @@ gestione_errori:
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error GoTo gestione_errori
         Dim command As New OleDbCommand
-        Dim commandController, comando, commandCopia As OleDbCommand
+        Dim commandConta, comando, commandUtente As OleDbCommand
         Dim myReader As OleDb.OleDbDataReader
         Dim result As Integer
         Dim myReaderC As OleDb.OleDbDataReader
@@ -67,10 +67,10 @@ gestione_errori:
             objConnection.Open()
         End If
         command.Connection = objConnection
-        Dim sqlgtut As String = "SELECT Count(*) FROM Utente WHERE Nome=?"
-        commandController = New OleDb.OleDbCommand(sqlgtut, objConnection)
-        commandController.Parameters.AddWithValue("@Nome", TextBox1.Text)
-        myReader = commandController.ExecuteReader()
+        Dim sql As String = "SELECT Count(*) FROM Utente WHERE Nome=?"
+        commandConta = New OleDb.OleDbCommand(sql, objConnection)
+        commandConta.Parameters.AddWithValue("@Nome", TextBox1.Text)
+        myReader = commandConta.ExecuteReader()
         myReader.Read()
         result = CType(myReader.Item(0), Integer)
         myReader.Close()
@@ -107,22 +107,22 @@ gestione_errori:
             objConnection.Open()
         End If
 
-        sqlgtut = "INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Indirizzo,Telefono,Cellulare,Attivo) Values (?,?,?,?,?,?,?,'SI')"
-        commandCopia = New OleDb.OleDbCommand(sqlgtut, objConnection)
-        commandCopia.Parameters.AddWithValue("@Nome", TextBox1.Text)
-        commandCopia.Parameters.AddWithValue("@Cognome", TextBox2.Text)
-        commandCopia.Parameters.AddWithValue("@Password", TextBox3.Text)
-        commandCopia.Parameters.AddWithValue("@Ruolo", ComboBox1.Text)
-        commandCopia.Parameters.AddWithValue("@Indirizzo", TextBox5.Text)
-        commandCopia.Parameters.AddWithValue("@Telefono", TextBox6.Text)
-        commandCopia.Parameters.AddWithValue("@Cellulare", TextBox7.Text)
-        myAdapter = commandCopia.ExecuteScalar
+        sql = "INSERT INTO Utente (Nome,Cognome,[Password],Ruolo,Indirizzo,Telefono,Cellulare,Attivo) Values (?,?,?,?,?,?,?,'SI')"
+        commandUtente = New OleDb.OleDbCommand(sql, objConnection)
+        commandUtente.Parameters.AddWithValue("@Nome", TextBox1.Text)
+        commandUtente.Parameters.AddWithValue("@Cognome", TextBox2.Text)
+        commandUtente.Parameters.AddWithValue("@Password", TextBox3.Text)
+        commandUtente.Parameters.AddWithValue("@Ruolo", ComboBox1.Text)
+        commandUtente.Parameters.AddWithValue("@Indirizzo", TextBox5.Text)
+        commandUtente.Parameters.AddWithValue("@Telefono", TextBox6.Text)
+        commandUtente.Parameters.AddWithValue("@Cellulare", TextBox7.Text)
+        myAdapter = commandUtente.ExecuteScalar
 
         If (objConnection2.State = ConnectionState.Closed) Then
             objConnection2.Open()
         End If
-        sqlgtut = "SELECT count(*) FROM Utente2 WHERE 1"
-        comando = New OleDb.OleDbCommand(sqlgtut, objConnection2)
+        sql = "SELECT count(*) FROM Utente2 WHERE 1"
+        comando = New OleDb.OleDbCommand(sql, objConnection2)
         myReaderC = comando.ExecuteReader()
         Dim result2 As Integer
         myReaderC.Read()
@@ -140,19 +140,19 @@ gestione_errori:
             azienda = Principale.TextBox6.Text
             Dim commando As OleDb.OleDbCommand
             Dim myAdapter1 As OleDb.OleDbDataAdapter
-            sqlgtut = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
-            commando = New OleDb.OleDbCommand(sqlgtut, objConnection)
+            sql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
+            commando = New OleDb.OleDbCommand(sql, objConnection)
             commando.Parameters.AddWithValue("@Testo", "Aggiunto l'Utente: " & TextBox1.Text & " con il ruolo di " & ComboBox1.Text)
             commando.Parameters.AddWithValue("@Utente", azienda)
             myAdapter1 = commando.ExecuteScalar
         End If
 
         If ComboBox1.Text = "Amministratore" Then
-            sqlgtut = "SELECT * FROM Utente WHERE (Nome=? AND [Password]=?)"
-            commandCopia = New OleDb.OleDbCommand(sqlgtut, objConnection)
-            commandCopia.Parameters.AddWithValue("@Nome", TextBox1.Text)
-            commandCopia.Parameters.AddWithValue("@Password", TextBox3.Text)
-            myReaderC = commandCopia.ExecuteReader()
+            sql = "SELECT * FROM Utente WHERE (Nome=? AND [Password]=?)"
+            commandUtente = New OleDb.OleDbCommand(sql, objConnection)
+            commandUtente.Parameters.AddWithValue("@Nome", TextBox1.Text)
+            commandUtente.Parameters.AddWithValue("@Password", TextBox3.Text)
+            myReaderC = commandUtente.ExecuteReader()
             Dim x As String
             myReaderC.Read()
             x = CType(myReaderC.Item(1), String)
@@ -162,8 +162,8 @@ gestione_errori:
             End If
             Dim commando As OleDb.OleDbCommand
             Dim myAdapter1 As OleDb.OleDbDataAdapter
-            sqlgtut = "INSERT INTO Utente2 (ID,NOME) VALUES (" & 1 & " ,?)"
-            commando = New OleDb.OleDbCommand(sqlgtut, objConnection2)
+            sql = "INSERT INTO Utente2 (ID,NOME) VALUES (" & 1 & " ,?)"
+            commando = New OleDb.OleDbCommand(sql, objConnection2)
             commando.Parameters.AddWithValue("@NOME", x)
             myAdapter1 = commando.ExecuteScalar
             If (objConnection2.State = ConnectionState.Open) Then
@@ -174,15 +174,15 @@ gestione_errori:
             Dim azienda As String
             azienda = Principale.TextBox6.Text
 
-            sqlgtut = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
-            commando = New OleDb.OleDbCommand(sqlgtut, objConnection)
+            sql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
+            commando = New OleDb.OleDbCommand(sql, objConnection)
             commando.Parameters.AddWithValue("@Testo", "Aggiunto l'Utente: " & TextBox1.Text & " con il ruolo di " & ComboBox1.Text)
             commando.Parameters.AddWithValue("@Utente", azienda)
             myAdapter1 = commando.ExecuteScalar
         End If
-        sqlgtut = "SELECT count(*) FROM Utente WHERE Attivo='SI'"
-        Dim commandRouter As New OleDb.OleDbCommand(sqlgtut, objConnection)
-        Dim myReader2 As OleDb.OleDbDataReader = commandRouter.ExecuteReader()
+        sql = "SELECT count(*) FROM Utente WHERE Attivo='SI'"
+        Dim commandAttivi As New OleDb.OleDbCommand(sql, objConnection)
+        Dim myReader2 As OleDb.OleDbDataReader = commandAttivi.ExecuteReader()
         Dim result3 As Integer
         myReader2.Read()
         result3 = CType(myReader2.Item(0), Integer)
@@ -207,9 +207,9 @@ gestione_errori:
             objConnection.Open()
         End If
         command.Connection = objConnection
-        Dim sqlgtut As String = "SELECT count(*) FROM Utente WHERE Attivo='SI'"
-        Dim commandController As New OleDb.OleDbCommand(sqlgtut, objConnection)
-        Dim myReader As OleDb.OleDbDataReader = commandController.ExecuteReader()
+        Dim sql As String = "SELECT count(*) FROM Utente WHERE Attivo='SI'"
+        Dim commandConta As New OleDb.OleDbCommand(sql, objConnection)
+        Dim myReader As OleDb.OleDbDataReader = commandConta.ExecuteReader()
         Dim result As Integer
         myReader.Read()
         result = CType(myReader.Item(0), Integer)

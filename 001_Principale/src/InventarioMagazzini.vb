@@ -47,7 +47,7 @@ Partial Public Class InventarioMagazzini
         Dim sSQL As String
 
         Dim limitepre As Integer
-        Dim nuovaccent As String
+        Dim decimali As String
 
         Dim z As Integer
 
@@ -236,11 +236,11 @@ Partial Public Class InventarioMagazzini
                     ' Exactly one comma in the text means the price already has a decimal part.
                     If UBound(Split(pnum, ",")) = 1 Then
                         limitepre = 20
-                        nuovaccent = ""
+                        decimali = ""
 
                     Else
                         limitepre = 0
-                        nuovaccent = ",00"
+                        decimali = ",00"
                     End If
                 Else
                     pnum = ""
@@ -295,11 +295,11 @@ Partial Public Class InventarioMagazzini
 
                     If UBound(Split(pven, ",")) = 1 Then
                         limitepre = 20
-                        nuovaccent = ""
+                        decimali = ""
 
                     Else
                         limitepre = 0
-                        nuovaccent = ",00"
+                        decimali = ",00"
                     End If
                 Else
                     pven = ""
@@ -381,8 +381,8 @@ Partial Public Class InventarioMagazzini
         If NumPagParziale = NumPagine Then
             Dim totvalore As Double = 0
             Dim calcolovalore As Double = 0
-            Dim contondato As Integer = 0
-            Dim coordinatemissing As String = ""
+            Dim righeSenzaValore As Integer = 0
+            Dim righeMancanti As String = ""
             Dim VTOTALE As Integer = 0
 
 
@@ -397,9 +397,9 @@ Partial Public Class InventarioMagazzini
 
                 Else
 
-                    contondato = contondato + 1
+                    righeSenzaValore = righeSenzaValore + 1
                     ' Row numbers are 1-based, so missing rows 3 and 7 give " 3, 7,".
-                    coordinatemissing = coordinatemissing & " " & x + 1 & ","
+                    righeMancanti = righeMancanti & " " & x + 1 & ","
 
 
                 End If
@@ -410,11 +410,11 @@ Partial Public Class InventarioMagazzini
             ' Rounds to cents away from zero, so 10.125 becomes 10.13.
             totvalore = Math.Round(totvalore, 2, MidpointRounding.AwayFromZero)
 
-            If contondato = 0 Then
+            If righeSenzaValore = 0 Then
                 e.Graphics.DrawString("Totale valore €" & totvalore, PrintFont5, Brushes.Black, 40, 1066)
             Else
-                e.Graphics.DrawString("Totale valore €" & totvalore & "  (N°" & contondato & " articoli non hanno un valore indicato!)", PrintFont5, Brushes.Black, 40, 1066)
-                e.Graphics.DrawString("Articoli mancanti : " & coordinatemissing, PrintFont5, Brushes.Black, 40, 1110)
+                e.Graphics.DrawString("Totale valore €" & totvalore & "  (N°" & righeSenzaValore & " articoli non hanno un valore indicato!)", PrintFont5, Brushes.Black, 40, 1066)
+                e.Graphics.DrawString("Articoli mancanti : " & righeMancanti, PrintFont5, Brushes.Black, 40, 1110)
 
 
 

@@ -33,7 +33,7 @@ Partial Public Class ModMerce
 
     'MAGAZZINI E FORNITORI; la sincronizzazione ROL segue il modulo del Principale
     Private Sub ModMerce_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ModuloROL = If(Principale.RiceraOnLineToolStripMenuItem.Enabled, 1, 0)
+        ModuloROL = If(Principale.RicercaOnLineToolStripMenuItem.Enabled, 1, 0)
         Riempi(objConnection, ComboBox1, "SELECT Nome FROM Magazzino ORDER BY Nome")
         Dim fornitori As New List(Of Object)
         Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT ID,RagioneSociale FROM Fornitori")

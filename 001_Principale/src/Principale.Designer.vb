@@ -15,7 +15,7 @@ Partial Class Principale
         Me.ClientiToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.AnagraficaFornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AnagraficaDipendentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AnagraficaRappresentatiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AnagraficaRappresentantiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
         Me.ProdottiToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.AnagraficaTessereToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -47,7 +47,7 @@ Partial Class Principale
         Me.SpostamentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RicercaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator17 = New System.Windows.Forms.ToolStripSeparator()
-        Me.RiceraOnLineToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RicercaOnLineToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SelReteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CercaNellaReteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SincronizzaReteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -91,14 +91,14 @@ Partial Class Principale
         Me.ToolStripMenuItem52 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem53 = New System.Windows.Forms.ToolStripMenuItem()
         Me.DatiInterniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.OpsioniDiStampaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OpzioniDiStampaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator15 = New System.Windows.Forms.ToolStripSeparator()
         Me.DatiInterniToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.DatiEmailToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
-        Me.DatiFatttureDDTToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DatiFattureDDTToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MisureToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.TipoPagamentoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ArtIvaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -239,7 +239,7 @@ Partial Class Principale
         '
         'ClientiToolStripMenuItem
         '
-        Me.ClientiToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DatiFatturazioneToolStripMenuItem, Me.ToolStripSeparator3, Me.ClientiToolStripMenuItem1, Me.AnagraficaFornitoriToolStripMenuItem, Me.AnagraficaDipendentiToolStripMenuItem, Me.AnagraficaRappresentatiToolStripMenuItem, Me.ToolStripSeparator2, Me.ProdottiToolStripMenuItem1, Me.ToolStripSeparator10, Me.SMSToolStripMenuItem, Me.RubricaTelefonicaToolStripMenuItem, Me.ScadenzarioToolStripMenuItem, Me.InviaEmailToolStripMenuItem, Me.CalendarioToolStripMenuItem, Me.ToolStripSeparator4, Me.ExitToolStripMenuItem})
+        Me.ClientiToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DatiFatturazioneToolStripMenuItem, Me.ToolStripSeparator3, Me.ClientiToolStripMenuItem1, Me.AnagraficaFornitoriToolStripMenuItem, Me.AnagraficaDipendentiToolStripMenuItem, Me.AnagraficaRappresentantiToolStripMenuItem, Me.ToolStripSeparator2, Me.ProdottiToolStripMenuItem1, Me.ToolStripSeparator10, Me.SMSToolStripMenuItem, Me.RubricaTelefonicaToolStripMenuItem, Me.ScadenzarioToolStripMenuItem, Me.InviaEmailToolStripMenuItem, Me.CalendarioToolStripMenuItem, Me.ToolStripSeparator4, Me.ExitToolStripMenuItem})
         Me.ClientiToolStripMenuItem.Enabled = False
         Me.ClientiToolStripMenuItem.Image = CType(resources.GetObject("ClientiToolStripMenuItem.Image"), System.Drawing.Image)
         Me.ClientiToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
@@ -289,14 +289,14 @@ Partial Class Principale
         Me.AnagraficaDipendentiToolStripMenuItem.Size = New System.Drawing.Size(261, 32)
         Me.AnagraficaDipendentiToolStripMenuItem.Text = "Anagrafica Dipendenti"
         '
-        'AnagraficaRappresentatiToolStripMenuItem
+        'AnagraficaRappresentantiToolStripMenuItem
         '
-        Me.AnagraficaRappresentatiToolStripMenuItem.Image = CType(resources.GetObject("AnagraficaRappresentatiToolStripMenuItem.Image"), System.Drawing.Image)
-        Me.AnagraficaRappresentatiToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.AnagraficaRappresentatiToolStripMenuItem.ImageTransparentColor = System.Drawing.Color.White
-        Me.AnagraficaRappresentatiToolStripMenuItem.Name = "AnagraficaRappresentatiToolStripMenuItem"
-        Me.AnagraficaRappresentatiToolStripMenuItem.Size = New System.Drawing.Size(261, 32)
-        Me.AnagraficaRappresentatiToolStripMenuItem.Text = "Anagrafica Rappresentanti"
+        Me.AnagraficaRappresentantiToolStripMenuItem.Image = CType(resources.GetObject("AnagraficaRappresentantiToolStripMenuItem.Image"), System.Drawing.Image)
+        Me.AnagraficaRappresentantiToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.AnagraficaRappresentantiToolStripMenuItem.ImageTransparentColor = System.Drawing.Color.White
+        Me.AnagraficaRappresentantiToolStripMenuItem.Name = "AnagraficaRappresentantiToolStripMenuItem"
+        Me.AnagraficaRappresentantiToolStripMenuItem.Size = New System.Drawing.Size(261, 32)
+        Me.AnagraficaRappresentantiToolStripMenuItem.Text = "Anagrafica Rappresentanti"
         '
         'ToolStripSeparator2
         '
@@ -393,7 +393,7 @@ Partial Class Principale
         '
         'MerceToolStripMenuItem
         '
-        Me.MerceToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SchedaAttivitàToolStripMenuItem, Me.ToolStripMenuItem6, Me.ToolStripSeparator11, Me.StrategieToolStripMenuItem, Me.ToolStripSeparator20, Me.CaricoToolStripMenuItem, Me.ModificaMerceToolStripMenuItem, Me.ScaricoToolStripMenuItem, Me.SpostamentiToolStripMenuItem, Me.RicercaToolStripMenuItem, Me.ToolStripSeparator17, Me.RiceraOnLineToolStripMenuItem, Me.ToolStripSeparator14, Me.StoricoMerceToolStripMenuItem, Me.StatisticheMerceToolStripMenuItem})
+        Me.MerceToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SchedaAttivitàToolStripMenuItem, Me.ToolStripMenuItem6, Me.ToolStripSeparator11, Me.StrategieToolStripMenuItem, Me.ToolStripSeparator20, Me.CaricoToolStripMenuItem, Me.ModificaMerceToolStripMenuItem, Me.ScaricoToolStripMenuItem, Me.SpostamentiToolStripMenuItem, Me.RicercaToolStripMenuItem, Me.ToolStripSeparator17, Me.RicercaOnLineToolStripMenuItem, Me.ToolStripSeparator14, Me.StoricoMerceToolStripMenuItem, Me.StatisticheMerceToolStripMenuItem})
         Me.MerceToolStripMenuItem.Enabled = False
         Me.MerceToolStripMenuItem.Image = CType(resources.GetObject("MerceToolStripMenuItem.Image"), System.Drawing.Image)
         Me.MerceToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
@@ -543,14 +543,14 @@ Partial Class Principale
         Me.ToolStripSeparator17.Name = "ToolStripSeparator17"
         Me.ToolStripSeparator17.Size = New System.Drawing.Size(244, 6)
         '
-        'RiceraOnLineToolStripMenuItem
+        'RicercaOnLineToolStripMenuItem
         '
-        Me.RiceraOnLineToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SelReteToolStripMenuItem, Me.CercaNellaReteToolStripMenuItem, Me.SincronizzaReteToolStripMenuItem})
-        Me.RiceraOnLineToolStripMenuItem.Image = CType(resources.GetObject("RiceraOnLineToolStripMenuItem.Image"), System.Drawing.Image)
-        Me.RiceraOnLineToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.RiceraOnLineToolStripMenuItem.Name = "RiceraOnLineToolStripMenuItem"
-        Me.RiceraOnLineToolStripMenuItem.Size = New System.Drawing.Size(247, 36)
-        Me.RiceraOnLineToolStripMenuItem.Text = "Ricerca On Line"
+        Me.RicercaOnLineToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SelReteToolStripMenuItem, Me.CercaNellaReteToolStripMenuItem, Me.SincronizzaReteToolStripMenuItem})
+        Me.RicercaOnLineToolStripMenuItem.Image = CType(resources.GetObject("RicercaOnLineToolStripMenuItem.Image"), System.Drawing.Image)
+        Me.RicercaOnLineToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.RicercaOnLineToolStripMenuItem.Name = "RicercaOnLineToolStripMenuItem"
+        Me.RicercaOnLineToolStripMenuItem.Size = New System.Drawing.Size(247, 36)
+        Me.RicercaOnLineToolStripMenuItem.Text = "Ricerca On Line"
         '
         'SelReteToolStripMenuItem
         '
@@ -906,7 +906,7 @@ Partial Class Principale
         '
         'DatiInterniToolStripMenuItem
         '
-        Me.DatiInterniToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpsioniDiStampaToolStripMenuItem, Me.ToolStripSeparator15, Me.DatiInterniToolStripMenuItem1, Me.ToolStripSeparator6, Me.DatabaseToolStripMenuItem, Me.ToolStripSeparator9, Me.ServerClientToolStripMenuItem, Me.ToolStripSeparator13, Me.AssistenzaRemotaToolStripMenuItem, Me.ToolStripSeparator16, Me.SfondoToolStripMenuItem, Me.ToolStripSeparator18, Me.AggiornamentoSoftwareToolStripMenuItem})
+        Me.DatiInterniToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpzioniDiStampaToolStripMenuItem, Me.ToolStripSeparator15, Me.DatiInterniToolStripMenuItem1, Me.ToolStripSeparator6, Me.DatabaseToolStripMenuItem, Me.ToolStripSeparator9, Me.ServerClientToolStripMenuItem, Me.ToolStripSeparator13, Me.AssistenzaRemotaToolStripMenuItem, Me.ToolStripSeparator16, Me.SfondoToolStripMenuItem, Me.ToolStripSeparator18, Me.AggiornamentoSoftwareToolStripMenuItem})
         Me.DatiInterniToolStripMenuItem.Enabled = False
         Me.DatiInterniToolStripMenuItem.Image = CType(resources.GetObject("DatiInterniToolStripMenuItem.Image"), System.Drawing.Image)
         Me.DatiInterniToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
@@ -915,13 +915,13 @@ Partial Class Principale
         Me.DatiInterniToolStripMenuItem.Size = New System.Drawing.Size(96, 31)
         Me.DatiInterniToolStripMenuItem.Text = "&Opzioni"
         '
-        'OpsioniDiStampaToolStripMenuItem
+        'OpzioniDiStampaToolStripMenuItem
         '
-        Me.OpsioniDiStampaToolStripMenuItem.Image = CType(resources.GetObject("OpsioniDiStampaToolStripMenuItem.Image"), System.Drawing.Image)
-        Me.OpsioniDiStampaToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.OpsioniDiStampaToolStripMenuItem.Name = "OpsioniDiStampaToolStripMenuItem"
-        Me.OpsioniDiStampaToolStripMenuItem.Size = New System.Drawing.Size(214, 32)
-        Me.OpsioniDiStampaToolStripMenuItem.Text = "Opzioni di Stampa"
+        Me.OpzioniDiStampaToolStripMenuItem.Image = CType(resources.GetObject("OpzioniDiStampaToolStripMenuItem.Image"), System.Drawing.Image)
+        Me.OpzioniDiStampaToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.OpzioniDiStampaToolStripMenuItem.Name = "OpzioniDiStampaToolStripMenuItem"
+        Me.OpzioniDiStampaToolStripMenuItem.Size = New System.Drawing.Size(214, 32)
+        Me.OpzioniDiStampaToolStripMenuItem.Text = "Opzioni di Stampa"
         '
         'ToolStripSeparator15
         '
@@ -930,7 +930,7 @@ Partial Class Principale
         '
         'DatiInterniToolStripMenuItem1
         '
-        Me.DatiInterniToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem5, Me.ToolStripSeparator5, Me.DatiEmailToolStripMenuItem, Me.ToolStripSeparator8, Me.DatiFatttureDDTToolStripMenuItem})
+        Me.DatiInterniToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem5, Me.ToolStripSeparator5, Me.DatiEmailToolStripMenuItem, Me.ToolStripSeparator8, Me.DatiFattureDDTToolStripMenuItem})
         Me.DatiInterniToolStripMenuItem1.Image = CType(resources.GetObject("DatiInterniToolStripMenuItem1.Image"), System.Drawing.Image)
         Me.DatiInterniToolStripMenuItem1.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.DatiInterniToolStripMenuItem1.ImageTransparentColor = System.Drawing.Color.White
@@ -965,14 +965,14 @@ Partial Class Principale
         Me.ToolStripSeparator8.Name = "ToolStripSeparator8"
         Me.ToolStripSeparator8.Size = New System.Drawing.Size(198, 6)
         '
-        'DatiFatttureDDTToolStripMenuItem
+        'DatiFattureDDTToolStripMenuItem
         '
-        Me.DatiFatttureDDTToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MisureToolStripMenuItem1, Me.TipoPagamentoToolStripMenuItem, Me.ArtIvaToolStripMenuItem, Me.AliquoteIvaToolStripMenuItem})
-        Me.DatiFatttureDDTToolStripMenuItem.Image = CType(resources.GetObject("DatiFatttureDDTToolStripMenuItem.Image"), System.Drawing.Image)
-        Me.DatiFatttureDDTToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.DatiFatttureDDTToolStripMenuItem.Name = "DatiFatttureDDTToolStripMenuItem"
-        Me.DatiFatttureDDTToolStripMenuItem.Size = New System.Drawing.Size(201, 32)
-        Me.DatiFatttureDDTToolStripMenuItem.Text = "Dati Fatture/DDT"
+        Me.DatiFattureDDTToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MisureToolStripMenuItem1, Me.TipoPagamentoToolStripMenuItem, Me.ArtIvaToolStripMenuItem, Me.AliquoteIvaToolStripMenuItem})
+        Me.DatiFattureDDTToolStripMenuItem.Image = CType(resources.GetObject("DatiFattureDDTToolStripMenuItem.Image"), System.Drawing.Image)
+        Me.DatiFattureDDTToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.DatiFattureDDTToolStripMenuItem.Name = "DatiFattureDDTToolStripMenuItem"
+        Me.DatiFattureDDTToolStripMenuItem.Size = New System.Drawing.Size(201, 32)
+        Me.DatiFattureDDTToolStripMenuItem.Text = "Dati Fatture/DDT"
         '
         'MisureToolStripMenuItem1
         '
@@ -2194,7 +2194,7 @@ Partial Class Principale
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents DatiEmailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents DatiFatttureDDTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DatiFattureDDTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MisureToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TipoPagamentoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ArtIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -2226,7 +2226,7 @@ Partial Class Principale
     Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
-    Friend WithEvents OpsioniDiStampaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpzioniDiStampaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
     Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
@@ -2241,7 +2241,7 @@ Partial Class Principale
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents FattureINS As System.Windows.Forms.TextBox
     Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents RiceraOnLineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RicercaOnLineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SelReteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CercaNellaReteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SincronizzaReteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -17,7 +17,7 @@ Partial Public Class Principale
     ''' when it does not answer, the network items stay off.
     ''' </summary>
     Private Sub controlloMySql()
-        If controlloMySqlN = 1 Or RiceraOnLineToolStripMenuItem.Enabled = False Then Exit Sub
+        If controlloMySqlN = 1 Or RicercaOnLineToolStripMenuItem.Enabled = False Then Exit Sub
         controlloMySqlN = 1
         Dim MyConnection As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & TextBoxDominioMySql.Text & ";Database=" & TextBoxDataBaseMySql.Text & ";User=" & TextBoxUserMySql.Text & ";Password=" & TextBoxPassMySql.Text & ";Connect Timeout=10;")
         Try

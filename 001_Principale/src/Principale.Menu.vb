@@ -301,7 +301,7 @@ Partial Public Class Principale
 
     End Sub
 
-    Private Sub AnagraficaRappresentatiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnagraficaRappresentatiToolStripMenuItem.Click
+    Private Sub AnagraficaRappresentantiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnagraficaRappresentantiToolStripMenuItem.Click
 
         If controlli() = 0 Then
 
@@ -750,7 +750,6 @@ Partial Public Class Principale
 
             Dim objCommandp2 As OleDbCommand
             Dim objDataAdapterp2 As OleDbDataAdapter
-            Dim tes As String = TextBox6.Text
             ' OleDb ignores the parameter names and binds by position. The three AddWithValue
             ' calls must stay in the order Data, Ora, Utente to match the three "?" markers. The
             ' fixed text doubles the apostrophe so it stays inside the SQL string literal.
@@ -763,7 +762,7 @@ Partial Public Class Principale
             ' Hour and minute are not zero-padded. For example, 9:05 is stored as "9:5" and 14:30
             ' as "14:30".
             objCommandp2.Parameters.AddWithValue("@Ora", Now.Hour & ":" & Now.Minute)
-            objCommandp2.Parameters.AddWithValue("@Utente", tes)
+            objCommandp2.Parameters.AddWithValue("@Utente", TextBox6.Text)
             ' An INSERT returns no result set, so ExecuteScalar yields Nothing. The row is written
             ' by the call itself, not by the assigned value.
             objDataAdapterp2 = objCommandp2.ExecuteScalar()

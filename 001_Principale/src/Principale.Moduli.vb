@@ -408,7 +408,7 @@ Partial Public Class Principale
 
         If varr = 1 Then
             ToolStripSeparator17.Visible = True
-            RiceraOnLineToolStripMenuItem.Enabled = True
+            RicercaOnLineToolStripMenuItem.Enabled = True
 
             ' The connection was closed just above, so it is reopened for the two extra reads.
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -441,7 +441,7 @@ Partial Public Class Principale
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             ToolStripSeparator17.Visible = True
-            RiceraOnLineToolStripMenuItem.Enabled = False
+            RicercaOnLineToolStripMenuItem.Enabled = False
         End If
     End Sub
 

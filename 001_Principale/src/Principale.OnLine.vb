@@ -132,13 +132,8 @@ Partial Public Class Principale
         Dim cmd2 As OleDb.OleDbCommand
         Dim selezione As Object
         Dim data11 As String
-        Dim ora11 As String
-        Dim min11 As String
-        Dim estore As String
+        Dim condizioneOra As String
         Dim data2 As String
-        Dim ora12 As String
-        Dim min12 As String
-        Dim estore2 As String
         Dim reader1 As OleDb.OleDbDataReader
         Dim reader2 As OleDb.OleDbDataReader
         Dim MyConnection2 As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Database.mdb;Persist Security Info=False")
@@ -148,14 +143,12 @@ Partial Public Class Principale
         ' Jet date literals take the #month/day/year# order, so month comes first. The result
         ' selects alarms dated before tomorrow, which means today or earlier.
         data11 = "Data1<#" & DateAdd(DateInterval.Day, 1, Date.Today).Month & "/" & DateAdd(DateInterval.Day, 1, Date.Today).Day & "/" & DateAdd(DateInterval.Day, 1, Date.Today).Year & "#"
-        ora11 = "Ora1<" & DateAdd(DateInterval.Hour, 1, (Date.Now)).Hour & ""
-        min11 = "Min1<" & DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute & ""
         ' Minute of day of the next minute: at 14:30 that is 31 + 840 = 871, at 14:59 it is 900.
         ' This condition applies to today's alarms; those of an earlier day are due at any time.
-        estore = "(Min1+(Ora1*60))<" & (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute) + (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Hour) * 60)) & ""
+        condizioneOra = "(Min1+(Ora1*60))<" & (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Minute) + (Int(DateAdd(DateInterval.Minute, 1, (Date.Now)).Hour) * 60)) & ""
 
 
-        selezione = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#) OR (" & data11 & " AND " & estore & ")))"
+        selezione = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#) OR (" & data11 & " AND " & condizioneOra & ")))"
         cmd1 = New OleDb.OleDbCommand(selezione, MyConnection2)
         reader1 = cmd1.ExecuteReader()
         reader1.Read()
@@ -169,14 +162,12 @@ Partial Public Class Principale
         reader1.Close()
 
         data11 = "Data1>#" & DateAdd(DateInterval.Day, -1, Date.Today).Month & "/" & DateAdd(DateInterval.Day, -1, Date.Today).Day & "/" & DateAdd(DateInterval.Day, -1, Date.Today).Year & "#"
-        ora11 = "Ora1>" & DateAdd(DateInterval.Hour, -1, (Date.Now)).Hour & ""
-        min11 = "Min1>" & DateAdd(DateInterval.Minute, -1, (Date.Now)).Minute & ""
-        estore = "(Min1+(Ora1*60))>" & (Int(DateAdd(DateInterval.Minute, -1, (Date.Now)).Minute) + (Int(DateAdd(DateInterval.Minute, -1, (Date.Now)).Hour) * 60)) & ""
+        condizioneOra = "(Min1+(Ora1*60))>" & (Int(DateAdd(DateInterval.Minute, -1, (Date.Now)).Minute) + (Int(DateAdd(DateInterval.Minute, -1, (Date.Now)).Hour) * 60)) & ""
         data2 = "Data1>#" & DateAdd(DateInterval.Day, 0, Date.Today).Month & "/" & DateAdd(DateInterval.Day, 0, Date.Today).Day & "/" & DateAdd(DateInterval.Day, 0, Date.Today).Year & "#"
 
         ' This counts active alarms dated today or later whose minute of day is past the previous
         ' minute. The OR adds every alarm dated after today, whatever its OK value.
-        selezione = "SELECT count(*) FROM Allarme WHERE ((OK=1 AND ((" & data11 & ") AND (" & data11 & " AND " & estore & "))) OR " & data2 & " )"
+        selezione = "SELECT count(*) FROM Allarme WHERE ((OK=1 AND ((" & data11 & ") AND (" & data11 & " AND " & condizioneOra & "))) OR " & data2 & " )"
         cmd2 = New OleDb.OleDbCommand(selezione, MyConnection2)
         reader2 = cmd2.ExecuteReader()
         reader2.Read()
@@ -231,7 +222,7 @@ To_err:
         End If
     End Sub
 
-    Private Sub OpsioniDiStampaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpsioniDiStampaToolStripMenuItem.Click
+    Private Sub OpzioniDiStampaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpzioniDiStampaToolStripMenuItem.Click
         ' TextBox8 holds the chosen printer name. The name is read back whether the dialog is
         ' confirmed or cancelled. On cancel it is the preset name, or the system default printer
         ' when the preset was empty.

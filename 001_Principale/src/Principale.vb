@@ -53,7 +53,7 @@ Partial Public Class Principale
     Friend WithEvents ClientiToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AnagraficaFornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AnagraficaDipendentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AnagraficaRappresentatiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnagraficaRappresentantiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RubricaTelefonicaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ScadenzarioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

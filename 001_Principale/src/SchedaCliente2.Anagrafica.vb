@@ -37,7 +37,7 @@ Partial Public Class SchedaCliente2
     End Sub
 
     'CONSENSO PRIVACY: senza consenso il dato è segnalato in rosso
-    Private Sub cotrolloprivacy()
+    Private Sub controlloprivacy()
         Dim dr As OleDbDataReader = Leggi(objConnection, "SELECT Privacy FROM Anagrafica WHERE ID=?", ID)
         If dr.Read() AndAlso dr(0).ToString = "SI" Then
             Label21.Text = "Privacy: consenso dato"
@@ -111,7 +111,7 @@ Partial Public Class SchedaCliente2
     End Sub
 
     'SALVA I DATI ANAGRAFICI MODIFICATI
-    Private Sub salvamodificheanagarafica()
+    Private Sub salvamodificheanagrafica()
         Esegui(objConnection, "UPDATE Anagrafica SET RagioneSociale=?,Cognome=?,Nome=?,Indirizzo=?,DataNascita=?,Telefono=?,Cellulare=? WHERE ID=?",
                TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox31.Text, DateTimePicker4.Value.Date, TextBox32.Text, TextBox33.Text, ID)
         objConnection.Close()
@@ -127,7 +127,7 @@ Partial Public Class SchedaCliente2
     End Sub
 
     Private Sub Button9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button9.Click
-        salvanuono()
+        salvanuovo()
         cancellacampi()
         disattivacampi()
         riempilistaappuntamenti()

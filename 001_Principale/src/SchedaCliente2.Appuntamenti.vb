@@ -286,7 +286,7 @@ Errore:
     ''' after the insert stops a second click from adding a duplicate card.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        salvamodificheanagarafica()
+        salvamodificheanagrafica()
         If TESSERA = 0 Then
             salvatessera()
             Label36.ForeColor = Color.Black

@@ -28,7 +28,7 @@ Partial Public Class SchedaCliente2
     Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
 
-    Private Sub salvanuono()
+    Private Sub salvanuovo()
         On Error GoTo oops
         Dim messaggio(3) As String
         messaggio(0) = ""

@@ -107,9 +107,9 @@ Partial Public Class SchedaCliente2
 
         ModuloFidelity()
 
-        rimpicomboora2()
+        riempicomboora2()
         riempicampianagrafica()
-        cotrolloprivacy()
+        controlloprivacy()
 
         riempilistaappuntamenti()
 
@@ -161,7 +161,7 @@ Partial Public Class SchedaCliente2
 
     End Sub
 
-    Private Sub rimpicomboora2()
+    Private Sub riempicomboora2()
         ComboBox2.Items.Clear()
         Dim co As Integer = 0
         ' Fills 24 entries, from "0:00" to "23:00", with no leading zero.

@@ -89,7 +89,7 @@ Public Class PrincipaleTests
                    Assert.Equal("Controllare la Password", u.TextBox8.Text)
                    p.ToolStripMenuItem55.PerformClick()
                    p.AssistenzaRemotaToolStripMenuItem.PerformClick()
-                   p.OpsioniDiStampaToolStripMenuItem.PerformClick()
+                   p.OpzioniDiStampaToolStripMenuItem.PerformClick()
                    Assert.Equal(New Printing.PrinterSettings().PrinterName, p.TextBox8.Text)
                    p.ClockToolStripMenuItem.PerformClick()
                    WaitUntil(Function() p.ClockToolStripMenuItem.Text.Contains(" : "), 3)
