@@ -13,8 +13,8 @@ Public Class About
     ''' <summary>
     ''' Read when this form is built, so later edits to those text boxes do not show here.
     ''' </summary>
-    Dim Ncell = Principale.TextBox2.Text.ToString()
-    Dim Ntel = Principale.TextBox3.Text.ToString()
+    Dim Ncell = Principale.TextBox2.Text
+    Dim Ntel = Principale.TextBox3.Text
     Dim objDataSet As DataSet
     Dim objDataView As DataView
     Dim objCurrencyManager As CurrencyManager

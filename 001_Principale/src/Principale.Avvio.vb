@@ -82,8 +82,7 @@ Partial Public Class Principale
             ' connection is reused.
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
-            Dim selezione As Object = "SELECT Numero FROM AggiornamentiV WHERE ID=1"
-            Dim cmd As New OleDbCommand(selezione, objConnection)
+            Dim cmd As New OleDbCommand("SELECT Numero FROM AggiornamentiV WHERE ID=1", objConnection)
             Dim dr As OleDbDataReader = cmd.ExecuteReader()
 
             dr.Read()
@@ -380,18 +379,17 @@ errohandler:
             If conn.State = ConnectionState.Open Then conn.Close()
 
         Catch ex As Exception
-            ''' new table here
 
             If conn.State = ConnectionState.Closed Then conn.Open()
 
             Sql = "create table AggiornamentiV (ID int primary key, Numero int)"
             Dim cmdw As New OleDbCommand(Sql, conn)
-            Dim xere2 As OleDbDataAdapter = cmdw.ExecuteScalar
+            cmdw.ExecuteScalar()
 
             ' Seeds row ID=1 with Numero 0. VaggDB reads this row as the update level.
             Sql = "INSERT INTO AggiornamentiV (ID,Numero) values (1,0)"
             Dim cmdqEE As New OleDbCommand(Sql, conn)
-            Dim xere As OleDbDataAdapter = cmdqEE.ExecuteScalar
+            cmdqEE.ExecuteScalar()
 
             If conn.State = ConnectionState.Open Then conn.Close()
 
@@ -424,17 +422,17 @@ errohandler:
 
             Sql = "alter table MercePrenotata add column RitirataSINO text default 'NO'"
             Dim cmd8 As New OleDbCommand(Sql, conn)
-            Dim xere8 As OleDbDataAdapter = cmd8.ExecuteScalar
+            cmd8.ExecuteScalar()
 
             Sql = "alter table MercePrenotata add column Ritirata date"
             Dim cmd9 As New OleDbCommand(Sql, conn)
-            Dim xere9 As OleDbDataAdapter = cmd9.ExecuteScalar
+            cmd9.ExecuteScalar()
 
             ' Rows that existed before the ALTER get Null in the new column. This update gives
             ' them the same 'NO' that new rows get by default.
             Sql = "UPDATE MercePrenotata SET RitirataSINO='NO'"
             Dim cmdqEE As New OleDbCommand(Sql, conn)
-            Dim xere As OleDbDataAdapter = cmdqEE.ExecuteScalar
+            cmdqEE.ExecuteScalar()
 
             If conn.State = ConnectionState.Open Then conn.Close()
 
@@ -460,7 +458,6 @@ errohandler:
             If conn.State = ConnectionState.Open Then conn.Close()
 
         Catch ex As Exception
-            ''' new table here
 
             If conn.State = ConnectionState.Closed Then conn.Open()
 
@@ -468,7 +465,7 @@ errohandler:
             ' in the same pass.
             Sql = "create table MercePrenotata (ID Counter primary key, IDMerce int, IDMerceOrdinata int, IDCliente int, QtaPrenotata int, Consegnata text(2) default 'NO',Acconto double)"
             Dim cmdw As New OleDbCommand(Sql, conn)
-            Dim xere2 As OleDbDataAdapter = cmdw.ExecuteScalar
+            cmdw.ExecuteScalar()
 
             If conn.State = ConnectionState.Open Then conn.Close()
 
@@ -501,16 +498,16 @@ errohandler:
 
             Sql = "alter table ContenutoOrdinazione add column IDMerce int"
             Dim cmdq As New OleDbCommand(Sql, conn)
-            Dim xere As OleDbDataAdapter = cmdq.ExecuteScalar
+            cmdq.ExecuteScalar()
 
             Sql = "alter table ContenutoOrdinazione add column Caricata int"
             Dim cmdq2 As New OleDbCommand(Sql, conn)
-            Dim xere2 As OleDbDataAdapter = cmdq2.ExecuteScalar
+            cmdq2.ExecuteScalar()
 
             ' Existing order lines get 0 in both added columns instead of Null.
             Sql = "UPDATE ContenutoOrdinazione SET IDMerce=0, Caricata=0"
             Dim cmdqEE As New OleDbCommand(Sql, conn)
-            Dim xere3 As OleDbDataAdapter = cmdqEE.ExecuteScalar
+            cmdqEE.ExecuteScalar()
 
             If conn.State = ConnectionState.Open Then conn.Close()
 
@@ -536,14 +533,13 @@ errohandler:
             If conn.State = ConnectionState.Open Then conn.Close()
 
         Catch ex As Exception
-            ''' new table here
 
             If conn.State = ConnectionState.Closed Then conn.Open()
 
             ' IDPrenotazione defaults to 0 and Consegnata to 'NO' for rows inserted without them.
             Sql = "create table MerceOrdinata (ID Counter primary key, IDOrdinazione int, IDPrenotazione int default 0, DataOrdinazione Date, DataConsegna Date, DataPrevista Date, IDMerce int, Qta int, Consegnata text(2) default 'NO')"
             Dim cmdw As New OleDbCommand(Sql, conn)
-            Dim xere2 As OleDbDataAdapter = cmdw.ExecuteScalar
+            cmdw.ExecuteScalar()
 
             If conn.State = ConnectionState.Open Then conn.Close()
 
@@ -574,21 +570,21 @@ errohandler:
 
             Sql = "alter table StatDip add column IDMerce int"
             Dim cmdq As New OleDbCommand(Sql, conn)
-            Dim xere As OleDbDataAdapter = cmdq.ExecuteScalar
+            cmdq.ExecuteScalar()
 
             Sql = "alter table StatDip add column NomeCli text"
             Dim cmdq2 As New OleDbCommand(Sql, conn)
-            Dim xere2 As OleDbDataAdapter = cmdq2.ExecuteScalar
+            cmdq2.ExecuteScalar()
 
             Sql = "alter table StatDip add column NomeDip text"
             Dim cmdq3 As New OleDbCommand(Sql, conn)
-            Dim xere3 As OleDbDataAdapter = cmdq3.ExecuteScalar
+            cmdq3.ExecuteScalar()
 
             ' IDDipendente is set as well but not added here, so StatDip must already have that
             ' column for this update to succeed.
             Sql = "UPDATE StatDip SET IDMerce=0,NomeCli='',IDDipendente=0,NomeDip=''"
             Dim cmdqEE As New OleDbCommand(Sql, conn)
-            Dim xere4 As OleDbDataAdapter = cmdqEE.ExecuteScalar
+            cmdqEE.ExecuteScalar()
 
             If conn.State = ConnectionState.Open Then conn.Close()
 

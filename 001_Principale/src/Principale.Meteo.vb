@@ -27,7 +27,7 @@ Partial Public Class Principale
             If Fatto = 1 Then
                 Exit Sub
             Else
-                HTMLmeteo(0) = WebBrowser1.DocumentText.ToString
+                HTMLmeteo(0) = WebBrowser1.DocumentText
                 '_________________________________________________________________________________________
 
                 '_________________________________________________________________________________________
@@ -35,17 +35,17 @@ Partial Public Class Principale
                 ip1 = HTMLmeteo(0).IndexOf("<br/>Oggi</p>")
 
                 Dim k As Integer
-                ip2 = HTMLmeteo(0).IndexOf("<div id=" + """".ToString + "1")
+                ip2 = HTMLmeteo(0).IndexOf("<div id=""1")
                 For k = 0 To 13
                     ' Day k's slice runs from the div whose id starts with k to the one for k+1,
                     ' filling HTMLmeteo(1) to HTMLmeteo(14). IndexOf takes the first match, so for
                     ' k = 1 the div with id 1 must come before ids 10 to 14, which share that
                     ' prefix.
-                    ip1 = HTMLmeteo(0).IndexOf("<div id=" & """".ToString & k)
-                    ip2 = HTMLmeteo(0).IndexOf("<div id=" & """".ToString & (k + 1))
+                    ip1 = HTMLmeteo(0).IndexOf("<div id=""" & k)
+                    ip2 = HTMLmeteo(0).IndexOf("<div id=""" & (k + 1))
                     HTMLmeteo(k + 1) = HTMLmeteo(0).Substring(ip1, ip2 - ip1)
                 Next
-                ip1 = HTMLmeteo(0).IndexOf("<div id=" + """".ToString + "13")
+                ip1 = HTMLmeteo(0).IndexOf("<div id=""13")
                 ' The last day's slice ends at this page text. If the text is missing, IndexOf
                 ' gives -1, Substring throws, and nothing is saved on this load.
                 ip2 = HTMLmeteo(0).IndexOf("Per esprimere il tuo voto")

@@ -59,11 +59,6 @@ Partial Public Class Principale
     Dim SbloccoPermessi As String = "SI"
     Dim ChiusuraForzata As Integer = 0
     Public OneSave As Integer = 0
-    ''' <summary>
-    ''' Assigning a new WebClient to a WithEvents field moves its Handles event handlers to the new
-    ''' instance.
-    ''' </summary>
-    Public WithEvents TCP00 As New WebClient
     Public WithEvents SMS001 As New WebClient
     Public WithEvents SMS002 As New WebClient
     Public WithEvents SMS003 As New WebClient

@@ -69,16 +69,14 @@ Partial Public Class RevOrdinazione
                         Dim qta As Double = Me.DataGridView1.Rows(Z).Cells(1).Value
                         Dim iva As Integer = FIVA3
 
-                        Dim tim As Double = Math.Round(num * qta - sco, 2, MidpointRounding.AwayFromZero)
-                        Dim tiv As Double = Math.Round(tim * iva / 100, 2, MidpointRounding.AwayFromZero)
                         ' The rate applies to the unit price net of its share of the discount,
                         ' while the whole discount comes off the gross amount. For example, price
                         ' 10, quantity 2, discount 4 and rate 22 give (10 + 8 × 0,22) × 2 − 4 =
                         ' 19,52. The quantity in cell 1 must be non-zero because the discount is
                         ' divided by it.
-                        Dim got As Object = Math.Round(((num + ((num - (sco / qta)) * iva / 100)) * qta - sco), 2, MidpointRounding.AwayFromZero)
+                        Dim totaleRiga As Double = Math.Round(((num + ((num - (sco / qta)) * iva / 100)) * qta - sco), 2, MidpointRounding.AwayFromZero)
 
-                        Me.DataGridView1.Rows(Z).Cells(8).Value = got
+                        Me.DataGridView1.Rows(Z).Cells(8).Value = totaleRiga
 
                     Else
 

@@ -244,14 +244,14 @@ ESEGUI_LOGO_OKBASE:
                         spaziostringa = ",00"
                     End If
                     e.Graphics.DrawString("Esente " & ComboBox6.Text, FontNumDDT, System.Drawing.Brushes.Black, 54, 873) 'Scrive il testo
-                    e.Graphics.DrawString(CType(importoEsente & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(stringasconto20.ToString.Length) * 5) + spazio, 873) 'Scrive il testo
+                    e.Graphics.DrawString(importoEsente & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(stringasconto20.ToString.Length) * 5) + spazio, 873) 'Scrive il testo
 
                     spazio = 0
                     ' Parsed with the current culture; with a comma decimal separator this is 0.
                     ' The exempt group carries no VAT, and this zero still enters the VAT total
                     ' below.
                     imponibilenetto = CDbl("0,00")
-                    e.Graphics.DrawString(CType(imponibilenetto & ",00", String), FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(imponibilenetto.ToString.Length) * 5) + spazio, 873) 'Scrive il testo
+                    e.Graphics.DrawString(imponibilenetto & ",00", FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(imponibilenetto.ToString.Length) * 5) + spazio, 873) 'Scrive il testo
 
 
                     imponibElement4 = importo4.ToString.Substring(0, importo4.ToString.IndexOf(",") + 2)
@@ -263,7 +263,7 @@ ESEGUI_LOGO_OKBASE:
                         spaziostringa = ",00"
                     End If
                     e.Graphics.DrawString("4%", FontNumDDT, System.Drawing.Brushes.Black, 97, 895) 'Scrive il testo
-                    e.Graphics.DrawString(CType(importo4 & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(imponibElement4.ToString.Length) * 5) + spazio, 895)  'Scrive il testo
+                    e.Graphics.DrawString(importo4 & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(imponibElement4.ToString.Length) * 5) + spazio, 895)  'Scrive il testo
 
                     ' VAT is taken on the difference between the two sums for the rate, rounded to
                     ' cents with halves away from zero. A difference of 250 at 4% gives 10,
@@ -278,7 +278,7 @@ ESEGUI_LOGO_OKBASE:
                         spazio = 0
                         spaziostringa = ",00"
                     End If
-                    e.Graphics.DrawString(CType(iva84 & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(ivaElement4.ToString.Length) * 5) + spazio, 895)  'Scrive il testo
+                    e.Graphics.DrawString(iva84 & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(ivaElement4.ToString.Length) * 5) + spazio, 895)  'Scrive il testo
 
                     stringapercsconto1 = importo10.ToString.Substring(0, importo10.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(importo10), ",")) = 1 Then
@@ -289,7 +289,7 @@ ESEGUI_LOGO_OKBASE:
                         spaziostringa = ",00"
                     End If
                     e.Graphics.DrawString("10%", FontNumDDT, System.Drawing.Brushes.Black, 90, 917) 'Scrive il testo
-                    e.Graphics.DrawString(CType(importo10 & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(stringapercsconto1.ToString.Length) * 5) + spazio, 917) 'Scrive il testo
+                    e.Graphics.DrawString(importo10 & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(stringapercsconto1.ToString.Length) * 5) + spazio, 917) 'Scrive il testo
 
                     iva103 = (importo10 - fattor3perc) / 100 * 10
                     iva103 = Math.Round(iva103, 2, MidpointRounding.AwayFromZero)
@@ -301,7 +301,7 @@ ESEGUI_LOGO_OKBASE:
                         spazio = 0
                         spaziostringa = ",00"
                     End If
-                    e.Graphics.DrawString(CType(iva103 & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(ivaElement10.ToString.Length) * 5) + spazio, 917) 'Scrive il testo
+                    e.Graphics.DrawString(iva103 & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(ivaElement10.ToString.Length) * 5) + spazio, 917) 'Scrive il testo
 
                     stringapercsconto3 = importo20.ToString.Substring(0, importo20.ToString.IndexOf(",") + 2)
                     If UBound(Split(stringapercsconto3, ",")) = 1 Then
@@ -312,7 +312,7 @@ ESEGUI_LOGO_OKBASE:
                         spaziostringa = ",00"
                     End If
                     e.Graphics.DrawString("20%", FontNumDDT, System.Drawing.Brushes.Black, 90, 939) 'Scrive il testo
-                    e.Graphics.DrawString(CType(importo20 & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(stringapercsconto3.ToString.Length) * 5) + spazio, 939) 'Scrive il testo
+                    e.Graphics.DrawString(importo20 & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 210 - (Int(stringapercsconto3.ToString.Length) * 5) + spazio, 939) 'Scrive il testo
 
                     iva104 = (importo20 - fattor4perc) / 100 * 20
                     iva104 = Math.Round(iva104, 2, MidpointRounding.AwayFromZero)
@@ -324,7 +324,7 @@ ESEGUI_LOGO_OKBASE:
                         spazio = 0
                         spaziostringa = ",00"
                     End If
-                    e.Graphics.DrawString(CType(iva104 & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(stringapercsconto2.ToString.Length) * 5) + spazio, 939) 'Scrive il testo
+                    e.Graphics.DrawString(iva104 & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 300 - (Int(stringapercsconto2.ToString.Length) * 5) + spazio, 939) 'Scrive il testo
                 End If
             Next
 
@@ -340,7 +340,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(imponibilelordo & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 250 - (Int(totale_formattato.ToString.Length) * 5) + spazio, 807) 'Scrive il testo
+            e.Graphics.DrawString(imponibilelordo & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 250 - (Int(totale_formattato.ToString.Length) * 5) + spazio, 807) 'Scrive il testo
 
             ' Sum of the cell 5 totals of the four VAT groups.
             risultato = importoEsente + importo4 + importo10 + importo20
@@ -352,7 +352,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(risultato & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 90 - (Int(risultato_formattato.ToString.Length) * 5) + spazio, 807) 'Scrive il testo
+            e.Graphics.DrawString(risultato & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 90 - (Int(risultato_formattato.ToString.Length) * 5) + spazio, 807) 'Scrive il testo
 
             ' Multiplying the text by 1 converts it to a number with the current culture; an empty
             ' box counts as 0. A non-numeric box raises an error and jumps to okbin2.
@@ -365,7 +365,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(porto & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 700 - (Int(porto.ToString.Length) * 5) + spazio, 807) 'Scrive il testo
+            e.Graphics.DrawString(porto & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 700 - (Int(porto.ToString.Length) * 5) + spazio, 807) 'Scrive il testo
 
             ivatotale = imponibilenetto + iva84 + iva103 + iva104
 
@@ -377,7 +377,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(ivatotale & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 595 - (Int(ivaPiePag.ToString.Length) * 5) + spazio, 840) 'Scrive il testo
+            e.Graphics.DrawString(ivatotale & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 595 - (Int(ivaPiePag.ToString.Length) * 5) + spazio, 840) 'Scrive il testo
 
             totaleimp_iva = (porto + ivatotale)
 
@@ -391,7 +391,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(totaleimp_iva & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 700 - (Int(totaleimp_iva.ToString.Length) * 5) + spazio, 840) 'Scrive il testo
+            e.Graphics.DrawString(totaleimp_iva & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 700 - (Int(totaleimp_iva.ToString.Length) * 5) + spazio, 840) 'Scrive il testo
 
             If UBound(Split(TextBox15.Text, ",")) = 1 Then
                 spazio = 20
@@ -400,7 +400,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(TextBox15.Text & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 100, 840) 'Scrive il testo
+            e.Graphics.DrawString(TextBox15.Text & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 100, 840) 'Scrive il testo
             If UBound(Split(TextBox16.Text, ",")) = 1 Then
                 spazio = 20
                 spaziostringa = ""
@@ -408,7 +408,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(TextBox16.Text & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 250, 840) 'Scrive il testo
+            e.Graphics.DrawString(TextBox16.Text & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 250, 840) 'Scrive il testo
             If UBound(Split(TextBox17.Text, ",")) = 1 Then
                 spazio = 20
                 spaziostringa = ""
@@ -416,7 +416,7 @@ ESEGUI_LOGO_OKBASE:
                 spazio = 0
                 spaziostringa = ",00"
             End If
-            e.Graphics.DrawString(CType(TextBox17.Text & spaziostringa, String), FontNumDDT, System.Drawing.Brushes.Black, 430, 840) 'Scrive il testo
+            e.Graphics.DrawString(TextBox17.Text & spaziostringa, FontNumDDT, System.Drawing.Brushes.Black, 430, 840) 'Scrive il testo
         End If
 
         '************************************
