@@ -19,8 +19,8 @@ Partial Public Class Principale
 
         ControlloSfondo()
 
-        TextBox2.Text = numcell.ToString
-        TextBox3.Text = numtel.ToString
+        TextBox2.Text = numcell
+        TextBox3.Text = numtel
         TextBox5.Text = Application.StartupPath & "\Database.mdb"
 
 
